@@ -1,0 +1,34 @@
+''' <summary>
+''' Dialog that toggles the background image of one grid.
+''' </summary>
+Public Class options
+    Dim myc As newgrid
+    Dim mcolor As System.Drawing.Color
+    Public Sub New(ByVal c As newgrid)
+        Me.New()
+        myc = c
+        ' drawBackimage is only read in recalcHeight, so a change shows after the sub heights
+        ' are next recalculated.
+        chkimage.Checked = myc.drawBackimage
+    End Sub
+    Private Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        'Add any initialization after the InitializeComponent() call
+    End Sub
+
+    Private Sub btncancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btncancel.Click
+        Me.Dispose()
+    End Sub
+
+    Private Sub btnok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
+        myc.drawBackimage = chkimage.Checked
+
+        Me.Dispose()
+    End Sub
+
+
+End Class

@@ -1,0 +1,63 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports System.Runtime.Serialization.Formatters
+Imports System.Runtime.Serialization.Formatters.Binary
+
+Namespace LRConfig
+<Serializable()> Public Class ConfigClass
+    Public Username As String = "UnRegistered"
+    Public Email As String = "UnRegistered"
+    Public ProductKey As String = "UnRegistered"
+    Public TrialDays As Date = Date.Today.AddDays(15)
+    Public LastShutDown As Date
+    Public ExecDirectory As New DirectoryInfo(New FileInfo(Application.ExecutablePath).DirectoryName)
+End Class
+
+Public Module Config
+    Public Enum AppState
+        Starting
+        Running
+        Closing
+    End Enum
+
+    Public ApplicationState As AppState = AppState.Starting
+
+    Public CurrentConfig As New ConfigClass
+    Public Sub SerializeCurrentConfig()
+
+        Diagnostics.Trace.WriteLine("Writing Config.dat to " & CurrentConfig.ExecDirectory.FullName & "\Config.dat")
+        'open (or create) file for writing
+        Dim ConfigStream As New FileStream(CurrentConfig.ExecDirectory.FullName & "\Config.dat", FileMode.Create)
+        'create Formatter
+        Dim f As New BinaryFormatter()
+        CurrentConfig.LastShutDown = DateTime.Now
+        f.Serialize(ConfigStream, CurrentConfig)
+
+        'flush and Close file
+        ConfigStream.Close()
+
+    End Sub
+
+    Public Sub DeserializeConfig()
+        If Not File.Exists(CurrentConfig.ExecDirectory.FullName & "\Config.dat") Then
+            File.Create(CurrentConfig.ExecDirectory.FullName & "\Config.dat").Close()
+            Diagnostics.Trace.WriteLine("config.dat not found, creating new file")
+        End If
+
+        Try
+            Dim ConfigStream As New FileStream(CurrentConfig.ExecDirectory.FullName & "\Config.dat", FileMode.Open)
+            Dim f As New BinaryFormatter()
+            CurrentConfig = f.Deserialize(ConfigStream)
+            ConfigStream.Close()
+        Catch ex As Exception
+            'Using New Configfile
+            Diagnostics.Trace.WriteLine("Config.dat not found or invalid, creating dedault config")
+            CurrentConfig = New ConfigClass
+        End Try
+
+    End Sub
+
+
+End Module
+
+End Namespace

@@ -1,0 +1,74 @@
+Public Class RGBPicker
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    Public Class ColorChangedEventArgs
+        Inherits System.EventArgs
+        Private mycolor As System.Drawing.Color
+        Public Property Color() As System.Drawing.Color
+            Get
+                Return mycolor
+            End Get
+            Set(ByVal Value As System.Drawing.Color)
+                mycolor = Value
+            End Set
+        End Property
+        Public Sub New(ByVal c As System.Drawing.Color)
+            mycolor = c
+        End Sub
+    End Class
+    Public Event ColorChanged(ByVal sender As Object, ByVal e As ColorChangedEventArgs)
+    Dim mycolor As System.Drawing.Color
+    Private myalpha As Boolean
+
+    Public Property Alpha() As Boolean
+        Get
+            Return myalpha
+        End Get
+        Set(ByVal Value As Boolean)
+            myalpha = Value
+            If myalpha Then
+                Me.hsAlpha.Visible = True
+                Me.Label4.Visible = True
+            Else
+                Me.hsAlpha.Visible = False
+                Me.Label4.Visible = False
+                ' The hidden slider is pinned at 255, so colours built on scroll stay opaque.
+                Me.hsAlpha.Value = 255
+            End If
+        End Set
+    End Property
+
+    Public Property Color() As System.Drawing.Color
+        Get
+            Return mycolor
+        End Get
+        Set(ByVal Value As System.Drawing.Color)
+            mycolor = Value
+            ' Each assignment that moves a slider raises ColorChanged, so one set can raise up to
+            ' three events and leave mycolor rebuilt with alpha 255.
+            Me.HsBlue.Value = mycolor.B
+            Me.hsGreen.Value = mycolor.G
+            Me.hsRed.Value = mycolor.R
+        End Set
+    End Property
+    ''' <summary>
+    ''' Changes made in code always report opaque colours; only user scrolling uses the alpha
+    ''' slider.
+    ''' </summary>
+    Private Sub HsBlue_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HsBlue.ValueChanged, hsGreen.ValueChanged, hsRed.ValueChanged
+        ' Raised before mycolor updates, so handlers reading Color see the previous colour.
+        RaiseEvent ColorChanged(Me, New ColorChangedEventArgs(System.Drawing.Color.FromArgb(255, Me.hsRed.Value, Me.hsGreen.Value, Me.HsBlue.Value)))
+        mycolor = System.Drawing.Color.FromArgb(255, Me.hsRed.Value, Me.hsGreen.Value, Me.HsBlue.Value)
+    End Sub
+    Private Sub HsBlue_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HsBlue.Scroll, hsGreen.Scroll, hsRed.Scroll, hsAlpha.Scroll
+        RaiseEvent ColorChanged(Me, New ColorChangedEventArgs(System.Drawing.Color.FromArgb(Me.hsAlpha.Value, Me.hsRed.Value, Me.hsGreen.Value, Me.HsBlue.Value)))
+        mycolor = System.Drawing.Color.FromArgb(Me.hsAlpha.Value, Me.hsRed.Value, Me.hsGreen.Value, Me.HsBlue.Value)
+    End Sub
+
+    Private Sub Label4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label4.Click
+
+    End Sub
+End Class
