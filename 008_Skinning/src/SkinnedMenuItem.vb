@@ -293,7 +293,7 @@ Public Class SkinnedMenuItem
 
                 ' Icons are scaled to 16x16 and centred vertically, so a 20 px high item leaves 2
                 ' px above and below.
-                e.Graphics.DrawImage(myiconimage, 2, (Me.Height - 16) / 2, 16, 16)
+                e.Graphics.DrawImage(myiconimage, 2, (Me.Height - 16) \ 2, 16, 16)
 
             End If
             ' msubitemwidth is 0 for bar buttons, so only menu items draw the submenu arrow.
@@ -314,7 +314,7 @@ Public Class SkinnedMenuItem
             e.Graphics.DrawString(Me.Text, Font, New SolidBrush(mtextcolor), mwidth - 1, (Me.Height - sz.Height) / 2)
         Else
             ''FILL LINE
-            e.Graphics.DrawLine(New Pen(Me.ForeColor, 2), 0, Me.Height / 2 - 1, Me.Width, Me.Height / 2 - 1)
+            e.Graphics.DrawLine(New Pen(Me.ForeColor, 2), 0, Me.Height \ 2 - 1, Me.Width, Me.Height \ 2 - 1)
 
         End If
 

@@ -16,6 +16,15 @@ Public Class Appointment
     Private myHasDuration As Boolean = False
     Private myEndTime As System.DateTime
     Private myScriptCommands As New Life_Runner.Plugin.ScriptCommandCollection
+    Private MyAllday As Boolean
+    Private MyDate As Date
+    Private MyNote As String
+    Private MyPerson As String
+    Private myreminded As Boolean
+    Private MyRepeatExceptions As DateTimeCollection
+    Private MyRepeatType As RepeatType
+    Private MyType As DateType
+    Private MyReminders As ReminderCollection
 #End Region
 
     Private mycontacts As New ContactCollection

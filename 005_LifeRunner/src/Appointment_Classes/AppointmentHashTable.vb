@@ -131,7 +131,7 @@ Public Class AppointmentHashTable
     ''' adds nodes. The retry after CreateYear expects the day to exist, so month must be 1 to 12
     ''' and day must exist in that month.
     ''' </summary>
-    Public ReadOnly Property DayIAC(ByVal year As Integer, ByVal month As Integer, ByVal day As Integer) As IAppointmentCollection
+    Public ReadOnly Property DayIAC(ByVal year As Integer, ByVal month As Integer, ByVal day As Integer) As IAppointmentCollection Implements IAppointmentHashTable.DayIAC
         Get
             Dim dat As NODE = DayNode(year, month, day)
             If dat Is Nothing Then
@@ -141,7 +141,7 @@ Public Class AppointmentHashTable
             Return dat.IAC
         End Get
     End Property
-    Public ReadOnly Property DayIAC(ByVal d As Date) As IAppointmentCollection
+    Public ReadOnly Property DayIAC(ByVal d As Date) As IAppointmentCollection Implements IAppointmentHashTable.DayIAC
         Get
             Return DayIAC(d.Year, d.Month, d.Day)
         End Get
@@ -233,7 +233,7 @@ Public Class AppointmentHashTable
     ''' from it on each load. LoadAppointments also comes through here, and saving happens only
     ''' while the application state is Running.
     ''' </summary>
-    Public Sub Add(ByVal newappt As Appointment)
+    Public Sub Add(ByVal newappt As Appointment) Implements IAppointmentHashTable.Add
         If newappt Is Nothing Then Exit Sub
         newappt.Owner = Me
         'first step add appt to date table

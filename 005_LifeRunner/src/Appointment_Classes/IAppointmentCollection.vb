@@ -13,7 +13,7 @@ Namespace Appointment_Classes
 #End Region
 
 #Region " Properties "
-    Public Property Owner() As Plugin.IAppointmentHashTable
+    <Xml.Serialization.XmlIgnore()> Public Property Owner() As Plugin.IAppointmentHashTable Implements IAppointment.Owner
         Get
             Return myOwner
         End Get
@@ -112,6 +112,18 @@ Namespace Appointment_Classes
 
 #Region " Disposing "
     Public MustOverride Sub Dispose(ByVal Disposing As Boolean)
+    Public MustOverride Property Duration() As TimeSpan
+    Public MustOverride ReadOnly Property Repeats() As RepeatCollection Implements IAppointment.Repeats
+    Public MustOverride ReadOnly Property IsDisposed() As Boolean Implements IAppointment.IsDisposed
+    Public MustOverride ReadOnly Property Reminders() As ReminderCollection Implements IAppointment.Reminders
+    Public MustOverride Property AppointmentDate() As Date Implements IAppointment.AppointmentDate
+    Public MustOverride Property AppointmentType() As DateType Implements IAppointment.AppointmentType
+    Public MustOverride Property Description() As String Implements IAppointment.Description
+    Public MustOverride Property Note() As String Implements IAppointment.Note
+    Public MustOverride Property AllDay() As Boolean Implements IAppointment.AllDay
+    Public MustOverride Property EndTime() As Date Implements IAppointment.EndTime
+    Public MustOverride Property HasDuration() As Boolean Implements IAppointment.HasDuration
+    Public MustOverride ReadOnly Property Contacts() As ContactCollection Implements IAppointment.Contacts
 
 #End Region
 

@@ -18,6 +18,18 @@ Public Interface IAppointment
     Function Bind(ByVal binding As IDisposable) As Boolean
     Function Bind(ByVal collection As IAppointmentCollection) As Boolean
     Function IType() As Type
+    Property AppointmentDate() As Date
+    Property Description() As String
+    Property Note() As String
+    Property AllDay() As Boolean
+    Property AppointmentType() As DateType
+    Property HasDuration() As Boolean
+    Property EndTime() As Date
+    ReadOnly Property Reminders() As ReminderCollection
+    ReadOnly Property Repeats() As RepeatCollection
+    ReadOnly Property Contacts() As ContactCollection
+    ReadOnly Property IsDisposed() As Boolean
+    Property Owner() As Plugin.IAppointmentHashTable
 End Interface
 
 <Serializable()> _

@@ -16,6 +16,11 @@ End Interface
 Public Interface IView
     Inherits IPlugin
     ReadOnly Property ViewControl() As System.Windows.Forms.Control
+    Sub PaintBackground()
+End Interface
+
+Public Interface IExtension
+    Inherits IPlugin
 End Interface
 
 ''' <summary>
@@ -53,7 +58,7 @@ End Namespace
 Namespace Plugin
 
 Public Interface ILRControlForm
-    Event Reminding(ByVal sender As Object, ByVal e As Life_Runner.RemindEventArgs)
+    Event Reminding(ByVal sender As Object, ByVal e As Life_Runner.Plugin.RemindEventArgs)
     Event SecondTimerTick(ByVal sender As Object, ByVal e As System.EventArgs)
     Property Size() As System.Drawing.Size
     Property ClientSize() As System.Drawing.Size
@@ -75,6 +80,9 @@ Public Interface IAppointmentHashTable
 
     ReadOnly Property CoreAppointments() As Life_Runner.Appointment_Classes.AppointmentCollection
     Sub Add(ByVal newappt As Life_Runner.Appointment_Classes.ShallowAppointment)
+    Sub Add(ByVal newappt As Life_Runner.Appointment_Classes.Appointment)
+    ReadOnly Property DayIAC(ByVal year As Integer, ByVal month As Integer, ByVal day As Integer) As Life_Runner.Appointment_Classes.IAppointmentCollection
+    ReadOnly Property DayIAC(ByVal d As Date) As Life_Runner.Appointment_Classes.IAppointmentCollection
     Function GetNextAppointment(ByVal checkdate As Date) As Life_Runner.Appointment_Classes.IAppointment
     ReadOnly Property Locked() As Boolean
 
