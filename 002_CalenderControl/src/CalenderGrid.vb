@@ -15,7 +15,7 @@ Partial Public Class CalenderGrid
     Private Updating As Boolean = False
     Private MyImage As Image
     Private monthappts As Appointment_Classes.DateTimeCollection
-    Private Appointments As Plugin.IAppointmentHashTable
+    Private Appointments As Life_Runner.Plugin.IAppointmentHashTable
     Public ApplicationPath As String
     Private inminimode As Boolean = False
     Private usebimage As Boolean = True
@@ -52,7 +52,7 @@ Partial Public Class CalenderGrid
     ''' This is the only public constructor. CreateGrid reads Appointments for every day cell,
     ''' so the table must be given before the control loads.
     ''' </summary>
-    Public Sub New(ByVal a As Plugin.IAppointmentHashTable)
+    Public Sub New(ByVal a As Life_Runner.Plugin.IAppointmentHashTable)
         Me.New()
         Appointments = a
     End Sub

@@ -4,7 +4,7 @@ Partial Class CalenderSubItem
     'UserControl overrides dispose to clean up the component list.
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
-            If Life_Runner.LRConfig.Config.ApplicationState = Life_Runner.LRConfig.Config.AppState.Live Then
+            If Life_Runner.LRConfig.Config.ApplicationState = Life_Runner.LRConfig.Config.AppState.Running Then
                 For Each Calendersubitemcollection1 As CalenderSubItemCollection In Me.mybinds
                     Calendersubitemcollection1.Remove(Me)
                 Next

@@ -22,7 +22,7 @@ Public Class CalenderSubItem
     Private mygridlocation As Point
     ''' <summary>
     ''' Collections holding this item; Dispose removes it from each one while the application state
-    ''' is Live.
+    ''' is Running.
     ''' </summary>
     Private mybinds As New ArrayList
 
@@ -188,7 +188,7 @@ Public Class CalenderSubItem
     Private Sub Killme(ByVal e As Life_Runner.Appointment_Classes.IAppointmentEventArgs)
 
         MyAppointment = Nothing
-        ' Dispose unlinks this item from its collections only when the application state is Live.
+        ' Dispose unlinks this item from its collections only when the application state is Running.
         Me.Dispose()
 
     End Sub

@@ -3,7 +3,6 @@ Imports System.ComponentModel
 Imports System.Windows.Forms
 Imports Life_Runner
 Imports System.Drawing.Drawing2D
-Imports LogicLayer
 
 <Global.Life_Runner.Plugin.LRPluginAttribute("Wall Calendar", "Wall calendar", "Sample Studio")> _
 Public Class MultiBase

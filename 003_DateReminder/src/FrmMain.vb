@@ -303,7 +303,7 @@ Public Class FrmMain
             For Each PluginFile In fiArr
                 ' These two DLLs in the Plugins folder are never scanned as plugins.
                 If PluginFile.Name <> "LRClasses.dll" And PluginFile.Name <> "KeyGenerator.dll" Then
-                    CreatePluginInterface(PluginFile.FullName, Plugin.PluginStyle.all_types, True)
+                    CreatePluginInterface(PluginFile.FullName, Plugin.PluginStyle.Any, True)
                 End If
             Next
         Finally
@@ -366,7 +366,7 @@ Public Class FrmMain
             If Not [CType].GetInterface("IPlugin") Is Nothing Then
                 Select Case MyPluginInterface.PluginType
                     Case PluginStyle.View
-                        If pluginType <> PluginStyle.View And pluginType <> PluginStyle.all_types Then
+                        If pluginType <> PluginStyle.View And pluginType <> PluginStyle.Any Then
                             Continue For
                         End If
                         ' A plugin on the no-load list is still added to the collections but
@@ -385,7 +385,7 @@ Public Class FrmMain
                         results.Add(MyPluginInterface)
                         AllPlugins.Add(MyPluginInterface)
                     Case PluginStyle.Script
-                        If pluginType <> PluginStyle.Script And pluginType <> PluginStyle.all_types Then
+                        If pluginType <> PluginStyle.Script And pluginType <> PluginStyle.Any Then
                             Continue For
                         End If
                         If Load = True And Not noloads.IsNoLoad(MyPluginInterface) Then
@@ -395,7 +395,7 @@ Public Class FrmMain
                         results.Add(MyPluginInterface)
                         AllPlugins.Add(MyPluginInterface)
                     Case PluginStyle.Extension
-                        If pluginType <> PluginStyle.Extension And pluginType <> PluginStyle.all_types Then
+                        If pluginType <> PluginStyle.Extension And pluginType <> PluginStyle.Any Then
                             Continue For
                         End If
                         If Load = True And Not noloads.IsNoLoad(MyPluginInterface) Then
@@ -497,7 +497,7 @@ Public Class FrmMain
         ' A cancelled dialog leaves FileName empty.
         If ChosenFile.FileName = "" Then Exit Sub
         ' Nothing means no plugin types were found, so nothing is copied.
-        If CreatePluginInterface(ChosenFile.FileName, PluginStyle.all_types, True) Is Nothing Then Exit Sub
+        If CreatePluginInterface(ChosenFile.FileName, PluginStyle.Any, True) Is Nothing Then Exit Sub
         Dim targetpath As String = LRConfig.Config.CurrentConfig.ExecDirectory.ToString & "\Plugins\" & New IO.FileInfo(ChosenFile.FileName).Name
         If System.IO.File.Exists(targetpath) Then
             MsgBox("This Plugin is alredy installed")
@@ -564,7 +564,7 @@ Public Class FrmMain
     Private Sub OptionChanged(ByVal sender As Object, ByVal e As OptionChangedEventArgs)
         Select Case e.ChangedOption
 
-            Case OptionEnum.ForeColor
+            Case OptionEnum.TextColor
                 myskin.ForeColor = Options.TextColor
                 ' Form colors follow the skin only when SkinForm is on; otherwise the system
                 ' colors set under SkinForm stay.
@@ -584,7 +584,7 @@ Public Class FrmMain
                 myskin.BorderColor = Options.BorderColor
             Case OptionEnum.HighlightTextColor
                 myskin.HighlightTextColor = Options.HighlightTextColor
-            Case OptionEnum.PopUpImagePath
+            Case OptionEnum.BackgroundImagePath
                 ' Must match the size and transparent key used in initpopup.
                 Dim basebmp As Bitmap = New Bitmap(Image.FromFile(Options.BackgroundImagePath), New Size(170, 140))
                 Me.Task.SetBackgroundBitmap(basebmp, Color.FromArgb(255, 0, 255))
@@ -680,7 +680,7 @@ Public Class FrmMain
             LROptions.Options.CurrentMode = LROptions.Options.Mode.Silent
             Me.ctxmnuSilent.Checked = True
         Else
-            Options.CurrentMode = Options.Mode.Normal
+            Options.CurrentMode = Options.Mode.active
             Me.ctxmnuSilent.Checked = False
         End If
     End Sub
@@ -710,7 +710,7 @@ Public Class FrmMain
     ''' everything that must survive a restart is saved here.
     ''' </summary>
     Private Sub Exit_Program(ByVal sender As Object, ByVal e As EventArgs) Handles ctxmnuexit.Click
-        LRConfig.Config.ApplicationState = LRConfig.Config.AppState.Exit
+        LRConfig.Config.ApplicationState = LRConfig.Config.AppState.Closing
 
         'Compile Do Not Load List from Unloaded Plugins
 
@@ -833,7 +833,7 @@ Public Class FrmMain
         ' An IdleSeconds of -1 turns idle detection off entirely.
         If Options.IdleSeconds <> -1 Then
             If Control.MousePosition.Equals(prevpos) Then
-                If Options.CurrentMode = Options.Mode.Normal Then
+                If Options.CurrentMode = Options.Mode.active Then
                     countedseconds += 1
                     ' This is an equality test, not >=, so the switch to Idle happens on
                     ' exactly the tick that reaches IdleSeconds: with 300, after 300 still
@@ -844,12 +844,12 @@ Public Class FrmMain
                     End If
                 End If
             Else
-                If Options.CurrentMode = Options.Mode.Normal Then
+                If Options.CurrentMode = Options.Mode.active Then
                     countedseconds = 0
                 ElseIf Options.CurrentMode = Options.Mode.Idle Then
                     ' Moving the mouse while Idle returns to Normal and offers the
                     ' appointments gathered in IdleAppts.
-                    Options.CurrentMode = Options.Mode.Normal
+                    Options.CurrentMode = Options.Mode.active
 
                     If Me.IdleAppts.Count > 0 Then
                         ' From here RemindCollection and IdleAppts are the same object. The

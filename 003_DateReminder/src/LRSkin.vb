@@ -13,12 +13,12 @@ Inherits Skinning.Skin
     Public Sub New(ByVal files As DirectoryInfo, ByVal container As Form)
         myfiles = files
 
-        myTitleBar = New SkinnedTitleBar(myfiles.ToString & "\TitleBar.bmp")
-        myTitleBar.CloseButton.SkinImage = Bitmap.FromFile(myfiles.ToString & "\close.bmp")
-        myTitleBar.MinimizeButton.SkinImage = Bitmap.FromFile(myfiles.ToString & "\minimize.bmp")
-        myTitleBar.MaximizeButton.SkinImage = Bitmap.FromFile(myfiles.ToString & "\maximize.bmp")
+        myTitleBar = New SkinnedTitleBar(IO.Path.Combine(myfiles.FullName, "TitleBar.bmp"))
+        myTitleBar.CloseButton.SkinImage = Bitmap.FromFile(IO.Path.Combine(myfiles.FullName, "close.bmp"))
+        myTitleBar.MinimizeButton.SkinImage = Bitmap.FromFile(IO.Path.Combine(myfiles.FullName, "minimize.bmp"))
+        myTitleBar.MaximizeButton.SkinImage = Bitmap.FromFile(IO.Path.Combine(myfiles.FullName, "maximize.bmp"))
 
-        mymenu = New SkinnedMenu(container, myfiles.ToString & "\MenuBar.bmp")
+        mymenu = New SkinnedMenu(container, IO.Path.Combine(myfiles.FullName, "MenuBar.bmp"))
 
         CType(Me, ISkinnibleCollection).Add(myTitleBar)
     End Sub
@@ -34,11 +34,11 @@ Inherits Skinning.Skin
                 o.Serialize(myfiles.ToString & "\SkinConfig.xml")
 
                 myfiles = varSkinDirectory
-                myTitleBar.SkinImage = Image.FromFile(myfiles.ToString & "\TitleBar.bmp")
-                myTitleBar.CloseButton.SkinImage = Bitmap.FromFile(myfiles.ToString & "\close.bmp")
-                myTitleBar.MinimizeButton.SkinImage = Bitmap.FromFile(myfiles.ToString & "\minimize.bmp")
-                myTitleBar.MaximizeButton.SkinImage = Bitmap.FromFile(myfiles.ToString & "\maximize.bmp")
-                mymenu.SkinImage = Image.FromFile(myfiles.ToString & "\MenuBar.bmp")
+                myTitleBar.SkinImage = Image.FromFile(IO.Path.Combine(myfiles.FullName, "TitleBar.bmp"))
+                myTitleBar.CloseButton.SkinImage = Bitmap.FromFile(IO.Path.Combine(myfiles.FullName, "close.bmp"))
+                myTitleBar.MinimizeButton.SkinImage = Bitmap.FromFile(IO.Path.Combine(myfiles.FullName, "minimize.bmp"))
+                myTitleBar.MaximizeButton.SkinImage = Bitmap.FromFile(IO.Path.Combine(myfiles.FullName, "maximize.bmp"))
+                mymenu.SkinImage = Image.FromFile(IO.Path.Combine(myfiles.FullName, "MenuBar.bmp"))
 
                 Dim d As New LROptions.SkinConfig
                 d.Deserialize(myfiles.ToString & "\SkinConfig.xml")

@@ -30,6 +30,7 @@ Module MainModule
 
         AppointmentLinker.setappointments(myAppointments)
         LROptions.Options.DeserializeOption()
+        AddHandler LROptions.Options.OptionChanged, AddressOf LROptions.Options.optchanged
         LRConfig.Config.DeserializeConfig()
 
         myAppointments.myDateTypes = Appointment_Classes.DateTypeCollection.DeserializeDateTypes(LRConfig.Config.CurrentConfig.ExecDirectory.ToString & "\DateTypes.dat")
@@ -87,7 +88,7 @@ Module MainModule
 
     Public Function VerifyKey() As LRConfig.Verification
         If LRConfig.Config.CurrentConfig.ProductKey = "UnRegistered" Then
-            Return LRConfig.Verification.notregistered
+            Return LRConfig.Verification.Unregistered
         End If
         If LRConfig.Config.CurrentConfig.ProductKey <> KeyGen(LRConfig.Config.CurrentConfig.Username, LRConfig.Config.CurrentConfig.Email, "KEY_SECRET_PLACEHOLDER") Then
             Return LRConfig.Verification.invalid

@@ -29,11 +29,11 @@ Friend Class IPluginInterface
         End If
         myplugin = plugin
         If Not (plugin.GetInterface("IView", True) Is Nothing) Then
-            mytype = PluginStyle.ViewPlugin
+            mytype = PluginStyle.View
         ElseIf Not (plugin.GetInterface("IScript", True) Is Nothing) Then
-            mytype = PluginStyle.ScriptPlugin
+            mytype = PluginStyle.Script
         Else
-            mytype = PluginStyle.BasicPlugin
+            mytype = PluginStyle.Extension
         End If
     End Sub
     Public ReadOnly Property Type() As Type
@@ -79,7 +79,19 @@ Friend Class IPluginInterface
         myobject.Dispose()
         myobject = Nothing
         mystatus = IPluginStatus.unloaded
+        Return True
     End Function
+    ''' <summary>
+    ''' Creates the plugin object. Scripts and extensions are initialized here; views are
+    ''' initialized by SelectView.
+    ''' </summary>
+    Public Sub Load()
+        myobject = CType(Activator.CreateInstance(myplugin), IPlugin)
+        mystatus = IPluginStatus.loaded
+        If mytype <> PluginStyle.View Then
+            myobject.Initialize(New CCParams(MainForm))
+        End If
+    End Sub
 End Class
 
 Friend Class IPluginInterfaceCollection

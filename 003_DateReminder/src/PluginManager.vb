@@ -81,6 +81,20 @@ Public Class PluginManager
         End If
     End Sub
 
+    Private Sub btnload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If lstplugins.SelectedItems.Count = 0 Then Exit Sub
+        Dim _plugin As IPluginInterface = CType(lstplugins.SelectedItems(0).Tag, IPluginInterface)
+        _plugin.Load()
+        ' A view gets its Views menu item back, as CreatePluginInterface gives it.
+        If _plugin.PluginType = Plugin.PluginStyle.View Then
+            Dim mitem As New Skinning.SkinnedMenuItem(_plugin.Name)
+            AddHandler mitem.Click, AddressOf MainForm.SelectView
+            MainForm.mnuView.AddSkinnedMenuItem(mitem)
+        End If
+        lstplugins.SelectedItems(0).SubItems(2).Text = _plugin.Status.ToString
+        lstplugins_SelectedIndexChanged(lstplugins, EventArgs.Empty)
+    End Sub
+
     Private Sub lstplugins_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstplugins.ColumnClick
 
     End Sub
@@ -104,7 +118,7 @@ Public Class PluginManager
 
                 ' When the library holds no plugin, the file at newloc is deleted and the list is
                 ' left unchanged.
-                If MainForm.CreatePluginInterface(newloc, Plugin.PluginStyle.LoadOnStart, True) Is Nothing Then
+                If MainForm.CreatePluginInterface(newloc, Plugin.PluginStyle.Any, True) Is Nothing Then
                     MsgBox("No Valid Plugins were found in the dll", MsgBoxStyle.Exclamation, "No Plugins found")
                     File.Delete(newloc)
                     Exit Sub

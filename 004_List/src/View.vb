@@ -3,7 +3,6 @@ Imports Life_Runner.LRConfig
 Imports System.Threading
 Imports Life_Runner.Plugin
 Imports Life_Runner.Appointment_Classes
-Imports Life_Runner.ExceptionLogger
 Imports Skinning
 
 Partial Public Class filterdate
@@ -236,7 +235,7 @@ Partial Public Class List_View
         Select Case e.ChangedOption
             ' Only colour and skinning changes recolour the list and details panel, using the same
             ' rules as the constructor.
-            Case LROptions.OptionEnum.BackColor, LROptions.OptionEnum.ForeColor, LROptions.OptionEnum.SkinForm
+            Case LROptions.OptionEnum.BackgroundColor, LROptions.OptionEnum.TextColor, LROptions.OptionEnum.SkinForm
                 If Life_Runner.LROptions.Options.SkinForm Then
                     MyDetails.ForeColor = Life_Runner.LROptions.Options.TextColor
                     MyDetails.BackColor = Life_Runner.LROptions.Options.BackgroundColor
@@ -288,7 +287,7 @@ Public Class XListviewItem
         myappt = Nothing
 
         Try
-            If Config.ApplicationState = Config.AppState.WindowsClosing Then Exit Sub
+            If Config.ApplicationState = Config.AppState.Closing Then Exit Sub
             Remove()
         Catch e As Exception
             e.ToString()

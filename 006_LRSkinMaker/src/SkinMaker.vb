@@ -13,7 +13,7 @@ Public Class SkinMaker
         MyBase.New()
         'This call is required by the Windows Form Designer.
         InitializeComponent()
-        Dim t_image As Image = Image.FromFile(Life_Runner.LRConfig.Config.CurrentConfig.ExecDirectory.ToString & "\Skins\Blank\close.bmp")
+        Dim t_image As Image = Image.FromFile(IO.Path.Combine(Life_Runner.LRConfig.Config.CurrentConfig.ExecDirectory.ToString, "Skins", "Blank", "close.bmp"))
         ' Preview size is Height wide by Width/3 high. For example, a 48x16 close.bmp gives a
         ' 16x16 preview, the same size as PictureBox1.
         Dim t_bitmap As New Bitmap(t_image.Height, CInt(t_image.Width / 3))
@@ -75,7 +75,7 @@ Public Class SkinMaker
             Exit Sub
         End If
 
-        Dim skinDirectory As String = Life_Runner.LRConfig.Config.CurrentConfig.ExecDirectory.ToString & "\Skins\"
+        Dim skinDirectory As String = IO.Path.Combine(Life_Runner.LRConfig.Config.CurrentConfig.ExecDirectory.ToString, "Skins") & IO.Path.DirectorySeparatorChar
         Dim folder As String
         Dim mBitmap As Bitmap
         Dim tintColor As Color
@@ -86,18 +86,18 @@ Public Class SkinMaker
         Else
             System.IO.Directory.CreateDirectory(skinDirectory & txtname.Text)
         End If
-        folder = skinDirectory & txtname.Text & "\"
+        folder = skinDirectory & txtname.Text & IO.Path.DirectorySeparatorChar
 
-        mBitmap = New Bitmap(skinDirectory & "Blank\close.bmp")
+        mBitmap = New Bitmap(IO.Path.Combine(skinDirectory, "Blank", "close.bmp"))
         tintColor = Rgbbuttons.Color
         TintImage(mBitmap, tintColor)
         mBitmap.Save(folder & "close.bmp")
 
-        mBitmap = New Bitmap(skinDirectory & "Blank\minimize.bmp")
+        mBitmap = New Bitmap(IO.Path.Combine(skinDirectory, "Blank", "minimize.bmp"))
         TintImage(mBitmap, tintColor)
         mBitmap.Save(folder & "minimize.bmp")
 
-        mBitmap = New Bitmap(skinDirectory & "Blank\maximize.bmp")
+        mBitmap = New Bitmap(IO.Path.Combine(skinDirectory, "Blank", "maximize.bmp"))
         TintImage(mBitmap, tintColor)
         mBitmap.Save(folder & "maximize.bmp")
 

@@ -1,5 +1,4 @@
 Imports Life_Runner.Plugin
-Imports LRClasses
 <LRPlugin("Skin Maker", "Generate a basic color themed skin for Life Runner", "TelsaLin")> _
 Public Class SkinMakerMain
     Implements Life_Runner.Plugin.IExtension

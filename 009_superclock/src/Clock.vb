@@ -54,7 +54,7 @@ Imports System.Drawing.Drawing2D
         End If
     End Sub
 
-    Public Sub PaintBackground()
+    Public Sub PaintBackground() Implements Life_Runner.Plugin.IView.PaintBackground
 
     End Sub
     Public Sub tick(ByVal sender As Object, ByVal e As System.EventArgs)

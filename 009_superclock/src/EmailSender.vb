@@ -86,7 +86,7 @@ Public Class EmailSender
             For i = 0 To mymails.Length - 1
                 Dim person As Contact = s.Owner.Contacts(i)
                 Dim newmail As New SocketMail("mail.plugin-host.example", 25)
-                newmail.To = person.EmailAddress
+                newmail.To = person.PrimaryEmailAddress
                 newmail.From = mymail.From
                 newmail.Subject = AddNames(mymail.Subject, person)
                 newmail.Message = AddNames(mymail.Message, person)
@@ -109,7 +109,7 @@ Public Class EmailSender
     ''' <returns>A new string with all [values] replaced</returns>
     Friend Shared Function AddNames(ByVal message As String, ByVal person As Contact) As String
         ' Placeholders are Contact's public property names in brackets, matched without regard to
-        ' case, so "[emailaddress]" matches EmailAddress.
+        ' case, so "[primaryemailaddress]" matches PrimaryEmailAddress.
         Dim props() As System.Reflection.PropertyInfo = GetType(Contact).GetProperties
         Dim i As Integer = 0
         Dim myoutput As New System.Text.StringBuilder

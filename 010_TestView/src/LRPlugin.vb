@@ -12,11 +12,9 @@ Partial Public Class LRPlugin
     ''' </summary>
     Public Sub OptionsChanged(ByVal sender As Object, ByVal e As Life_Runner.LROptions.OptionChangedEventArgs)
         Select Case e.ChangedOption
-            Case Life_Runner.LROptions.OptionEnum.BackgroundImage
+            Case Life_Runner.LROptions.OptionEnum.BackgroundImagePath
                 PaintBackground()
-            Case Life_Runner.LROptions.OptionEnum.DayScratch
             Case Life_Runner.LROptions.OptionEnum.HighlightColor
-            Case Life_Runner.LROptions.OptionEnum.NoteScratch
         End Select
     End Sub
     Public Sub New()

@@ -29,8 +29,8 @@ Public Class UserControl1
 
     Public Sub Initialize(ByVal params As CCParams) Implements IView.Initialize
         params.BaseForm.ClientSize = Me.Size
-        ' Outside the Normal state no handlers are attached, so the clock and list stay as built.
-        If Config.ApplicationState = Config.AppState.Normal Then
+        ' Outside the Running state no handlers are attached, so the clock and list stay as built.
+        If Config.ApplicationState = Config.AppState.Running Then
             AddHandler params.BaseForm.SecondTimerTick, AddressOf tick
             AddHandler AppointmentLinker.Appointments.NewAppointmentAdded, AddressOf Addnewappt
         End If

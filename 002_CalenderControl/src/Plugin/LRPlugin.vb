@@ -34,7 +34,7 @@ Namespace Plugin
 
         End Sub
 
-        Public Sub Paintbackground()
+        Public Sub Paintbackground() Implements Life_Runner.Plugin.IView.PaintBackground
             ' When the image option is on but the file is missing or fails to load, the
             ' backgrounds already in place are kept.
             If mycontrol.drawBackimage Then
@@ -155,21 +155,13 @@ Namespace Plugin
                         s.BackColor = LROptions.Options.BackgroundColor
                     Next
 
-                Case LROptions.OptionEnum.fontcolor
+                Case LROptions.OptionEnum.NumberColor
                     Dim w As CalenderSubItem
                     ' Every child of the grid must be a CalenderSubItem, or the loop fails with a
                     ' cast error.
                     For Each w In mycontrol.Controls
                         w.mytext.ForeColor = LROptions.Options.TextColor
                     Next
-                Case LROptions.OptionEnum.fonts
-                Case LROptions.OptionEnum.fontsize
-
-                Case LROptions.OptionEnum.mode
-
-                Case LROptions.OptionEnum.file
-                Case LROptions.OptionEnum.showreminders
-
             End Select
 
         End Sub

@@ -105,7 +105,7 @@ Public Module Options
         End Set
     End Property
 
-    Private myBackgroundImagePath As String = Environment.CurrentDirectory & "\blank.bmp"
+    Private myBackgroundImagePath As String = IO.Path.Combine(Life_Runner.LRConfig.Config.CurrentConfig.ExecDirectory.FullName, "blank.bmp")
     Public Property BackgroundImagePath() As String
         Get
             Return myBackgroundImagePath
