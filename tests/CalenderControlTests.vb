@@ -17,6 +17,15 @@ Public Class CalenderControlTests
         Return a
     End Function
 
+    Private Shared Function Picture(ByVal c As Color) As String
+        Dim path As String = IO.Path.GetTempFileName()
+        Using b As New Bitmap(20, 20)
+            Graphics.FromImage(b).Clear(c)
+            b.Save(path, Imaging.ImageFormat.Bmp)
+        End Using
+        Return path
+    End Function
+
     Private Shared Function Shown(ByVal view As Control) As Form
         Dim f As New Form
         f.Size = New Size(700, 560)
@@ -102,13 +111,7 @@ Public Class CalenderControlTests
 
     <Fact>
     Public Sub ConfigureTurnsTheBackgroundImageOff()
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "calender" & Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(dir)
-        Dim path As String = IO.Path.Combine(dir, "back.bmp")
-        Using b As New Bitmap(20, 20)
-            Graphics.FromImage(b).Clear(Color.Red)
-            b.Save(path, Imaging.ImageFormat.Bmp)
-        End Using
+        Dim path As String = Picture(Color.Red)
         Dim old As String = LROptions.Options.BackgroundImagePath
         Dim view As CalenderControl.Plugin.LRPlugin = Nothing
         Dim g As newgrid = Grid(6, view)
@@ -128,19 +131,13 @@ Public Class CalenderControlTests
             End Using
         Finally
             LROptions.Options.BackgroundImagePath = old
-            IO.Directory.Delete(dir, True)
+            IO.File.Delete(path)
         End Try
     End Sub
 
     <Fact>
     Public Sub WallCalendarPaintsThePictureAboveItsCalendar()
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "calender" & Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(dir)
-        Dim path As String = IO.Path.Combine(dir, "wall.bmp")
-        Using b As New Bitmap(20, 20)
-            Graphics.FromImage(b).Clear(Color.Blue)
-            b.Save(path, Imaging.ImageFormat.Bmp)
-        End Using
+        Dim path As String = Picture(Color.Blue)
         Dim old As String = LROptions.Options.BackgroundImagePath
         Try
             LROptions.Options.BackgroundImagePath = path
@@ -159,7 +156,7 @@ Public Class CalenderControlTests
             End Using
         Finally
             LROptions.Options.BackgroundImagePath = old
-            IO.Directory.Delete(dir, True)
+            IO.File.Delete(path)
         End Try
     End Sub
 

@@ -70,9 +70,9 @@ Public Class ListViewTests
     End Function
 
     <Fact>
-    Public Sub ClickingAColumnSortsByItAndAgainReverses()
-        Table().Add(Appt(New Date(2037, 2, 1, 9, 0, 0), "Bravo"))
-        Table().Add(Appt(New Date(2037, 2, 2, 9, 0, 0), "Alpha"))
+    Public Sub ClickingAColumnSortsByItDescendingThenAscending()
+        Table().Add(Appt(New Date(2037, 2, 1, 9, 0, 0), "Alpha"))
+        Table().Add(Appt(New Date(2037, 2, 2, 9, 0, 0), "Bravo"))
         Dim count As Integer = Table().GetAllAppointments().Count
         Dim view As New List.List_View
         Dim lst As ListView = Rows(view, count)

@@ -45,7 +45,12 @@ Public Class PrintViewTests
             Graphics.FromImage(back).Clear(Color.Lime)
             back.Save(IO.Path.Combine(dir, "back.bmp"), Imaging.ImageFormat.Bmp)
             LROptions.Options.BackgroundImagePath = IO.Path.Combine(dir, "back.bmp")
-            Dim plugin As New Print_View.LRPlugin
+            ' LRPlugin's constructor sets its page margins, which throws without an installed
+            ' printer; the page drawing needs none. So the plug-in gets what New gives it: its
+            ' print document (joined to PrintPage) and its cell list.
+            Dim plugin As Print_View.LRPlugin = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(Print_View.LRPlugin)), Print_View.LRPlugin)
+            GetType(Print_View.LRPlugin).GetProperty("PrintCalender", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(plugin, New PrintDocument)
+            GetType(Print_View.LRPlugin).GetField("items", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(plugin, New Print_View.LRPlugin.CalendarItemCollection)
 
             ' 1 March 2034 is a Wednesday: the 15th is row 2, column 3 (x 460, y 300), the 16th is
             ' the cell to its right and holds nothing.

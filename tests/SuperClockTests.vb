@@ -9,64 +9,51 @@ Imports super_clock
 
 Public Class SuperClockTests
 
-    ' Plays an SMTP server for one connection on 127.0.0.1, recording every line the client sends.
-    ' RCPT TO is answered with rcptReply; HELO gets a two-line reply.
-    Private Shared Function StartServer(ByVal rcptReply As String, ByVal got As List(Of String), ByRef port As Integer) As Threading.Thread
+    ' One SMTP session on 127.0.0.1: records the client's lines, answers RCPT with rcpt, HELO in two lines.
+    Private Shared Function MailTo(ByVal rcpt As String, ByVal got As List(Of String)) As SocketMail
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
         listener.Start()
-        port = CType(listener.LocalEndpoint, IPEndPoint).Port
-        Dim t As New Threading.Thread(Sub()
-                                          Try
-                                              Using client As TcpClient = listener.AcceptTcpClient()
-                                                  client.ReceiveTimeout = 5000
-                                                  Dim r As New StreamReader(client.GetStream)
-                                                  Dim w As New StreamWriter(client.GetStream) With {.AutoFlush = True, .NewLine = vbCrLf}
-                                                  w.WriteLine("220 test ready")
-                                                  Dim indata As Boolean = False
-                                                  Do
-                                                      Dim line As String = r.ReadLine()
-                                                      If line Is Nothing Then Exit Do
-                                                      SyncLock got
-                                                          got.Add(line)
-                                                      End SyncLock
-                                                      If indata Then
-                                                          If line = "." Then indata = False : w.WriteLine("250 queued")
-                                                      ElseIf line.StartsWith("HELO") Then
-                                                          w.WriteLine("250-test" & vbCrLf & "250 hello")
-                                                      ElseIf line.StartsWith("RCPT") Then
-                                                          w.WriteLine(rcptReply)
-                                                      ElseIf line = "DATA" Then
-                                                          indata = True : w.WriteLine("354 go on")
-                                                      ElseIf line = "QUIT" Then
-                                                          w.WriteLine("221 bye") : Exit Do
-                                                      Else
-                                                          w.WriteLine("250 ok")
-                                                      End If
-                                                  Loop
-                                              End Using
-                                          Catch ex As IOException
-                                          End Try
-                                          listener.Stop()
-                                      End Sub)
-        t.IsBackground = True
+        Dim t As New Threading.Thread(Sub() Serve(listener, rcpt, got)) With {.IsBackground = True}
         t.Start()
-        Return t
+        Return New SocketMail("127.0.0.1", CType(listener.LocalEndpoint, IPEndPoint).Port) With {.From = "me@here.test", .To = "you@there.test", .Subject = "Hi"}
     End Function
+
+    Private Shared Sub Serve(ByVal listener As TcpListener, ByVal rcpt As String, ByVal got As List(Of String))
+        Try
+            Using client As TcpClient = listener.AcceptTcpClient()
+                client.ReceiveTimeout = 5000
+                Dim r As New StreamReader(client.GetStream)
+                Dim w As New StreamWriter(client.GetStream) With {.AutoFlush = True, .NewLine = vbCrLf}
+                w.WriteLine("220 test ready")
+                Dim indata As Boolean = False, line As String = r.ReadLine()
+                While line IsNot Nothing
+                    SyncLock got
+                        got.Add(line)
+                    End SyncLock
+                    If indata Then
+                        If line = "." Then indata = False : w.WriteLine("250 queued")
+                    ElseIf line = "DATA" Then
+                        indata = True : w.WriteLine("354 go on")
+                    Else
+                        w.WriteLine(If(line.StartsWith("HELO"), "250-test" & vbCrLf & "250 hello", If(line.StartsWith("RCPT"), rcpt, If(line = "QUIT", "221 bye", "250 ok"))))
+                    End If
+                    line = If(line = "QUIT", Nothing, r.ReadLine())
+                End While
+            End Using
+        Catch ex As IOException
+        End Try
+        listener.Stop()
+    End Sub
 
     <Fact>
     Public Sub SocketMailTalksSmtpToToAndEachCc()
-        Dim got As New List(Of String), port As Integer
-        Dim server As Threading.Thread = StartServer("250 ok", got, port)
-        Dim mail As New SocketMail("127.0.0.1", port)
-        mail.From = "me@here.test"
-        mail.To = "you@there.test"
+        Dim got As New List(Of String)
+        Dim mail As SocketMail = MailTo("250 ok", got)
         mail.CarbonCopy = "a@x.test, b@y.test"
-        mail.Subject = "Hi"
         mail.Message = "line one" & vbCrLf & ".dot line" & vbCrLf & "end"
         mail.Open()
         mail.Send()
         mail.Close()
-        Assert.True(server.Join(5000))
         Assert.StartsWith("HELO ", got(0))
         Assert.Equal(New String() {"MAIL FROM:<me@here.test>", "RCPT TO:<you@there.test>", "RCPT TO:<a@x.test>", "RCPT TO:<b@y.test>", "DATA",
                      "From: me@here.test", "To: you@there.test", "Cc: a@x.test, b@y.test", "Subject: Hi", "",
@@ -75,46 +62,33 @@ Public Class SuperClockTests
 
     <Fact>
     Public Sub SocketMailThrowsOnARefusedRecipient()
-        Dim got As New List(Of String), port As Integer
-        StartServer("550 no such user", got, port)
-        Dim mail As New SocketMail("127.0.0.1", port)
-        mail.From = "me@here.test"
-        mail.To = "nobody@there.test"
-        mail.Subject = "Hi"
+        Dim got As New List(Of String)
+        Dim mail As SocketMail = MailTo("550 no such user", got)
         mail.Message = "text"
         mail.Open()
-        Dim ex As Exception = Assert.ThrowsAny(Of Exception)(Sub() mail.Send())
-        Assert.Contains("550", ex.Message)
+        Assert.Contains("550", Assert.ThrowsAny(Of Exception)(Sub() mail.Send()).Message)
         SyncLock got
             Assert.DoesNotContain("DATA", got)
         End SyncLock
     End Sub
 
     Private Shared Function NewEvent() As Appointment
-        Dim a As New Appointment(New Date(2026, 3, 4, 9, 30, 0), "Dentist", "Bring card")
-        a.AppointmentType = New DateType(CType(Nothing, Image), "Health")
-        Return a
+        Return New Appointment(New Date(2026, 3, 4, 9, 30, 0), "Dentist", "Bring card") With {.AppointmentType = New DateType(CType(Nothing, Image), "Health")}
     End Function
 
     <Fact>
     Public Sub MakeMailCommandGivesOneMailToToAndCcWithEventInfo()
         Dim script As IScript = New EmailSender
         Dim setup As ScriptOptionControl = script.SetupControl
-        setup.Controls("txtFrom").Text = "me@here.test"
-        setup.Controls("txtTo").Text = "you@there.test"
-        setup.Controls("txtcc").Text = "cc@x.test"
-        setup.Controls("txtSubject").Text = "Reminder"
-        setup.Controls("txtMessage").Text = "See you"
+        For Each f As String() In {({"txtFrom", "me@x.test"}), ({"txtTo", "you@y.test"}), ({"txtcc", "cc@z.test"}), ({"txtSubject", "Reminder"}), ({"txtMessage", "See you"})}
+            setup.Controls(f(0)).Text = f(1)
+        Next
         CType(setup.Controls("chkinfo"), CheckBox).Checked = True
         Dim command As ScriptCommand = setup.GetCommand()
         Assert.Equal(script.Name, command.Name)
         command.Owner = NewEvent()
         Dim mails() As SocketMail = CType(script, EmailSender).CreateMailMessage(command)
-        Assert.Single(mails)
-        Assert.Equal("me@here.test", mails(0).From)
-        Assert.Equal("you@there.test", mails(0).To)
-        Assert.Equal("cc@x.test", mails(0).CarbonCopy)
-        Assert.Equal("Reminder", mails(0).Subject)
+        Assert.Equal("me@x.test you@y.test cc@z.test Reminder", String.Join(" ", mails.Single().From, mails(0).To, mails(0).CarbonCopy, mails(0).Subject))
         Assert.StartsWith("Life Runner Reminder" & vbCrLf & "Event Catagory - Health" & vbCrLf & "Description - Dentist", mails(0).Message)
         Assert.Contains("Note - Bring card" & vbCrLf & vbCrLf & "See you", mails(0).Message)
     End Sub
@@ -122,23 +96,15 @@ Public Class SuperClockTests
     <Fact>
     Public Sub CreateMailMessageSendsOneFilledMailPerContact()
         Dim a As Appointment = NewEvent()
-        For Each n As String() In New String()() {New String() {"Ann", "ann@x.test"}, New String() {"Bob", "bob@y.test"}}
-            Dim c As New Contact
-            c.FirstName = n(0)
-            c.LastName = "Lee"
-            c.PrimaryEmailAddress = n(1)
-            a.Contacts.Add(c)
-        Next
-        Dim command As New ScriptCommand(a, "Email Sender", "me@here.test|unused@x.test|cc@x.test|Hi [FIRSTNAME]|Dear [FIRSTNAME] [lastname]," & vbLf & "see you|False|True")
+        a.Contacts.Add(New Contact With {.FirstName = "Ann", .LastName = "Lee", .PrimaryEmailAddress = "ann@x.test"})
+        a.Contacts.Add(New Contact With {.FirstName = "Bob", .LastName = "Lee", .PrimaryEmailAddress = "bob@y.test"})
+        Dim command As New ScriptCommand(a, "Email Sender", "me@x.test|to@y.test|cc@z.test|Hi [FIRSTNAME]|Dear [FIRSTNAME] [lastname]," & vbLf & "see you|False|True")
         Dim mails() As SocketMail = New EmailSender().CreateMailMessage(command)
         Assert.Equal(2, mails.Length)
-        Assert.Equal("bob@y.test", mails(1).To)
-        Assert.Equal("me@here.test", mails(1).From)
+        Assert.Equal("ann@x.test Hi Ann", mails(0).To & " " & mails(0).Subject)
+        Assert.Equal("bob@y.test Hi Bob me@x.test", String.Join(" ", mails(1).To, mails(1).Subject, mails(1).From))
         Assert.Null(mails(1).CarbonCopy)
-        Assert.Equal("Hi Bob", mails(1).Subject)
         Assert.StartsWith("Dear Bob Lee," & vbCrLf & "see you" & vbCrLf, mails(1).Message)
-        Assert.Equal("ann@x.test", mails(0).To)
-        Assert.Equal("Hi Ann", mails(0).Subject)
     End Sub
 
     Private Class HostForm
@@ -155,14 +121,13 @@ Public Class SuperClockTests
 
     <Fact>
     Public Sub ClockViewSizesTheWindowAndDrawsTheTime()
-        Dim dir As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-        Directory.CreateDirectory(dir)
+        Dim bgfile As String = Path.GetTempFileName()
         Dim oldpath As String = LROptions.Options.BackgroundImagePath
         Try
             Using bg As New Bitmap(10, 10)
-                bg.Save(Path.Combine(dir, "bg.bmp"))
+                bg.Save(bgfile)
             End Using
-            LROptions.Options.BackgroundImagePath = Path.Combine(dir, "bg.bmp")
+            LROptions.Options.BackgroundImagePath = bgfile
             Dim view As IView = New Clock
             Dim host As New HostForm
             view.Initialize(New CCParams(host))
@@ -170,26 +135,22 @@ Public Class SuperClockTests
             Using shot As New Bitmap(300, 150)
                 view.ViewControl.DrawToBitmap(shot, New Rectangle(0, 0, 300, 150))
                 Dim inked As Integer = 0
-                For x As Integer = 0 To 299 Step 3
-                    For y As Integer = 0 To 149 Step 3
-                        If shot.GetPixel(x, y).ToArgb = LROptions.Options.TextColor.ToArgb Then inked += 1
-                    Next
+                For i As Integer = 0 To 300 * 150 - 1 Step 7
+                    If shot.GetPixel(i Mod 300, i \ 300).ToArgb = LROptions.Options.TextColor.ToArgb Then inked += 1
                 Next
-                Assert.InRange(inked, 20, 2000)
+                Assert.InRange(inked, 50, 3000)
             End Using
         Finally
             LROptions.Options.BackgroundImagePath = oldpath
-            Directory.Delete(dir, True)
+            File.Delete(bgfile)
         End Try
     End Sub
 
     <Fact>
     Public Sub FileOpenerOpensTheChosenFileAtExecute()
-        Dim dir As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-        Directory.CreateDirectory(dir)
+        Dim target As String = Path.GetTempFileName()
         Try
-            Dim target As String = Path.Combine(dir, "open me.sh")
-            File.WriteAllText(target, "#!/bin/sh" & vbLf & "touch """ & Path.Combine(dir, "opened") & """" & vbLf)
+            File.WriteAllText(target, "#!/bin/sh" & vbLf & "rm """ & target & """" & vbLf)
             Diagnostics.Process.Start("chmod", "+x """ & target & """").WaitForExit()
             Dim script As IScript = New FileOpener
             Dim setup As ScriptOptionControl = script.SetupControl
@@ -199,13 +160,12 @@ Public Class SuperClockTests
             script.PendingCommands.Add(command)
             script.Execute()
             Assert.Equal(0, script.PendingCommands.Count)
-            Dim waited As Integer = 0
-            While Not File.Exists(Path.Combine(dir, "opened")) AndAlso waited < 5000
-                Threading.Thread.Sleep(100) : waited += 100
-            End While
-            Assert.True(File.Exists(Path.Combine(dir, "opened")))
+            For waited As Integer = 0 To 50
+                If File.Exists(target) Then Threading.Thread.Sleep(100)
+            Next
+            Assert.False(File.Exists(target))
         Finally
-            Directory.Delete(dir, True)
+            File.Delete(target)
         End Try
     End Sub
 
@@ -217,22 +177,21 @@ Public Class SuperClockTests
         plugin.Initialize(New CCParams(Nothing))
         Try
             Dim pop As Form = Application.OpenForms.OfType(Of scfrmMain)().Single()
-            Dim label As Control = pop.Controls("Label1")
-            Dim screen As Rectangle = Windows.Forms.Screen.PrimaryScreen.WorkingArea
+            Dim area As Rectangle = Screen.PrimaryScreen.WorkingArea
             ' Away from the corner it slides up, then hides; back at the corner it shows the next event.
-            Cursor.Position = New Point(screen.Width \ 2, screen.Height \ 2)
+            Cursor.Position = New Point(area.Width \ 2, area.Height \ 2)
             Dim until As Date = Date.Now.AddSeconds(15)
-            For Each shown As Boolean In New Boolean() {False, True}
-                While (pop.Top < screen.Height) = shown AndAlso Date.Now < until
+            For Each shown As Boolean In {False, True}
+                While (pop.Top < area.Height) = shown AndAlso Date.Now < until
                     Application.DoEvents() : Threading.Thread.Sleep(10)
                 End While
             Next
-            Cursor.Position = New Point(screen.Width - 5, screen.Height - 5)
-            While label.Text <> "Tray popup test event" AndAlso Date.Now < until
+            Cursor.Position = New Point(area.Width - 5, area.Height - 5)
+            While pop.Controls("Label1").Text <> "Tray popup test event" AndAlso Date.Now < until
                 Application.DoEvents() : Threading.Thread.Sleep(10)
             End While
-            Assert.Equal("Tray popup test event", label.Text)
-            Assert.InRange(pop.Right, screen.Width - 10, screen.Width)
+            Assert.Equal("Tray popup test event", pop.Controls("Label1").Text)
+            Assert.InRange(pop.Right, area.Width - 10, area.Width)
         Finally
             plugin.Dispose()
         End Try

@@ -136,10 +136,11 @@ Public Class AddAppointment
             sc.AppointmentType = New Life_Runner.Appointment_Classes.DateType("Event")
         End If
         If Me.chkduration.Checked = False Then ' has a duration
-            sc.HasDuration = True
             ' The end keeps only the hour and minute of dtpEndTime, the same minute precision
-            ' Button1_Click uses to check it against the start.
+            ' Button1_Click uses to check it against the start. It is set before HasDuration, so
+            ' an end equal to the start, which Button1_Click allows, is accepted.
             sc.EndTime = New Date(Me.dtpEndDate.Value.Year, Me.dtpEndDate.Value.Month, Me.dtpEndDate.Value.Day, Me.dtpEndTime.Value.Hour, Me.dtpEndTime.Value.Minute, 0)
+            sc.HasDuration = True
         Else
             sc.HasDuration = False
         End If

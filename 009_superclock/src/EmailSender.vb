@@ -61,7 +61,7 @@ Public Class EmailSender
             msgbuilder.Append(vbCrLf)
             msgbuilder.Append("Description - " & s.Owner.Description)
             msgbuilder.Append(vbCrLf)
-            msgbuilder.Append("Time - " & s.Owner.AppointmentDate.ToLongDateString & _
+            msgbuilder.Append("Time - " & s.Owner.AppointmentDate.ToLongDateString & " " & _
                               Commons.TimeFormat(s.Owner.AppointmentDate))
             msgbuilder.Append(vbCrLf)
             msgbuilder.Append("Note - " & s.Owner.Note)

@@ -155,7 +155,7 @@ Namespace Plugin
                         s.BackColor = LROptions.Options.BackgroundColor
                     Next
 
-                Case LROptions.OptionEnum.NumberColor
+                Case LROptions.OptionEnum.TextColor
                     Dim w As CalenderSubItem
                     ' Every child of the grid must be a CalenderSubItem, or the loop fails with a
                     ' cast error.

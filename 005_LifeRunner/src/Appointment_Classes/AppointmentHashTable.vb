@@ -392,6 +392,7 @@ Public Class AppointmentHashTable
     ''' path.
     ''' </summary>
     Public Function LoadAppointments() As Boolean
+        Dim sfs As FileStream = Nothing
         Try
             If Not File.Exists(SavePath & "\" & myFileName) Then
                 Trace.WriteLine("The File " & SavePath & "\" & myFileName & " does not exist, creating file and aborting load")
@@ -401,7 +402,7 @@ Public Class AppointmentHashTable
             Dim sX As New Xml.Serialization.XmlSerializer(GetType(AppointmentCollection))
             Dim i As Integer = 0
             Trace.WriteLine("Loading Appointments from " & SavePath & "\" & myFileName)
-            Dim sfs As New FileStream(SavePath & "\" & myFileName, FileMode.Open)
+            sfs = New FileStream(SavePath & "\" & myFileName, FileMode.Open)
             Dim mytotal As New AppointmentCollection
             mytotal = sX.Deserialize(sfs)
             sfs.Close()
@@ -414,6 +415,7 @@ Public Class AppointmentHashTable
 
         Catch e As Exception
             Trace.WriteLine(e.ToString)
+            If sfs IsNot Nothing Then sfs.Close()
             If e.InnerException IsNot Nothing Then
             End If
 

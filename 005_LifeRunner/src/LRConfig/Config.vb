@@ -26,6 +26,10 @@ Public Module Config
     Public Sub SerializeCurrentConfig()
 
         Diagnostics.Trace.WriteLine("Writing Config.dat to " & CurrentConfig.ExecDirectory.FullName & "\Config.dat")
+        ' The trial counts from Config.dat's creation time. Where the file system keeps none (Mono
+        ' reports the last write time), rewriting the file must not move it.
+        Dim existed As Boolean = File.Exists(CurrentConfig.ExecDirectory.FullName & "\Config.dat")
+        Dim created As Date = File.GetCreationTime(CurrentConfig.ExecDirectory.FullName & "\Config.dat")
         'open (or create) file for writing
         Dim ConfigStream As New FileStream(CurrentConfig.ExecDirectory.FullName & "\Config.dat", FileMode.Create)
         'create Formatter
@@ -35,6 +39,7 @@ Public Module Config
 
         'flush and Close file
         ConfigStream.Close()
+        If existed Then File.SetLastWriteTime(CurrentConfig.ExecDirectory.FullName & "\Config.dat", created)
 
     End Sub
 
@@ -44,13 +49,15 @@ Public Module Config
             Diagnostics.Trace.WriteLine("config.dat not found, creating new file")
         End If
 
+        Dim ConfigStream As FileStream = Nothing
         Try
-            Dim ConfigStream As New FileStream(CurrentConfig.ExecDirectory.FullName & "\Config.dat", FileMode.Open)
+            ConfigStream = New FileStream(CurrentConfig.ExecDirectory.FullName & "\Config.dat", FileMode.Open)
             Dim f As New BinaryFormatter()
             CurrentConfig = f.Deserialize(ConfigStream)
             ConfigStream.Close()
         Catch ex As Exception
             'Using New Configfile
+            If ConfigStream IsNot Nothing Then ConfigStream.Close()
             Diagnostics.Trace.WriteLine("Config.dat not found or invalid, creating dedault config")
             CurrentConfig = New ConfigClass
         End Try

@@ -219,9 +219,10 @@ Public Module Options
     End Sub
 
     Public Sub DeserializeOption()
+        Dim OptionStream As FileStream = Nothing
         Try
             Diagnostics.Trace.WriteLine("Checking for options.dat at " & CurrentConfig.ExecDirectory.FullName & "\Options.dat")
-            Dim OptionStream As New FileStream(CurrentConfig.ExecDirectory.FullName & "\Options.dat", IO.FileMode.Open)
+            OptionStream = New FileStream(CurrentConfig.ExecDirectory.FullName & "\Options.dat", IO.FileMode.Open)
             Dim optionvalues As New OptionStruct
             Dim f As New BinaryFormatter
             optionvalues = f.Deserialize(OptionStream)
@@ -229,6 +230,7 @@ Public Module Options
             optionvalues.GetStruct()
 
         Catch ex As Exception
+            If OptionStream IsNot Nothing Then OptionStream.Close()
             Diagnostics.Trace.WriteLine(ex.ToString)
             Diagnostics.Trace.WriteLine("Options.dat not found or invalid, creating dedault options")
         End Try

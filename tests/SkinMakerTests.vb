@@ -1,0 +1,67 @@
+Imports Life_Runner
+Imports LRSkinMaker
+Imports System.Reflection
+
+' Skin Maker (006): Create New Skin's OK writes Skins\<name>; Select Skin loads it through LRSkin.
+Public Class SkinMakerTests
+
+    ' One run of the Skin Maker form: button colour, text colour and background image, then OK.
+    Private Shared Sub MakeSkin(ByVal name As String, ByVal buttons As Color, ByVal text As Color, ByVal back As String)
+        Using f As New SkinMaker
+            f.Show()
+            f.Controls.Find("txtname", True)(0).Text = name
+            CType(f.Controls.Find("Rgbbuttons", True)(0), RGBPicker).Color = buttons
+            CType(f.Controls.Find("rgbColor1", True)(0), RGBPicker).Color = Color.Navy
+            CType(f.Controls.Find("rgbcolor2", True)(0), RGBPicker).Color = Color.Yellow
+            ' What the Colors tab's colour and file dialogs store.
+            Dim cfg As LROptions.SkinConfig = CType(GetType(SkinMaker).GetField("mLROptions", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), LROptions.SkinConfig)
+            cfg.Textcolor = text
+            cfg.BackgroundImagePath = back
+            CType(f.Controls.Find("btnok", True)(0), Button).PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OkWritesASkinThatSelectSkinLoadsAndApplies()
+        Dim dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
+        Dim exec As IO.DirectoryInfo = LRConfig.Config.CurrentConfig.ExecDirectory
+        Dim before As New LROptions.SkinConfig
+        before.GetOptions()
+        Try
+            ' The install folder's Skins\Blank buttons: three 16x16 frames side by side, 24-bit.
+            Dim blank As String = IO.Directory.CreateDirectory(IO.Path.Combine(dir, "Skins", "Blank")).FullName
+            For Each n As String In New String() {"close", "minimize", "maximize"}
+                Dim b As New Bitmap(48, 16, Imaging.PixelFormat.Format24bppRgb)
+                Graphics.FromImage(b).Clear(Color.White)
+                b.Save(IO.Path.Combine(blank, n & ".bmp"), Imaging.ImageFormat.Bmp)
+            Next
+            Dim back As New Bitmap(20, 20)
+            Graphics.FromImage(back).Clear(Color.Blue)
+            back.Save(IO.Path.Combine(dir, "back.bmp"), Imaging.ImageFormat.Bmp)
+            LRConfig.Config.CurrentConfig.ExecDirectory = New IO.DirectoryInfo(dir)
+
+            MakeSkin("First", Color.White, Color.Black, IO.Path.Combine(dir, "back.bmp"))
+            MakeSkin("Second", Color.Red, Color.Green, IO.Path.Combine(dir, "back.bmp"))
+            Dim second As String = IO.Path.Combine(dir, "Skins", "Second")
+            For Each n As String In New String() {"close.bmp", "minimize.bmp", "maximize.bmp", "TitleBar.bmp", "MenuBar.bmp", "back.bmp", "SkinConfig.xml"}
+                Assert.True(IO.File.Exists(IO.Path.Combine(second, n)), n)
+            Next
+
+            Using host As New Form
+                Dim skin As New Date_Reminder.LRSkin(New IO.DirectoryInfo(IO.Path.Combine(dir, "Skins", "First")), host)
+                skin.SkinDirectory = New IO.DirectoryInfo(second)
+                Assert.Equal(Color.Red.ToArgb, CType(skin.TitleBar.CloseButton.SkinImage, Bitmap).GetPixel(40, 8).ToArgb)
+                ' The title bar is the Navy to Yellow gradient.
+                Dim title As Bitmap = CType(skin.TitleBar.SkinImage, Bitmap)
+                Assert.True(title.GetPixel(0, 10).B > 120 AndAlso title.GetPixel(99, 10).R > 250)
+                Assert.Equal(Color.Green.ToArgb, LROptions.Options.TextColor.ToArgb)
+                Assert.Equal(IO.Path.Combine(second, "back.bmp"), LROptions.Options.BackgroundImagePath)
+            End Using
+        Finally
+            LRConfig.Config.CurrentConfig.ExecDirectory = exec
+            before.SetOptions()
+            IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+End Class
