@@ -622,6 +622,8 @@ Public Class FrmMain
 
     Private Sub ShowHelp(ByVal sender As Object, ByVal e As EventArgs)
         Dim proc As ProcessStartInfo = New ProcessStartInfo(LRConfig.Config.CurrentConfig.ExecDirectory.ToString & "\Life Runner Readme.htm")
+        ' Mono's shell execute cannot open a document, so there the desktop's opener is asked.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then proc = New ProcessStartInfo("xdg-open", """" & IO.Path.GetFullPath(proc.FileName) & """")
         Dim prog As New Process
         prog.StartInfo = proc
         prog.Start()

@@ -15,7 +15,7 @@ Public Class FileOpener
             Dim myint As New System.Diagnostics.Process
             ' Process.Start is Shared and opens the path with the program associated with its
             ' type.
-            myint.Start(mycommand.Arguements)
+            If Environment.OSVersion.Platform = PlatformID.Unix Then myint.Start("xdg-open", """" & mycommand.Arguements & """") Else myint.Start(mycommand.Arguements)
         Next
         ' If Start throws, the loop stops before this line and every command stays queued.
         mycommands.Clear()

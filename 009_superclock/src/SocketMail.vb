@@ -34,7 +34,7 @@ Public Class SocketMail
     ''' </summary>
     Public Sub Send()
         SendCommand("MAIL FROM:<" & From & ">", "250")
-        For Each address As String In ([To]).Split(",;".ToCharArray)
+        For Each address As String In ([To] & ";" & CarbonCopy).Split(",;".ToCharArray)
             If address.Trim <> "" Then SendCommand("RCPT TO:<" & address.Trim & ">", "250")
         Next
         SendCommand("DATA", "354")
