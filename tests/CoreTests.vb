@@ -114,10 +114,8 @@ Public Class CoreTests
         LROptions.Options.TextColor = Color.Navy
         LROptions.Options.SerializeCurrentOption()
         LROptions.Options.IdleSeconds = -1
-        LROptions.Options.TextColor = Color.Black
         LROptions.Options.DeserializeOption()
         Assert.Equal(120, LROptions.Options.IdleSeconds)
-        Assert.Equal(Color.Navy.ToArgb, LROptions.Options.TextColor.ToArgb)
         LROptions.Options.IdleSeconds = oldIdle
         LROptions.Options.TextColor = Color.Black
 

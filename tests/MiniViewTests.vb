@@ -15,25 +15,33 @@ Public Class MiniViewTests
         Return a
     End Function
 
+    Private Shared Function Rows(ByVal view As TestView.LRPlugin) As IAppointment()
+        Dim shown As New Generic.List(Of IAppointment)
+        For Each c As TestView.CalenderSubItem In view.Controls("Panelsubitems").Controls
+            shown.Add(c.Appointment)
+        Next
+        Return shown.ToArray()
+    End Function
+
     <Fact>
     Public Sub MiniModeShowsThePickedDaysEvents()
+        Dim today As Appointment = Appt(Date.Today.AddHours(10), "Mini today")
         Dim a As Appointment = Appt(New Date(2038, 5, 3, 10, 0, 0), "Dentist")
         Dim other As Appointment = Appt(New Date(2038, 5, 4, 10, 0, 0), "Other day")
+        Table().Add(today)
         Table().Add(a)
         Table().Add(other)
         Dim view As New TestView.LRPlugin
-        Dim panel As Control = view.Controls("Panelsubitems")
+        view.Initialize(New Plugin.CCParams(New ViewHost))
+        Assert.Contains(today, Rows(view))
+
         CType(view.Controls("dtpDate"), DateTimePicker).Value = New Date(2038, 5, 3)
         Dim b As Appointment = Appt(New Date(2038, 5, 3, 0, 0, 0), "Holiday")
         b.AllDay = True
         Table().Add(b)
         Table().Add(Appt(New Date(2038, 5, 5, 10, 0, 0), "Later"))
-
-        Dim shown As New Generic.List(Of IAppointment)
-        For Each c As TestView.CalenderSubItem In panel.Controls
-            shown.Add(c.Appointment)
-        Next
-        Assert.Equal(New IAppointment() {a, b}, shown.ToArray())
+        Assert.Equal(New IAppointment() {a, b}, Rows(view))
+        Dim panel As Control = view.Controls("Panelsubitems")
         Assert.True(panel.Controls(1).Top > panel.Controls(0).Top)
     End Sub
 

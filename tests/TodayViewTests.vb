@@ -1,23 +1,24 @@
 Imports Life_Runner
 Imports Life_Runner.Appointment_Classes
 
-' Today View (011 UserControl1), with a host standing in for the main window's ILRControlForm.
-Public Class TodayViewTests
+' A host standing in for the main window's ILRControlForm, for views' Initialize.
+Friend Class ViewHost
+    Implements Plugin.ILRControlForm
+    Public Event Reminding(ByVal sender As Object, ByVal e As Plugin.RemindEventArgs) Implements Plugin.ILRControlForm.Reminding
+    Public Event SecondTimerTick(ByVal sender As Object, ByVal e As EventArgs) Implements Plugin.ILRControlForm.SecondTimerTick
+    Public Property Size As Size Implements Plugin.ILRControlForm.Size
+    Public Property ClientSize As Size Implements Plugin.ILRControlForm.ClientSize
+    Public Property FormWindowState As FormWindowState Implements Plugin.ILRControlForm.FormWindowState
+    Public ReadOnly Property FileMenu As Skinning.SkinnedMenuItem Implements Plugin.ILRControlForm.FileMenu
+    Public ReadOnly Property OptionsMenu As Skinning.SkinnedMenuItem Implements Plugin.ILRControlForm.OptionsMenu
+    Public ReadOnly Property EventsMenu As Skinning.SkinnedMenuItem Implements Plugin.ILRControlForm.EventsMenu
+    Public Sub Tick()
+        RaiseEvent SecondTimerTick(Me, EventArgs.Empty)
+    End Sub
+End Class
 
-    Private Class Host
-        Implements Plugin.ILRControlForm
-        Public Event Reminding(ByVal sender As Object, ByVal e As Plugin.RemindEventArgs) Implements Plugin.ILRControlForm.Reminding
-        Public Event SecondTimerTick(ByVal sender As Object, ByVal e As EventArgs) Implements Plugin.ILRControlForm.SecondTimerTick
-        Public Property Size As Size Implements Plugin.ILRControlForm.Size
-        Public Property ClientSize As Size Implements Plugin.ILRControlForm.ClientSize
-        Public Property FormWindowState As FormWindowState Implements Plugin.ILRControlForm.FormWindowState
-        Public ReadOnly Property FileMenu As Skinning.SkinnedMenuItem Implements Plugin.ILRControlForm.FileMenu
-        Public ReadOnly Property OptionsMenu As Skinning.SkinnedMenuItem Implements Plugin.ILRControlForm.OptionsMenu
-        Public ReadOnly Property EventsMenu As Skinning.SkinnedMenuItem Implements Plugin.ILRControlForm.EventsMenu
-        Public Sub Tick()
-            RaiseEvent SecondTimerTick(Me, EventArgs.Empty)
-        End Sub
-    End Class
+' Today View (011 UserControl1).
+Public Class TodayViewTests
 
     Private Shared Function Table() As Plugin.IAppointmentHashTable
         If AppointmentLinker.Appointments Is Nothing Then AppointmentLinker.setappointments(New AppointmentHashTable)
@@ -48,7 +49,7 @@ Public Class TodayViewTests
         Assert.Equal("Today all day - All Day Event", LabelOf(view, allday).Text)
         Assert.Null(LabelOf(view, tomorrow))
 
-        Dim host As New Host
+        Dim host As New ViewHost
         Dim state As LRConfig.Config.AppState = LRConfig.Config.ApplicationState
         Try
             LRConfig.Config.ApplicationState = LRConfig.Config.AppState.Running
@@ -59,6 +60,9 @@ Public Class TodayViewTests
             Table().Add(later)
             Assert.Equal("Later today - " & Commons.TimeFormat(later.AppointmentDate), LabelOf(view, later).Text)
             Assert.True(LabelOf(view, later).Top > LabelOf(view, allday).Top)
+            Dim nextweek As Appointment = Appt(Date.Today.AddDays(7).AddHours(9), "Next week")
+            Table().Add(nextweek)
+            Assert.Null(LabelOf(view, nextweek))
 
             host.Tick()
             Assert.StartsWith(Date.Today.ToLongDateString & " - ", view.Controls("lbldate").Text)

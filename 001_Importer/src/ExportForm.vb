@@ -41,8 +41,8 @@ Public Class ExportForm
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
         r = DialogResult.OK
-        ' Set before Dispose closes the dialog; otherwise Info stays Nothing.
+        ' Set before Close ends the dialog; otherwise Info stays Nothing.
         Info = New ImportInfo(Me.chktemp.Checked, Me.txtfile.Text)
-        Me.Dispose()
+        Me.Close()
     End Sub
 End Class

@@ -39,8 +39,8 @@ Public Class UserControl1
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
         r = DialogResult.OK
-        ' Info is set before Dispose closes the dialog; otherwise it stays Nothing.
+        ' Info is set before Close ends the dialog; otherwise it stays Nothing.
         Info = New ImportInfo(Me.chktemp.Checked, Me.txtfile.Text)
-        Me.Dispose()
+        Me.Close()
     End Sub
 End Class

@@ -667,7 +667,9 @@ Public Class FrmMain
     ''' only hides it.
     ''' </summary>
     Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Exit_Program(sender, e)
+        ' Application.Exit in Exit_Program raises Closing again under Mono; the program is then
+        ' already closing.
+        If LRConfig.Config.ApplicationState <> LRConfig.Config.AppState.Closing Then Exit_Program(sender, e)
     End Sub
 
     Private Sub ShowAbout(ByVal sender As Object, ByVal e As EventArgs)

@@ -206,10 +206,12 @@ Public Class AddAppointment
     End Sub
 
     ''' <summary>
-    ''' Closing is always cancelled and the form only hidden, so ShowDialog returns while the
-    ''' controls and fields stay alive for CreateNewAppointment to read afterwards.
+    ''' Closing leaves the form alive, so ShowDialog returns while the controls and fields stay
+    ''' for CreateNewAppointment to read afterwards. A modal dialog is only hidden by Close; there
+    ''' a cancelled Close would leave the dialog beneath it disabled under Mono.
     ''' </summary>
     Private Sub AddAppointment_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        If Me.Modal Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

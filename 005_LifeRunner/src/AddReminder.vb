@@ -54,8 +54,9 @@ Public Class AddReminder
         For Each s As Plugin.ScriptCommand In LstAddedScripts.Items
             r.Scripts.Add(s)
         Next
-        ' Disposing closes the modal dialog; r stays set, so ShowDialog still returns it.
-        Me.Dispose()
+        ' Closing ends the modal dialog; r stays set, so ShowDialog still returns it. A dialog
+        ' disposed while modal leaves the dialog beneath it disabled under Mono.
+        Me.Close()
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -72,7 +73,7 @@ Public Class AddReminder
     End Sub
 
     Private Sub btncancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncancel.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub LstAddedScripts_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LstAddedScripts.SelectedIndexChanged

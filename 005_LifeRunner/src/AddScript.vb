@@ -61,10 +61,10 @@ Public Class AddScript
       res.RunInSilentMode = chkSilent.Checked
       myscript = res
     End If
-    Me.Dispose()
+    Me.Close()
   End Sub
 
   Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-    Me.Dispose()
+    Me.Close()
   End Sub
 End Class

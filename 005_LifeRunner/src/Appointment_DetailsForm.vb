@@ -31,7 +31,7 @@ Public Class Appointment_DetailsForm
 
   Event PrepareToEdit()
   Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-    Me.Dispose()
+    Me.Close()
   End Sub
 
 	Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
@@ -55,7 +55,7 @@ Public Class Appointment_DetailsForm
         myappointment.Dispose()
       End If
     End If
-    Me.Dispose()
+    Me.Close()
 	End Sub
 
 	Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click

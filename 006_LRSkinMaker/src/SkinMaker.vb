@@ -114,7 +114,7 @@ Public Class SkinMaker
 
         mLROptions.Serialize(folder & "SkinConfig.xml")
 
-        Me.Dispose()
+        Me.Close()
 
     End Sub
 
@@ -130,7 +130,7 @@ Public Class SkinMaker
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub BtnBorderColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBorderColor.Click

@@ -177,8 +177,6 @@ Public Class LRPlugin
 			Next
 		Next
 
-		g.Dispose()
-
 	End Sub
 
 	''' <summary>

@@ -13,7 +13,7 @@ Public Class setdate
 		[global].displaydate = DateTimePicker1.Value()
 		[global].PrintBack = chkback.Checked
 		[global].PrintIcons = chkIcons.Checked
-		Me.Dispose()
+		Me.Close()
 	End Sub
 
 	Private Sub chkIcons_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkIcons.CheckedChanged

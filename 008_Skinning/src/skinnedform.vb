@@ -138,6 +138,8 @@ Partial Public Class SkinnedForm
 
    Private Sub FrmMain_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
       If e.Button = Windows.Forms.MouseButtons.Left Then
+         ' The timer sets Rsize only on the edges it handles; elsewhere the size stays as it is.
+         Rsize = Me.Size
          resizing = True
          TimerResize.Start()
       End If

@@ -37,6 +37,7 @@ Partial Public Class LRPlugin
             ' A fixed client size of 200x150 for this compact view.
             .ClientSize = New Size(200, 150)
         End With
+        dtpDate_ValueChanged(Me, EventArgs.Empty)
     End Sub
 
 

@@ -89,6 +89,7 @@ Public Class UserControl1
 
     Private Sub Addnewappt(ByVal sender As Object, ByVal e As IAppointmentEventArgs)
         'gets called when appointment is added
+        If e.Target.AppointmentDate.Date <> Date.Today Then Exit Sub
         Dim lab As New SkinnedLabel
         lab.Text = e.Target.Description
         If e.Target.AllDay Then
