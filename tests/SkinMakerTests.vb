@@ -55,6 +55,8 @@ Public Class SkinMakerTests
                 Dim title As Bitmap = CType(skin.TitleBar.SkinImage, Bitmap)
                 Assert.True(title.GetPixel(0, 10).B > 120 AndAlso title.GetPixel(99, 10).R > 250)
                 Assert.Equal(Color.Green.ToArgb, LROptions.Options.TextColor.ToArgb)
+                ' A colour not picked keeps the one in use.
+                Assert.Equal(before.Backgroundcolor.ToArgb, LROptions.Options.BackgroundColor.ToArgb)
                 Assert.Equal(IO.Path.Combine(second, "back.bmp"), LROptions.Options.BackgroundImagePath)
             End Using
         Finally

@@ -14,7 +14,7 @@ Public Class About
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.StartPosition = FormStartPosition.CenterScreen
-        Me.ClientSize = New Size(320, 150)
+        Me.ClientSize = New Size(320, 170)
         Dim config As Life_Runner.LRConfig.ConfigClass = Life_Runner.LRConfig.Config.CurrentConfig
         Dim info As String = "Life Runner" & ControlChars.CrLf & "Version " & Application.ProductVersion & ControlChars.CrLf & ControlChars.CrLf
         If MainModule.Registered Then
@@ -25,7 +25,7 @@ Public Class About
         lblInfo.Text = info
         lblInfo.SetBounds(10, 10, 300, 95)
         btnOK.Text = "OK"
-        btnOK.SetBounds(235, 115, 75, 25)
+        btnOK.SetBounds(235, 110, 75, 25)
         btnOK.DialogResult = DialogResult.OK
         Me.AcceptButton = btnOK
         Me.Controls.AddRange(New Control() {lblInfo, btnOK})

@@ -17,6 +17,7 @@ Public Class OptionsViewer
     Friend WithEvents numIdleSeconds As New NumericUpDown
     Friend WithEvents chkSkinForm As New CheckBox
     Friend WithEvents btnClose As New Button
+    Private swatches(4) As Panel
 
     Public Sub New()
         MyBase.New()
@@ -27,9 +28,14 @@ Public Class OptionsViewer
         Me.StartPosition = FormStartPosition.CenterScreen
         Me.ClientSize = New Size(360, 320)
         Dim y As Integer = 10
-        For Each b As Button In New Button() {btnTextColor, btnBackgroundColor, btnHighlightColor, btnHighlightTextColor, btnBorderColor}
-            b.SetBounds(10, y, 200, 25)
-            Me.Controls.Add(b)
+        Dim buttons() As Button = {btnTextColor, btnBackgroundColor, btnHighlightColor, btnHighlightTextColor, btnBorderColor}
+        For i As Integer = 0 To 4
+            buttons(i).SetBounds(10, y, 170, 25)
+            swatches(i) = New Panel
+            swatches(i).BorderStyle = BorderStyle.FixedSingle
+            swatches(i).SetBounds(190, y, 40, 25)
+            Me.Controls.Add(buttons(i))
+            Me.Controls.Add(swatches(i))
             y += 32
         Next
         btnTextColor.Text = "Text Color"
@@ -59,18 +65,18 @@ Public Class OptionsViewer
         chkSkinForm.Checked = Options.SkinForm
         chkSkinForm.SetBounds(10, y, 200, 22)
         btnClose.Text = "Close"
-        btnClose.SetBounds(275, 285, 75, 25)
+        btnClose.SetBounds(275, 262, 75, 25)
         btnClose.DialogResult = DialogResult.OK
         Me.AcceptButton = btnClose
         Me.Controls.AddRange(New Control() {lblImage, txtBackgroundImage, btnBrowse, lblIdle, numIdleSeconds, chkSkinForm, btnClose})
     End Sub
 
     Private Sub ShowColors()
-        btnTextColor.BackColor = Options.TextColor
-        btnBackgroundColor.BackColor = Options.BackgroundColor
-        btnHighlightColor.BackColor = Options.HighlightColor
-        btnHighlightTextColor.BackColor = Options.HighlightTextColor
-        btnBorderColor.BackColor = Options.BorderColor
+        swatches(0).BackColor = Options.TextColor
+        swatches(1).BackColor = Options.BackgroundColor
+        swatches(2).BackColor = Options.HighlightColor
+        swatches(3).BackColor = Options.HighlightTextColor
+        swatches(4).BackColor = Options.BorderColor
     End Sub
 
     Private Function PickColor(ByVal current As Color) As Color

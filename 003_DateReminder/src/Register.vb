@@ -23,7 +23,7 @@ Public Class Register
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.StartPosition = FormStartPosition.CenterScreen
-        Me.ClientSize = New Size(320, 130)
+        Me.ClientSize = New Size(320, 150)
         lblName.Text = "User Name"
         lblName.SetBounds(10, 15, 90, 20)
         txtName.SetBounds(100, 12, 210, 20)
@@ -31,9 +31,9 @@ Public Class Register
         lblSerial.SetBounds(10, 45, 90, 20)
         txtSerial.SetBounds(100, 42, 210, 20)
         btnOK.Text = "Register"
-        btnOK.SetBounds(150, 90, 75, 25)
+        btnOK.SetBounds(150, 80, 75, 25)
         btnCancel.Text = "Cancel"
-        btnCancel.SetBounds(235, 90, 75, 25)
+        btnCancel.SetBounds(235, 80, 75, 25)
         btnCancel.DialogResult = DialogResult.Cancel
         Me.AcceptButton = btnOK
         Me.CancelButton = btnCancel

@@ -21,7 +21,7 @@ Public Class SkinSwitcher
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.StartPosition = FormStartPosition.CenterScreen
-        Me.ClientSize = New Size(260, 240)
+        Me.ClientSize = New Size(260, 270)
         lstSkins.SetBounds(10, 10, 240, 185)
         btnOK.Text = "OK"
         btnOK.SetBounds(95, 205, 75, 25)

@@ -13,6 +13,7 @@ Public Class SkinMaker
         MyBase.New()
         'This call is required by the Windows Form Designer.
         InitializeComponent()
+        ' Colours and background image not picked keep the ones in use.
         Dim t_image As Image = Image.FromFile(IO.Path.Combine(Life_Runner.LRConfig.Config.CurrentConfig.ExecDirectory.ToString, "Skins", "Blank", "close.bmp"))
         ' Preview size is Height wide by Width/3 high. For example, a 48x16 close.bmp gives a
         ' 16x16 preview, the same size as PictureBox1.
@@ -105,7 +106,7 @@ Public Class SkinMaker
         PictureBox2.Image.Save(folder & "TitleBar.bmp")
         PictureBox2.Image.Save(folder & "MenuBar.bmp")
 
-        ' If no background image has been chosen, FileInfo throws on a null or empty path.
+        ' If no background image has been chosen, the one in use is copied.
         Dim t_fileinfo As New System.IO.FileInfo(mLROptions.BackgroundImagePath)
         Dim newpath As String = folder & t_fileinfo.Name
         System.IO.File.Copy(mLROptions.BackgroundImagePath, newpath, True)
