@@ -99,8 +99,20 @@ Public Class ProgramTests
         Assert.Equal("Tray Popup", main.Extensions(0).Name)
         Assert.Equal(Plugin.PluginStyle.Extension, main.Extensions(0).PluginType)
         Assert.Equal(4, main.AllPlugins.Count)
+
+        ' File > Exit keeps what is unloaded now unloaded at the next start.
         main.Scripts(1).Unload()
+        main.ctxmnuexit.PerformClick()
+        Application.DoEvents()
+        main.Extensions(0).Unload()
         main.Dispose()
+        Dim nextStart As New FrmMain
+        nextStart.Show()
+        Assert.Equal(IPluginStatus.unloaded, nextStart.Scripts.Item("File Opener").Status)
+        Assert.Equal(IPluginStatus.loaded, nextStart.Scripts.Item("Email Sender").Status)
+        Assert.Equal(IPluginStatus.unloaded, nextStart.Views.Item("Clock View").Status)
+        nextStart.Extensions(0).Unload()
+        nextStart.Dispose()
     End Sub
 
 End Class

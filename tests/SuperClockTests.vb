@@ -148,10 +148,16 @@ Public Class SuperClockTests
 
     <Fact>
     Public Sub FileOpenerOpensTheChosenFileAtExecute()
-        Dim target As String = Path.GetTempFileName()
+        ' The desktop's opener is a script here that notes the file it is asked to open.
+        Dim bin As String = Path.Combine(Path.GetTempPath(), "lropener-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(bin)
+        Dim opened As String = Path.Combine(bin, "opened.txt")
+        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & opened & """" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x """ & Path.Combine(bin, "xdg-open") & """").WaitForExit()
+        Dim oldPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", bin & ":" & oldPath)
         Try
-            File.WriteAllText(target, "#!/bin/sh" & vbLf & "rm """ & target & """" & vbLf)
-            Diagnostics.Process.Start("chmod", "+x """ & target & """").WaitForExit()
+            Dim target As String = Path.Combine(bin, "notes of mine.txt")
             Dim script As IScript = New FileOpener
             Dim setup As ScriptOptionControl = script.SetupControl
             setup.Controls("txtfile").Text = target
@@ -161,11 +167,11 @@ Public Class SuperClockTests
             script.Execute()
             Assert.Equal(0, script.PendingCommands.Count)
             For waited As Integer = 0 To 50
-                If File.Exists(target) Then Threading.Thread.Sleep(100)
+                If Not File.Exists(opened) Then Threading.Thread.Sleep(100)
             Next
-            Assert.False(File.Exists(target))
+            Assert.Equal(target, File.ReadAllText(opened).Trim())
         Finally
-            File.Delete(target)
+            Environment.SetEnvironmentVariable("PATH", oldPath)
         End Try
     End Sub
 

@@ -66,7 +66,9 @@ Public Class TodayViewTests
 
             host.Tick()
             Assert.StartsWith(Date.Today.ToLongDateString & " - ", view.Controls("lbldate").Text)
-            Assert.Equal("Next Event : Later today At : " & Commons.TimeFormat(later.AppointmentDate), view.Controls("lblnext").Text)
+            ' The table is shared with other tests, so the next event is whichever comes first after now.
+            Dim upcoming As IAppointment = Table().GetNextAppointment(Date.Now)
+            Assert.Equal("Next Event : " & upcoming.Description & " At : " & Commons.TimeFormat(upcoming.AppointmentDate), view.Controls("lblnext").Text)
         Finally
             LRConfig.Config.ApplicationState = state
         End Try

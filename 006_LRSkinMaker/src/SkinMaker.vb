@@ -14,6 +14,7 @@ Public Class SkinMaker
         'This call is required by the Windows Form Designer.
         InitializeComponent()
         ' Colours and background image not picked keep the ones in use.
+        mLROptions.GetOptions()
         Dim t_image As Image = Image.FromFile(IO.Path.Combine(Life_Runner.LRConfig.Config.CurrentConfig.ExecDirectory.ToString, "Skins", "Blank", "close.bmp"))
         ' Preview size is Height wide by Width/3 high. For example, a 48x16 close.bmp gives a
         ' 16x16 preview, the same size as PictureBox1.

@@ -1,0 +1,120 @@
+Imports System.IO
+Imports System.Reflection
+Imports Date_Reminder
+Imports Life_Runner
+Imports Life_Runner.Appointment_Classes
+Imports Life_Runner.Plugin
+
+' A script plug-in for the tests: it records what it is given and what it executes.
+<LRPlugin("Recorder", "Records its commands", "Tests")>
+Public Class RecordingScript
+    Implements IScript
+    Public Shared Executed As New Generic.List(Of ScriptCommand)
+    Private commands As New ScriptCommandCollection
+    Public Sub Execute() Implements IScript.Execute
+        For Each c As ScriptCommand In commands
+            Executed.Add(c)
+        Next
+        commands.Clear()
+    End Sub
+    Public ReadOnly Property PendingCommands() As ScriptCommandCollection Implements IScript.PendingCommands
+        Get
+            Return commands
+        End Get
+    End Property
+    Public Function GetCommand(ByVal I As IAppointment) As ScriptCommand Implements IScript.GetCommand
+        Return Nothing
+    End Function
+    Public ReadOnly Property SetupControl() As ScriptOptionControl Implements IScript.SetupControl
+        Get
+            Return Nothing
+        End Get
+    End Property
+    Public ReadOnly Property Name() As String Implements IScript.Name
+        Get
+            Return "Recorder"
+        End Get
+    End Property
+    Public Sub SetOptions() Implements IPlugin.SetOptions
+    End Sub
+    Public Sub Initialize(ByVal params As CCParams) Implements IPlugin.Initialize
+    End Sub
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
+End Class
+
+' FrmMain's reminder path: remind() each minute and checkmissedtime() on the first tick.
+Public Class ReminderTests
+
+    ' A main window in a fresh install folder whose scripts are this assembly's Recorder.
+    Private Shared Function MainWindow(ByVal folder As DirectoryInfo) As FrmMain
+        Dim main As New FrmMain
+        GetType(FrmMain).GetField("noloads", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(main, New FrmMain.DoNotLoadCollection)
+        main.CreatePluginInterface(GetType(RecordingScript).Assembly.Location, PluginStyle.Any, True)
+        Return main
+    End Function
+
+    Private Shared Sub Run(ByVal main As FrmMain, ByVal method As String)
+        GetType(FrmMain).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, Nothing)
+    End Sub
+
+    Private Shared Function Appt(ByVal table As AppointmentHashTable, ByVal text As String, ByVal remindAt As Date) As Appointment
+        Dim a As New Appointment(remindAt.AddMinutes(30), text, "")
+        a.AppointmentType = New DateType("Test")
+        a.Reminders.Add(New Reminder(remindAt))
+        table.Add(a)
+        Return a
+    End Function
+
+    <Fact>
+    Public Sub RemindTakesTodaysRemindersOfThisMinuteAndRunsTheirScripts()
+        Dim folder As DirectoryInfo = ProgramTests.InstallFolder()
+        Dim table As AppointmentHashTable = CoreTests.SavingTable(folder)
+        table.Save = False
+        If Date.Now.Second >= 55 Then Threading.Thread.Sleep(6000)
+        Dim now As Date = Date.Now
+        Dim thisMinute As New Date(now.Year, now.Month, now.Day, now.Hour, now.Minute, 0)
+        Dim due As Appointment = Appt(table, "Due", thisMinute.AddSeconds(30))
+        Dim script As New ScriptCommand("Recorder", "open it")
+        due.Reminders(0).Scripts.Add(script)
+        Dim otherMinute As Appointment = Appt(table, "Later", thisMinute.AddMinutes(2))
+        Dim otherDay As Appointment = Appt(table, "Tomorrow", thisMinute.AddDays(1))
+        RecordingScript.Executed.Clear()
+
+        Dim main As FrmMain = MainWindow(folder)
+        Run(main, "remind")
+
+        Assert.True(due.Reminders(0).Reminded)
+        Assert.False(otherMinute.Reminders(0).Reminded)
+        Assert.False(otherDay.Reminders(0).Reminded)
+        Assert.Equal(New ScriptCommand() {script}, RecordingScript.Executed.ToArray())
+        Assert.Same(due, script.Owner)
+        For Each a As Appointment In New Appointment() {due, otherMinute, otherDay}
+            a.Dispose()
+        Next
+        main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub MissedRemindersAreThoseBetweenLastShutDownAndNow()
+        Dim folder As DirectoryInfo = ProgramTests.InstallFolder()
+        Dim table As AppointmentHashTable = CoreTests.SavingTable(folder)
+        table.Save = False
+        LRConfig.Config.CurrentConfig.LastShutDown = Date.Now.AddHours(-2)
+        Dim missed As Appointment = Appt(table, "Missed", Date.Now.AddHours(-1))
+        Dim beforeShutDown As Appointment = Appt(table, "Old", Date.Now.AddHours(-3))
+        Dim coming As Appointment = Appt(table, "Coming", Date.Now.AddHours(1))
+
+        Dim main As FrmMain = MainWindow(folder)
+        Dim reminded As IAppointmentCollection = CType(GetType(FrmMain).GetField("RemindCollection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main), IAppointmentCollection)
+        Run(main, "checkmissedtime")
+
+        Assert.Equal(1, reminded.Count)
+        Assert.Same(missed, reminded(0))
+        For Each a As Appointment In New Appointment() {missed, beforeShutDown, coming}
+            a.Dispose()
+        Next
+        main.Dispose()
+    End Sub
+
+End Class
