@@ -6,17 +6,6 @@ Imports CalenderControl
 ' month of 2031, since the appointment table and the option events are shared.
 Public Class CalenderControlTests
 
-    Private Shared Function Table() As Plugin.IAppointmentHashTable
-        If AppointmentLinker.Appointments Is Nothing Then AppointmentLinker.setappointments(New AppointmentHashTable)
-        Return AppointmentLinker.Appointments
-    End Function
-
-    Private Shared Function Appt(ByVal d As Date, ByVal text As String) As Appointment
-        Dim a As New Appointment(d, text, "")
-        a.AppointmentType = New DateType("Test")
-        Return a
-    End Function
-
     Private Shared Function Picture(ByVal c As Color) As String
         Dim path As String = IO.Path.GetTempFileName()
         Using b As New Bitmap(20, 20)

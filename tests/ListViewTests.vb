@@ -4,17 +4,6 @@ Imports Life_Runner.Appointment_Classes
 ' List View (004 List_View). Its events are in 2037, since the appointment table is shared.
 Public Class ListViewTests
 
-    Private Shared Function Table() As Plugin.IAppointmentHashTable
-        If AppointmentLinker.Appointments Is Nothing Then AppointmentLinker.setappointments(New AppointmentHashTable)
-        Return AppointmentLinker.Appointments
-    End Function
-
-    Private Shared Function Appt(ByVal d As Date, ByVal text As String) As Appointment
-        Dim a As New Appointment(d, text, "")
-        a.AppointmentType = New DateType("Test")
-        Return a
-    End Function
-
     ' The view fills its list on a thread of its own; wait until it has every appointment.
     Private Shared Function Rows(ByVal view As List.List_View, ByVal count As Integer) As ListView
         Dim lst As ListView = CType(view.Controls("lstappts"), ListView)

@@ -4,17 +4,6 @@ Imports Life_Runner.Appointment_Classes
 ' Mini Mode (010 LRPlugin) and Mini Calendar (010 SuperMiniMode). Their events are in 2038.
 Public Class MiniViewTests
 
-    Private Shared Function Table() As Plugin.IAppointmentHashTable
-        If AppointmentLinker.Appointments Is Nothing Then AppointmentLinker.setappointments(New AppointmentHashTable)
-        Return AppointmentLinker.Appointments
-    End Function
-
-    Private Shared Function Appt(ByVal d As Date, ByVal text As String) As Appointment
-        Dim a As New Appointment(d, text, "")
-        a.AppointmentType = New DateType("Test")
-        Return a
-    End Function
-
     Private Shared Function Rows(ByVal view As TestView.LRPlugin) As IAppointment()
         Dim shown As New Generic.List(Of IAppointment)
         For Each c As TestView.CalenderSubItem In view.Controls("Panelsubitems").Controls

@@ -20,17 +20,6 @@ End Class
 ' Today View (011 UserControl1).
 Public Class TodayViewTests
 
-    Private Shared Function Table() As Plugin.IAppointmentHashTable
-        If AppointmentLinker.Appointments Is Nothing Then AppointmentLinker.setappointments(New AppointmentHashTable)
-        Return AppointmentLinker.Appointments
-    End Function
-
-    Private Shared Function Appt(ByVal d As Date, ByVal text As String) As Appointment
-        Dim a As New Appointment(d, text, "")
-        a.AppointmentType = New DateType("Test")
-        Return a
-    End Function
-
     Private Shared Function LabelOf(ByVal view As Control, ByVal a As IAppointment) As Skinning.SkinnedLabel
         For Each c As Control In view.Controls
             If c.Tag Is a Then Return CType(c, Skinning.SkinnedLabel)

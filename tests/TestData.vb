@@ -1,0 +1,18 @@
+Imports Life_Runner
+Imports Life_Runner.Appointment_Classes
+
+' The appointment table the program shares (set once per process) and a plain event for the views' tests.
+Friend Module TestData
+
+    Friend Function Table() As Plugin.IAppointmentHashTable
+        If AppointmentLinker.Appointments Is Nothing Then AppointmentLinker.setappointments(New AppointmentHashTable)
+        Return AppointmentLinker.Appointments
+    End Function
+
+    Friend Function Appt(ByVal d As Date, ByVal text As String) As Appointment
+        Dim a As New Appointment(d, text, "")
+        a.AppointmentType = New DateType("Test")
+        Return a
+    End Function
+
+End Module
