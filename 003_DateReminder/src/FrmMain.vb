@@ -374,11 +374,7 @@ Public Class FrmMain
                         ' selected.
                         If Load = True And Not noloads.IsNoLoad(MyPluginInterface) Then
                             MyPluginInterface.Load()
-                            ' The menu text is the plugin Name, and SelectView looks the view
-                            ' up by that text, so Name is the key.
-                            Dim mitem As New SkinnedMenuItem(MyPluginInterface.Name)
-                            AddHandler mitem.Click, AddressOf SelectView
-                            Me.mnuView.AddSkinnedMenuItem(mitem)
+                            AddViewMenuItem(MyPluginInterface)
                         End If
 
                         Views.Add(MyPluginInterface)
@@ -411,6 +407,16 @@ Public Class FrmMain
 
         Return results
     End Function
+
+    ''' <summary>
+    ''' The menu text is the plugin Name, and SelectView looks the view up by that text, so Name
+    ''' is the key.
+    ''' </summary>
+    Friend Sub AddViewMenuItem(ByVal view As IPluginInterface)
+        Dim mitem As New SkinnedMenuItem(view.Name)
+        AddHandler mitem.Click, AddressOf SelectView
+        Me.mnuView.AddSkinnedMenuItem(mitem)
+    End Sub
 
     Friend Sub SelectView(ByVal sender As Object, ByVal e As EventArgs)
         Dim mitem As SkinnedMenuItem

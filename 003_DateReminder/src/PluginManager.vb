@@ -86,11 +86,7 @@ Public Class PluginManager
         Dim _plugin As IPluginInterface = CType(lstplugins.SelectedItems(0).Tag, IPluginInterface)
         _plugin.Load()
         ' A view gets its Views menu item back, as CreatePluginInterface gives it.
-        If _plugin.PluginType = Plugin.PluginStyle.View Then
-            Dim mitem As New Skinning.SkinnedMenuItem(_plugin.Name)
-            AddHandler mitem.Click, AddressOf MainForm.SelectView
-            MainForm.mnuView.AddSkinnedMenuItem(mitem)
-        End If
+        If _plugin.PluginType = Plugin.PluginStyle.View Then MainForm.AddViewMenuItem(_plugin)
         lstplugins.SelectedItems(0).SubItems(2).Text = _plugin.Status.ToString
         lstplugins_SelectedIndexChanged(lstplugins, EventArgs.Empty)
     End Sub

@@ -28,10 +28,11 @@ Public Module Config
         Diagnostics.Trace.WriteLine("Writing Config.dat to " & CurrentConfig.ExecDirectory.FullName & "\Config.dat")
         ' The trial counts from Config.dat's creation time. Where the file system keeps none (Mono
         ' reports the last write time), rewriting the file must not move it.
-        Dim existed As Boolean = File.Exists(CurrentConfig.ExecDirectory.FullName & "\Config.dat")
-        Dim created As Date = File.GetCreationTime(CurrentConfig.ExecDirectory.FullName & "\Config.dat")
+        Dim configFile As String = CurrentConfig.ExecDirectory.FullName & "\Config.dat"
+        Dim existed As Boolean = File.Exists(configFile)
+        Dim created As Date = File.GetCreationTime(configFile)
         'open (or create) file for writing
-        Dim ConfigStream As New FileStream(CurrentConfig.ExecDirectory.FullName & "\Config.dat", FileMode.Create)
+        Dim ConfigStream As New FileStream(configFile, FileMode.Create)
         'create Formatter
         Dim f As New BinaryFormatter()
         CurrentConfig.LastShutDown = DateTime.Now
@@ -39,7 +40,7 @@ Public Module Config
 
         'flush and Close file
         ConfigStream.Close()
-        If existed Then File.SetLastWriteTime(CurrentConfig.ExecDirectory.FullName & "\Config.dat", created)
+        If existed Then File.SetLastWriteTime(configFile, created)
 
     End Sub
 
