@@ -69,6 +69,28 @@ Public Class CalenderControlTests
         End Using
     End Sub
 
+    ' Double-click a day: the Add Event dialog starts and ends on that day, so OK takes it as it stands.
+    <Fact>
+    Public Sub DoubleClickedDayGivesAnEventOnThatDay()
+        Dim view As CalenderControl.Plugin.LRPlugin = Nothing
+        Dim g As newgrid = Grid(8, view)
+        Using f As Form = Shown(view.ViewControl)
+            ProgramTests.WhenOpen(Of AddAppointment)(Sub(d)
+                                                         CoreTests.Find(Of TextBox)(d, "txtPerson").Text = "Picnic"
+                                                         ' A day the dialog would refuse is cancelled instead of stopping at its message.
+                                                         Dim ends As Date = CoreTests.Find(Of DateTimePicker)(d, "dtpEndDate").Value.Date
+                                                         CoreTests.Find(Of Button)(d, If(ends = New Date(2031, 8, 22), "Button1", "btnCancel")).PerformClick()
+                                                     End Sub)
+            ' 1 August 2031 is a Friday: the 22nd is row 3, column 5.
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            GetType(Control).GetMethod("OnMouseUp", flags).Invoke(g, New Object() {New MouseEventArgs(MouseButtons.Left, 1, CInt(g.Width / 7 * 5.5), CInt(g.Height / 6 * 3.5), 0)})
+            GetType(Control).GetMethod("OnDoubleClick", flags).Invoke(g, New Object() {EventArgs.Empty})
+            Dim picnic As IAppointment = Table().DayIAC(New Date(2031, 8, 22)).Cast(Of IAppointment).Single()
+            Assert.Equal("Picnic", picnic.Description)
+            Assert.NotNull(ItemOf(g, picnic))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub DeletedEventLeavesItsDayAndTextColourReachesTheRest()
         Dim first As Appointment = Appt(New Date(2031, 5, 7, 8, 0, 0), "First")

@@ -35,10 +35,15 @@ Public Class CoreTests
         Dim table As AppointmentHashTable = SavingTable(folder)
         Dim friendContact As New Contact
         friendContact.FirstName = "Ann"
+        friendContact.LastName = "Lee"
         friendContact.PrimaryEmailAddress = "ann@example.org"
 
-        Dim start As New Date(2031, 3, 3, 10, 0, 0)
+        AppointmentLinker.Contacts.Add(friendContact)
+
+        ' Weekly from Monday 22 December 2031 to the stop day, Monday 5 January 2032.
+        Dim start As New Date(2031, 12, 22, 10, 0, 0)
         Dim form As New AddAppointment
+        Dim addedFirstName As String = Nothing
         Dim reminder As New Reminder(start.AddMinutes(-15))
         AddHandler form.Shown, Sub()
                                    Find(Of TextBox)(form, "txtPerson").Text = "Dentist"
@@ -51,12 +56,13 @@ Public Class CoreTests
                                    Find(Of ListBox)(form, "lstrepeat").SelectedItem = "Weeks"
                                    Find(Of NumericUpDown)(form, "numinterval").Value = 1
                                    Find(Of CheckBox)(form, "chkStop").Checked = True
-                                   Find(Of DateTimePicker)(form, "dtpStop").Value = start.AddDays(30)
+                                   Find(Of DateTimePicker)(form, "dtpStop").Value = start.Date.AddDays(14)
                                    form.AddReminder(reminder)
-                                   Dim added As ContactViewer = Find(Of ContactViewer)(form, "cntAdded")
-                                   Dim one As New ContactCollection
-                                   one.Add(friendContact)
-                                   added.AddContacts(one)
+                                   Dim contactsTab As TabPage = Find(Of TabPage)(form, "TabPage3")
+                                   CType(contactsTab.Parent, TabControl).SelectedTab = contactsTab
+                                   Find(Of ContactViewer)(form, "cntAll").ListView.Items(0).Selected = True
+                                   Find(Of Button)(form, "btnaddcontacts").PerformClick()
+                                   addedFirstName = Find(Of ContactViewer)(form, "cntAdded").ListView.Items(0).SubItems(1).Text
                                    Find(Of Button)(form, "Button1").PerformClick()
                                End Sub
         Dim a As Appointment = form.ShowDate()
@@ -69,6 +75,7 @@ Public Class CoreTests
         Assert.Same(reminder, a.Reminders(0))
         Assert.Equal(RepeatType.Weeks, a.Repeats(0).IntervalType)
         Assert.Equal("Ann", a.Contacts(0).FirstName)
+        Assert.Equal("Ann", addedFirstName)
 
         table.Add(a)
         Dim reloaded As New AppointmentHashTable(folder.FullName, "Appointments.xml", False, True)
@@ -76,10 +83,11 @@ Public Class CoreTests
         Assert.Equal("Dentist", again.Description)
         Assert.Equal(start.AddMinutes(-15), again.Reminders(0).RemindDate)
         Assert.Equal("ann@example.org", again.Contacts(0).PrimaryEmailAddress)
-        Dim nextWeek As IAppointmentCollection = reloaded.DayIAC(start.AddDays(7))
-        Assert.Equal(1, nextWeek.Count)
-        Assert.IsType(Of ShallowAppointment)(nextWeek(0))
-        Assert.Equal(start.AddDays(7), nextWeek(0).AppointmentDate)
+        ' The occurrences go on into the next year, up to and including the stop day.
+        Dim stopDay As IAppointmentCollection = reloaded.DayIAC(start.AddDays(14))
+        Assert.Equal(1, stopDay.Count)
+        Assert.IsType(Of ShallowAppointment)(stopDay(0))
+        Assert.Equal(start.AddDays(14), stopDay(0).AppointmentDate)
 
         ' Delete in the details form disposes the appointment, which leaves the table and the file.
         a.Dispose()

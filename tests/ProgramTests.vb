@@ -22,6 +22,23 @@ Public Class ProgramTests
         tmr.Start()
     End Sub
 
+    ' Clicks the button of that text on the next message box.
+    Friend Shared Sub Answer(ByVal button As String)
+        Dim tmr As New Timer
+        tmr.Interval = 200
+        AddHandler tmr.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms
+                                     Dim b As Button = TryCast(f.AcceptButton, Button)
+                                     If f.Visible AndAlso b IsNot Nothing AndAlso b.Text = button Then
+                                         tmr.Stop()
+                                         b.PerformClick()
+                                         Exit Sub
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+    End Sub
+
     ' An install folder with the program's skin and art, as the build lays it out.
     Friend Shared Function InstallFolder() As DirectoryInfo
         Dim folder As DirectoryInfo = CoreTests.TempFolder()
@@ -43,6 +60,10 @@ Public Class ProgramTests
     Public Sub RefusedSerialShowsTheTrialDialogUntilFifteenDaysHavePassed()
         Dim folder As DirectoryInfo = InstallFolder()
         Dim configFile As String = Path.Combine(folder.FullName, "Config.dat")
+        ' A fresh install's Config.dat, naming this folder, for Main to read back.
+        LRConfig.Config.CurrentConfig = New LRConfig.ConfigClass
+        LRConfig.Config.CurrentConfig.ExecDirectory = folder
+        LRConfig.Config.SerializeCurrentConfig()
 
         ' Sub Main: the licence call refuses, so the Unregistered dialog shows the days left;
         ' Register Now is not paid, so the dialog stays; Exit ends the program.

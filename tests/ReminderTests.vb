@@ -82,8 +82,12 @@ Public Class ReminderTests
         RecordingScript.Executed.Clear()
 
         Dim main As FrmMain = MainWindow(folder)
+        ' An earlier reminder not yet opened: the popup still names this minute's event.
+        Dim reminded As IAppointmentCollection = CType(GetType(FrmMain).GetField("RemindCollection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main), IAppointmentCollection)
+        reminded.Add(otherDay)
         Run(main, "remind")
 
+        Assert.Equal("Due", GetType(FrmMain).GetField("PopupText", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main))
         Assert.True(due.Reminders(0).Reminded)
         Assert.False(otherMinute.Reminders(0).Reminded)
         Assert.False(otherDay.Reminders(0).Reminded)

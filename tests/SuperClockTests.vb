@@ -184,7 +184,9 @@ Public Class SuperClockTests
         Try
             Dim pop As Form = Application.OpenForms.OfType(Of scfrmMain)().Single()
             Dim area As Rectangle = Screen.PrimaryScreen.WorkingArea
-            ' Away from the corner it slides up, then hides; back at the corner it shows the next event.
+            ' It shows the next event from its first appearance.
+            Assert.Equal("Tray popup test event", pop.Controls("Label1").Text)
+            ' Away from the corner it slides up, then hides; back at the corner it comes up again.
             Cursor.Position = New Point(area.Width \ 2, area.Height \ 2)
             Dim until As Date = Date.Now.AddSeconds(15)
             For Each shown As Boolean In {False, True}
@@ -193,10 +195,10 @@ Public Class SuperClockTests
                 End While
             Next
             Cursor.Position = New Point(area.Width - 5, area.Height - 5)
-            While pop.Controls("Label1").Text <> "Tray popup test event" AndAlso Date.Now < until
+            While pop.Top >= area.Height AndAlso Date.Now < until
                 Application.DoEvents() : Threading.Thread.Sleep(10)
             End While
-            Assert.Equal("Tray popup test event", pop.Controls("Label1").Text)
+            Assert.InRange(pop.Top, 0, area.Height - 1)
             Assert.InRange(pop.Right, area.Width - 10, area.Width)
         Finally
             plugin.Dispose()

@@ -37,17 +37,23 @@ Public Class TodayViewTests
         Dim view As New TodayView.UserControl1
         Assert.Equal("Today all day - All Day Event", LabelOf(view, allday).Text)
         Assert.Null(LabelOf(view, tomorrow))
+        Dim early As Appointment = Appt(Date.Today.AddHours(23).AddMinutes(58), "Before the view is chosen")
+        Table().Add(early)
+        Assert.NotNull(LabelOf(view, early))
 
+        ' The startup view: chosen while the program starts, and chosen again later.
         Dim host As New ViewHost
         Dim state As LRConfig.Config.AppState = LRConfig.Config.ApplicationState
         Try
-            LRConfig.Config.ApplicationState = LRConfig.Config.AppState.Running
+            LRConfig.Config.ApplicationState = LRConfig.Config.AppState.Starting
+            view.Initialize(New Plugin.CCParams(host))
             view.Initialize(New Plugin.CCParams(host))
             Assert.Equal(view.Size, host.ClientSize)
 
             Dim later As Appointment = Appt(Date.Today.AddHours(23).AddMinutes(59), "Later today")
             Table().Add(later)
             Assert.Equal("Later today - " & Commons.TimeFormat(later.AppointmentDate), LabelOf(view, later).Text)
+            Assert.Equal(1, view.Controls.Cast(Of Control).Count(Function(c) c.Tag Is later))
             Assert.True(LabelOf(view, later).Top > LabelOf(view, allday).Top)
             Dim nextweek As Appointment = Appt(Date.Today.AddDays(7).AddHours(9), "Next week")
             Table().Add(nextweek)
@@ -61,6 +67,39 @@ Public Class TodayViewTests
         Finally
             LRConfig.Config.ApplicationState = state
         End Try
+    End Sub
+
+    ' Double-click today's occurrence of a series, Edit, then "Edit All": the series opens once,
+    ' with its reminder and contact once.
+    <Fact>
+    Public Sub EditOnAnOccurrenceOpensItsSeriesFilledOnce()
+        Dim series As Appointment = Appt(Date.Today.AddDays(-1).AddHours(23).AddMinutes(57), "Daily pill")
+        series.Reminders.Add(New Reminder(series.AppointmentDate.AddMinutes(-5)))
+        Dim c As New Contact
+        c.FirstName = "Bo"
+        series.Contacts.Add(c)
+        Dim r As New Repeat
+        r.IntervalType = RepeatType.Days
+        r.Interval = 1
+        r.StartDate = series.AppointmentDate
+        r.StopDate = Date.Today.AddDays(2)
+        series.Repeats.Add(r)
+        Table().Add(series)
+        Dim view As New TodayView.UserControl1
+        Dim occurrence As IAppointment = Table().DayIAC(Date.Today).Cast(Of IAppointment).First(Function(i) i.Description = "Daily pill")
+
+        Dim reminders As Integer = -1
+        Dim contacts As Integer = -1
+        ProgramTests.WhenOpen(Of Appointment_DetailsForm)(Sub(d) CoreTests.Find(Of Button)(d, "btnEdit").PerformClick())
+        ProgramTests.Answer("Yes")
+        ProgramTests.WhenOpen(Of AddAppointment)(Sub(f)
+                                                     reminders = CoreTests.Find(Of TreeView)(f, "treeReminders").Nodes.Count
+                                                     contacts = CoreTests.Find(Of ContactViewer)(f, "cntAdded").ListView.Items.Count
+                                                     CoreTests.Find(Of Button)(f, "btnCancel").PerformClick()
+                                                 End Sub)
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(LabelOf(view, occurrence), New Object() {EventArgs.Empty})
+        Assert.Equal(1, reminders)
+        Assert.Equal(1, contacts)
     End Sub
 
 End Class

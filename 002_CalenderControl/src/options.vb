@@ -21,13 +21,13 @@ Public Class options
     End Sub
 
     Private Sub btncancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btncancel.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub btnok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
         myc.drawBackimage = chkimage.Checked
 
-        Me.Dispose()
+        Me.Close()
     End Sub
 
 

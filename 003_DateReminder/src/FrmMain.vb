@@ -759,6 +759,8 @@ Public Class FrmMain
         ' Saved into the current skin's own directory.
         skinopt.Serialize(myskin.SkinDirectory.ToString & "\SkinConfig.xml")
 
+        ' Under Mono a tray icon left to the finalizer outlives the display connection.
+        Me.Notify.Dispose()
         Application.Exit()
     End Sub
 
@@ -896,8 +898,8 @@ Public Class FrmMain
         ' against the previous shutdown time, and the saved startup skin is applied.
         If LRConfig.Config.ApplicationState = LRConfig.Config.AppState.Starting Then
             checkmissedtime()
-            LRConfig.Config.ApplicationState = LRConfig.Config.AppState.Running
             myskin.SkinDirectory = New DirectoryInfo(Options.StartupSkin)
+            LRConfig.Config.ApplicationState = LRConfig.Config.AppState.Running
         End If
 
         ' Plugins receive the tick after the form has done its own idle, reminder and blink
@@ -1041,10 +1043,9 @@ Public Class FrmMain
                     ' RemindCollection.
                     If newreminds.Count = 1 Then
 
-                        ' Title and text come from the first entry of RemindCollection. That
-                        ' collection still holds reminders not yet opened through ShowDetails,
-                        ' so the entry shown can be older than this minute's reminder.
-                        Me.ShowPopup(Me.RemindCollection.Item(0).AppointmentType.Name, Me.RemindCollection.Item(0).Description)
+                        ' Title and text come from this minute's reminder, not from older
+                        ' unopened ones still in RemindCollection.
+                        Me.ShowPopup(newreminds.Item(0).AppointmentType.Name, newreminds.Item(0).Description)
 
                     ElseIf newreminds.Count > 1 Then
                         'MultipleAppointments

@@ -31,7 +31,8 @@ Inherits Skinning.Skin
             Try
                 Dim o As New Life_Runner.LROptions.SkinConfig
                 o.GetOptions()
-                o.Serialize(myfiles.ToString & "\SkinConfig.xml")
+                ' At start the options are the startup skin's, not those of the skin built first.
+                If LRConfig.Config.ApplicationState <> LRConfig.Config.AppState.Starting Then o.Serialize(myfiles.ToString & "\SkinConfig.xml")
 
                 myfiles = varSkinDirectory
                 myTitleBar.SkinImage = Image.FromFile(IO.Path.Combine(myfiles.FullName, "TitleBar.bmp"))

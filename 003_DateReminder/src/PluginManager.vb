@@ -108,6 +108,7 @@ Public Class PluginManager
 
                 If File.Exists(newloc) Then
                     MsgBox("This Plugin is alredy installed")
+                    Exit Sub
                 Else
                     File.Copy(d.FileName, newloc)
                 End If

@@ -36,6 +36,7 @@ Public Class AddAppointment
     End Function
     Public Function ShowDate(ByVal setdate As System.DateTime) As Life_Runner.Appointment_Classes.Appointment
         Me.dtpdate.Value = setdate
+        Me.dtpEndDate.Value = setdate
         Return ShowDate()
     End Function
     Public Sub EditDate(ByVal a As Appointment_Classes.IAppointment)  'edits an existing event - not a new event
@@ -76,15 +77,15 @@ Public Class AddAppointment
         Dim newap As Appointment_Classes.Appointment = Nothing
         Dim oldap As Appointment_Classes.IAppointment = a
         If a.IType Is GetType(Appointment_Classes.ShallowAppointment) Then
-            ' Yes re-enters EditDate with the series source, which shows the dialog and replaces
-            ' that source itself, so newap stays Nothing here and nothing is replaced twice.
+            ' Yes edits the series source on a new form, filled from the source alone, which shows
+            ' the dialog and replaces that source itself, so newap stays Nothing here.
             ' Cancel also leaves newap Nothing and changes nothing.
             Select Case MsgBox("Edit All Appointments in this series (Click no to edit just this appointment)?", MsgBoxStyle.YesNoCancel, "Edit Appointment")
                 Case MsgBoxResult.No
                     newap = ShowDate()
                 Case MsgBoxResult.Yes
                     oldap = CType(a, Appointment_Classes.ShallowAppointment).Source
-                    Me.EditDate(oldap)
+                    Call New AddAppointment().EditDate(oldap)
             End Select
         Else
             newap = ShowDate()
@@ -150,7 +151,8 @@ Public Class AddAppointment
             Dim tr As New Appointment_Classes.Repeat
             tr.StartDate = sc.AppointmentDate
             If Me.chkStop.Checked Then
-                tr.StopDate = dtpStop.Value
+                ' The stop date is a day: an occurrence at any time on it belongs to the series.
+                tr.StopDate = dtpStop.Value.Date.Add(New TimeSpan(23, 59, 59))
             Else
                 tr.StopDate = Nothing
             End If

@@ -56,9 +56,8 @@ Public Class ContactViewer
         End Sub
 
         Public Sub New(ByVal c As Contact)
+            MyBase.New(New String() {c.LastName, c.FirstName, c.City, c.HomePhone})
             mycontact = c
-            Dim items() As String = {c.LastName, c.FirstName, c.City, c.HomePhone}
-            Me.SubItems.AddRange(items)
         End Sub
 
     End Class

@@ -62,6 +62,8 @@ Public Class LRPlugin
 	Public Sub ShowPreview(ByVal sender As Object, ByVal pe As System.EventArgs) Handles mnuPreview.Click
 		Dim preview As New PrintPreviewDialog
 		preview.Document = PrintCalender
+		' Under Mono the document keeps the controller of its last use unless it is given anew.
+		PrintCalender.PrintController = New System.Drawing.Printing.StandardPrintController
 		Try
 			preview.ShowDialog()
 		Catch ex As Exception
@@ -74,6 +76,7 @@ Public Class LRPlugin
 		print.Document = PrintCalender
 
 		If print.ShowDialog = DialogResult.OK Then
+			PrintCalender.PrintController = New System.Drawing.Printing.StandardPrintController
 			PrintCalender.Print()
 		End If
 

@@ -39,13 +39,18 @@ Partial Public Class SkinnedForm
 
    End Sub
 
+   ' Size and place from before maximizing; Mono reports a maximized borderless form as Normal.
+   Private normalBounds As Rectangle
    Protected Sub ToggleMaximize(ByVal sender As Object, ByVal e As EventArgs)
-      If Me.WindowState = FormWindowState.Maximized Then
+      If Me.WindowState = FormWindowState.Maximized OrElse Not normalBounds.IsEmpty Then
          Me.WindowState = FormWindowState.Normal
+         Me.Bounds = normalBounds
+         normalBounds = Rectangle.Empty
          Exit Sub
       End If
 
       If Me.WindowState = FormWindowState.Normal Then
+         normalBounds = Me.Bounds
          Me.WindowState = FormWindowState.Maximized
 
       End If

@@ -13,6 +13,9 @@ Partial Public Class scfrmMain
         Me.Location = loc
         Trace.WriteLine(Me.Location)
         Me.BackColor = LROptions.Options.BackgroundColor
+        ' The first slide shows the next event too.
+        Dim appm As IAppointment = AppointmentLinker.Appointments.GetNextAppointment(Date.Now)
+        If Not appm Is Nothing Then Me.Label1.Text = appm.Description Else Me.Label1.Text = ""
         'Add any initialization after the InitializeComponent() call
 
         Me.TimerShow.Enabled = True

@@ -21,6 +21,7 @@ Public Class UserControl1
             ' Addnewappt ignores sender, so Nothing can be passed here.
             Addnewappt(Nothing, New IAppointmentEventArgs(a))
         Next
+        AddHandler AppointmentLinker.Appointments.NewAppointmentAdded, AddressOf Addnewappt
         'Add any initialization after the InitializeComponent() call
 
     End Sub
@@ -29,11 +30,9 @@ Public Class UserControl1
 
     Public Sub Initialize(ByVal params As CCParams) Implements IView.Initialize
         params.BaseForm.ClientSize = Me.Size
-        ' Outside the Running state no handlers are attached, so the clock and list stay as built.
-        If Config.ApplicationState = Config.AppState.Running Then
-            AddHandler params.BaseForm.SecondTimerTick, AddressOf tick
-            AddHandler AppointmentLinker.Appointments.NewAppointmentAdded, AddressOf Addnewappt
-        End If
+        ' The clock handler is attached once, however often the view is chosen.
+        RemoveHandler params.BaseForm.SecondTimerTick, AddressOf tick
+        AddHandler params.BaseForm.SecondTimerTick, AddressOf tick
     End Sub
 
     Public Sub PaintBackground() Implements IView.PaintBackground
@@ -119,10 +118,18 @@ Public Class UserControl1
         Me.Controls.Add(lab)
     End Sub
 
+    Private tempapp As IAppointment
     Private Sub labelDoubleclick(ByVal sender As Object, ByVal e As EventArgs)
         'show the appointment form
-        Dim f As New Appointment_DetailsForm(DirectCast(DirectCast(sender, SkinnedLabel).Tag, IAppointment))
+        tempapp = DirectCast(DirectCast(sender, SkinnedLabel).Tag, IAppointment)
+        Dim f As New Appointment_DetailsForm(tempapp)
+        AddHandler f.PrepareToEdit, AddressOf PrepareToEdit
         f.ShowDetails()
+    End Sub
+
+    Private Sub PrepareToEdit()
+        Dim frm As New AddAppointment
+        frm.EditDate(tempapp)
     End Sub
 
 #End Region

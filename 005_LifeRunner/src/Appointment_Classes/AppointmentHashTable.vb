@@ -258,18 +258,16 @@ Public Class AppointmentHashTable
     End Sub
     ''' <summary>
     ''' Only the start and stop dates of Repeats(0) decide which years are created. A start of 15
-    ''' June 2020 and a stop of 10 January 2023 create 2020, 2021 and 2022. Repetitions are then
+    ''' June 2020 and a stop of 10 January 2023 create 2020, 2021, 2022 and 2023. Repetitions are then
     ''' asked for month by month, in every existing year from the appointment's own year on.
     ''' </summary>
     Public Sub AddShallowAppts(ByVal a As Appointment)
         If a.Repeats.Count < 1 Then Exit Sub
-        Dim count As Date = a.Repeats(0).StartDate
-        While count < a.Repeats(0).StopDate
-            If YearNode(count.Year) Is Nothing Then
-                CreateYear(count.Year)
+        For count As Integer = a.Repeats(0).StartDate.Year To a.Repeats(0).StopDate.Year
+            If YearNode(count) Is Nothing Then
+                CreateYear(count)
             End If
-            count = count.AddYears(1)
-        End While
+        Next
 
         Dim i As NODE = HEAD
         While i IsNot Nothing
