@@ -132,12 +132,13 @@ Public Class CalenderControlTests
                 CType(view, Plugin.IView).PaintBackground()
                 Assert.Equal(Color.Red.ToArgb(), CType(g.BackgroundImage, Bitmap).GetPixel(g.Width \ 2, g.Height \ 2).ToArgb())
 
-                Dim dialog As New options(g)
-                dialog.Show()
-                Child(Of CheckBox)(dialog).Checked = False
-                CType(dialog.Controls("btnok"), Button).PerformClick()
+                ' Configure: the options dialog closes and the view drops its picture at once.
+                ProgramTests.WhenOpen(Of options)(Sub(d)
+                                                      Child(Of CheckBox)(d).Checked = False
+                                                      CType(d.Controls("btnok"), Button).PerformClick()
+                                                  End Sub)
+                CType(view, Plugin.IPlugin).SetOptions()
                 Assert.False(view.UseBackGroundImage)
-                CType(view, Plugin.IView).PaintBackground()
                 Assert.Null(g.BackgroundImage)
             End Using
         Finally

@@ -48,7 +48,10 @@ Public Class SkinMakerTests
             Next
 
             Using host As New Form
-                Dim skin As New Date_Reminder.LRSkin(New IO.DirectoryInfo(IO.Path.Combine(dir, "Skins", "First")), host)
+                ' The start applies the saved skin, First; Select Skin then changes to Second.
+                Dim first As New IO.DirectoryInfo(IO.Path.Combine(dir, "Skins", "First"))
+                Dim skin As New Date_Reminder.LRSkin(first, host)
+                skin.SkinDirectory = first
                 skin.SkinDirectory = New IO.DirectoryInfo(second)
                 Assert.Equal(Color.Red.ToArgb, CType(skin.TitleBar.CloseButton.SkinImage, Bitmap).GetPixel(40, 8).ToArgb)
                 ' The title bar is the Navy to Yellow gradient.

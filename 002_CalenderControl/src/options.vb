@@ -7,8 +7,7 @@ Public Class options
     Public Sub New(ByVal c As newgrid)
         Me.New()
         myc = c
-        ' drawBackimage is only read in recalcHeight, so a change shows after the sub heights
-        ' are next recalculated.
+        ' The plug-in repaints its background once this dialog closes.
         chkimage.Checked = myc.drawBackimage
     End Sub
     Private Sub New()

@@ -898,8 +898,8 @@ Public Class FrmMain
         ' against the previous shutdown time, and the saved startup skin is applied.
         If LRConfig.Config.ApplicationState = LRConfig.Config.AppState.Starting Then
             checkmissedtime()
-            myskin.SkinDirectory = New DirectoryInfo(Options.StartupSkin)
             LRConfig.Config.ApplicationState = LRConfig.Config.AppState.Running
+            myskin.SkinDirectory = New DirectoryInfo(Options.StartupSkin)
         End If
 
         ' Plugins receive the tick after the form has done its own idle, reminder and blink

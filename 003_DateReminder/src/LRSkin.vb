@@ -9,6 +9,7 @@ Inherits Skinning.Skin
     Private myfiles As DirectoryInfo
     Private myTitleBar As SkinnedTitleBar
     Private mymenu As SkinnedMenu
+    Private started As Boolean
 
     Public Sub New(ByVal files As DirectoryInfo, ByVal container As Form)
         myfiles = files
@@ -31,8 +32,9 @@ Inherits Skinning.Skin
             Try
                 Dim o As New Life_Runner.LROptions.SkinConfig
                 o.GetOptions()
-                ' At start the options are the startup skin's, not those of the skin built first.
-                If LRConfig.Config.ApplicationState <> LRConfig.Config.AppState.Starting Then o.Serialize(myfiles.ToString & "\SkinConfig.xml")
+                ' The first change applies the saved startup skin: the options in use are that skin's own.
+                o.Serialize(If(started, myfiles, varSkinDirectory).ToString & "\SkinConfig.xml")
+                started = True
 
                 myfiles = varSkinDirectory
                 myTitleBar.SkinImage = Image.FromFile(IO.Path.Combine(myfiles.FullName, "TitleBar.bmp"))

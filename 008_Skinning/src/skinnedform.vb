@@ -43,7 +43,10 @@ Partial Public Class SkinnedForm
    Private normalBounds As Rectangle
    Protected Sub ToggleMaximize(ByVal sender As Object, ByVal e As EventArgs)
       If Me.WindowState = FormWindowState.Maximized OrElse Not normalBounds.IsEmpty Then
+         ' Hidden and shown again, the window is let go by a window manager that maximized it.
+         Me.Hide()
          Me.WindowState = FormWindowState.Normal
+         Me.Show()
          Me.Bounds = normalBounds
          normalBounds = Rectangle.Empty
          Exit Sub

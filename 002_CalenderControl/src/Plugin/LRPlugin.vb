@@ -194,6 +194,7 @@ Namespace Plugin
         Private Sub plugin_SetOptions() Implements Life_Runner.Plugin.IPlugin.SetOptions
             Dim aa As New options(mycontrol)
             aa.ShowDialog()
+            Paintbackground()
         End Sub
 
         Private Sub LRPlugin_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged
