@@ -6,15 +6,15 @@ Imports Life_Runner
 ' The program (003): the licence path of Sub Main and the plug-in loading of the main window.
 Public Class ProgramTests
 
-    ' Runs action on the first tick that finds an open form of type T.
-    Friend Shared Sub WhenOpen(Of T As Form)(ByVal action As Action(Of T))
+    ' Runs action on the first tick that finds a visible open form that matches.
+    Private Shared Sub WhenShown(ByVal matches As Func(Of Form, Boolean), ByVal action As Action(Of Form))
         Dim tmr As New Timer
         tmr.Interval = 200
         AddHandler tmr.Tick, Sub()
                                  For Each f As Form In Application.OpenForms
-                                     If TypeOf f Is T AndAlso f.Visible Then
+                                     If f.Visible AndAlso matches(f) Then
                                          tmr.Stop()
-                                         action(CType(f, T))
+                                         action(f)
                                          Exit Sub
                                      End If
                                  Next
@@ -22,21 +22,14 @@ Public Class ProgramTests
         tmr.Start()
     End Sub
 
+    ' Runs action on the first tick that finds an open form of type T.
+    Friend Shared Sub WhenOpen(Of T As Form)(ByVal action As Action(Of T))
+        WhenShown(Function(f) TypeOf f Is T, Sub(f) action(CType(f, T)))
+    End Sub
+
     ' Clicks the button of that text on the next message box.
     Friend Shared Sub Answer(ByVal button As String)
-        Dim tmr As New Timer
-        tmr.Interval = 200
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms
-                                     Dim b As Button = TryCast(f.AcceptButton, Button)
-                                     If f.Visible AndAlso b IsNot Nothing AndAlso b.Text = button Then
-                                         tmr.Stop()
-                                         b.PerformClick()
-                                         Exit Sub
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
+        WhenShown(Function(f) TypeOf f.AcceptButton Is Button AndAlso CType(f.AcceptButton, Button).Text = button, Sub(f) f.AcceptButton.PerformClick())
     End Sub
 
     ' An install folder with the program's skin and art, as the build lays it out.
