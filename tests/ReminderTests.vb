@@ -58,6 +58,10 @@ Public Class ReminderTests
         GetType(FrmMain).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, Nothing)
     End Sub
 
+    Private Shared Function Field(ByVal main As FrmMain, ByVal name As String) As Object
+        Return GetType(FrmMain).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main)
+    End Function
+
     Private Shared Function Appt(ByVal table As AppointmentHashTable, ByVal text As String, ByVal remindAt As Date) As Appointment
         Dim a As New Appointment(remindAt.AddMinutes(30), text, "")
         a.AppointmentType = New DateType("Test")
@@ -83,11 +87,11 @@ Public Class ReminderTests
 
         Dim main As FrmMain = MainWindow(folder)
         ' An earlier reminder not yet opened: the popup still names this minute's event.
-        Dim reminded As IAppointmentCollection = CType(GetType(FrmMain).GetField("RemindCollection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main), IAppointmentCollection)
+        Dim reminded As IAppointmentCollection = CType(Field(main, "RemindCollection"), IAppointmentCollection)
         reminded.Add(otherDay)
         Run(main, "remind")
 
-        Assert.Equal("Due", GetType(FrmMain).GetField("PopupText", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main))
+        Assert.Equal("Due", Field(main, "PopupText"))
         Assert.True(due.Reminders(0).Reminded)
         Assert.False(otherMinute.Reminders(0).Reminded)
         Assert.False(otherDay.Reminders(0).Reminded)
@@ -110,7 +114,7 @@ Public Class ReminderTests
         Dim coming As Appointment = Appt(table, "Coming", Date.Now.AddHours(1))
 
         Dim main As FrmMain = MainWindow(folder)
-        Dim reminded As IAppointmentCollection = CType(GetType(FrmMain).GetField("RemindCollection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main), IAppointmentCollection)
+        Dim reminded As IAppointmentCollection = CType(Field(main, "RemindCollection"), IAppointmentCollection)
         Run(main, "checkmissedtime")
 
         Assert.Equal(1, reminded.Count)
