@@ -141,4 +141,132 @@ Public Class CoreTests
         Assert.Equal("Smith", ContactCollection.DeserializeContactCollection(Path.Combine(folder.FullName, "Contacts.xml"))(0).LastName)
     End Sub
 
+    <Fact>
+    Public Sub SorterSortsByAnyNegativeComparison()
+        Dim s As New Sorter
+        s.Comparer = Generic.Comparer(Of Integer).Create(Function(x, y) x - y)
+        Assert.Equal(New Object() {1, 2, 3, 5, 7, 9}, s.PerformMergeSort(New Object() {5, 3, 9, 1, 7, 2}))
+    End Sub
+
+    <Fact>
+    Public Sub RepeatsStepForwardSkipExceptionsAndSurviveConversion()
+        ' A rule that never steps forward gives nothing instead of looping for ever.
+        Dim still As New Repeat
+        still.StartDate = New Date(2034, 3, 1)
+        still.StopDate = New Date(2034, 4, 1)
+        Assert.Equal(0, still.FindRepeats(New Date(2034, 3, 1)).Count)
+        ' Without a stop date the Mondays go on into the months after the start.
+        Dim weekly As New Repeat
+        weekly.StartDate = New Date(2034, 3, 6, 10, 0, 0)
+        weekly.IntervalType = RepeatType.Weeks
+        weekly.Interval = 1
+        Assert.Equal(4, weekly.FindRepeats(New Date(2034, 4, 1)).Count)
+
+        ' Two equal rules give each Monday once; the event's own day and its exceptions get none.
+        Dim a As Appointment = Appt(New Date(2034, 3, 13, 10, 0, 0), "Gym")
+        a.RepeatExceptions.Add(New Date(2034, 3, 20))
+        weekly.StopDate = New Date(2034, 3, 31)
+        a.Repeats.Add(weekly)
+        a.Repeats.Add(weekly)
+        Dim found As New Generic.List(Of Date)
+        For Each r As IAppointment In a.FindRepetitions(New Date(2034, 3, 1))
+            found.Add(r.AppointmentDate)
+        Next
+        Assert.Equal(New Date() {New Date(2034, 3, 27, 10, 0, 0)}, found.ToArray())
+
+        ' An occurrence made an event of its own keeps its end and its reminder.
+        a.EndTime = New Date(2034, 3, 13, 11, 0, 0)
+        a.HasDuration = True
+        a.Reminders.Add(New Reminder(New Date(2034, 3, 13, 9, 45, 0)))
+        Dim alone As Appointment = New ShallowAppointment(a, New Date(2034, 3, 27)).ConvetToAppointment()
+        Assert.True(alone.HasDuration)
+        Assert.Equal(New Date(2034, 3, 27, 11, 0, 0), alone.EndTime)
+        Assert.Equal(New Date(2034, 3, 27, 9, 45, 0), alone.Reminders(0).RemindDate)
+    End Sub
+
+    <Fact>
+    Public Sub CollectionsFilesAndSearchesKeepAndReportTheirData()
+        Dim folder As DirectoryInfo = TempFolder()
+        ' Removed and added again, an event still leaves the collection when it is deleted.
+        Dim a As Appointment = Appt(New Date(2034, 6, 1, 8, 0, 0), "Again")
+        Table().Add(a)
+        Dim c As New IAppointmentCollection
+        c.Add(a)
+        c.Remove(a)
+        c.Add(a)
+        a.Dispose()
+        Assert.Equal(0, c.Count)
+
+        ' A save that fails does not stop the next one.
+        Dim saving As AppointmentHashTable = SavingTable(folder)
+        saving.SavePath = Path.Combine(folder.FullName, "missing")
+        Assert.ThrowsAny(Of IOException)(Sub() saving.SaveAppointments())
+        saving.SavePath = folder.FullName
+        saving.SaveAppointments()
+        saving.Save = False
+        Assert.True(File.Exists(Path.Combine(folder.FullName, "Appointments.xml")))
+
+        ' An export that cannot be written says so.
+        Dim export As New AppointmentCollection
+        Assert.ThrowsAny(Of IOException)(Sub() export.Serialize(Path.Combine(folder.FullName, "missing", "export.xml")))
+
+        ' A version 1.0 file is read by the old reader.
+        File.WriteAllText(Path.Combine(folder.FullName, "Old.xml"), "<Appointments><Appointment><Description>Old visit</Description>" &
+                          "<AppointmentDate>2034-02-03T09:00:00</AppointmentDate><AllDay>false</AllDay></Appointment></Appointments>")
+        Dim old As New AppointmentHashTable(folder.FullName, "Old.xml", False, True)
+        Assert.Equal("Old visit", old.DayIAC(2034, 2, 3)(0).Description)
+
+        ' A contact without the field, or a field Contact does not have, matches nothing.
+        Dim people As New ContactCollection
+        people.Add(New Contact)
+        Dim boston As New Contact
+        boston.City = "Boston"
+        people.Add(boston)
+        Assert.Same(boston, people.Search(ContactCollection.SearchField.City, "boston")(0))
+        Assert.Equal(1, people.Search(ContactCollection.SearchField.City, "boston").Count)
+        Assert.Equal(0, people.Search(ContactCollection.SearchField.Email, "ann@example.org").Count)
+    End Sub
+
+    <Fact>
+    Public Sub AddAppointmentCancelsByTheCloseBoxKeepsNoStopAndRemovesAScript()
+        Table()
+        ' Closing the window is not OK.
+        Dim closed As New AddAppointment
+        AddHandler closed.Shown, Sub()
+                                     Find(Of TextBox)(closed, "txtPerson").Text = "Not wanted"
+                                     closed.Close()
+                                 End Sub
+        Assert.Null(closed.ShowDate())
+
+        ' Editing a repeat without a stop date shows no stop date.
+        Dim open As Appointment = Appt(New Date(2034, 8, 7, 10, 0, 0), "Open ended")
+        Dim weekly As New Repeat
+        weekly.StartDate = open.AppointmentDate
+        weekly.IntervalType = RepeatType.Weeks
+        weekly.Interval = 1
+        open.Repeats.Add(weekly)
+        Dim edit As New AddAppointment
+        Dim stopShown As Boolean = True
+        AddHandler edit.Shown, Sub()
+                                   stopShown = Find(Of CheckBox)(edit, "chkStop").Checked
+                                   Find(Of Button)(edit, "btnCancel").PerformClick()
+                               End Sub
+        edit.EditDate(open)
+        Assert.False(stopShown)
+
+        ' Removing a script command takes it off its reminder.
+        Dim form As New AddAppointment
+        Dim reminder As New Reminder(New Date(2034, 8, 7, 9, 0, 0))
+        reminder.Scripts.Add(New Plugin.ScriptCommand("Recorder", "run"))
+        form.Show()
+        form.AddReminder(reminder)
+        Dim tree As TreeView = Find(Of TreeView)(form, "treeReminders")
+        CType(tree.Parent.Parent, TabControl).SelectedTab = CType(tree.Parent, TabPage)
+        tree.SelectedNode = tree.Nodes(0).Nodes(0)
+        Find(Of Button)(form, "btnRemoveReminder").PerformClick()
+        Assert.Equal(0, reminder.Scripts.Count)
+        Assert.Equal(0, tree.Nodes(0).Nodes.Count)
+        form.Dispose()
+    End Sub
+
 End Class

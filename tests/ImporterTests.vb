@@ -88,4 +88,18 @@ Public Class ImporterTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub CancelClosesTheImportAndExportDialogs()
+        For Each dialog As Form In New Form() {New UserControl1, New ExportForm}
+            Dim result As DialogResult = DialogResult.None
+            AddHandler dialog.Shown, Sub()
+                                         CType(dialog.Controls("btnCancel"), Button).PerformClick()
+                                         result = dialog.DialogResult
+                                         dialog.Close()
+                                     End Sub
+            dialog.ShowDialog()
+            Assert.Equal(DialogResult.Cancel, result)
+        Next
+    End Sub
+
 End Class

@@ -4,13 +4,9 @@ Imports Life_Runner.Appointment_Classes
 ' List View (004 List_View). Its events are in 2037, since the appointment table is shared.
 Public Class ListViewTests
 
-    ' The view fills its list on a thread of its own; wait until it has every appointment.
+    ' The view has every appointment in its list as soon as it is made.
     Private Shared Function Rows(ByVal view As List.List_View, ByVal count As Integer) As ListView
         Dim lst As ListView = CType(view.Controls("lstappts"), ListView)
-        Dim until As Date = Date.Now.AddSeconds(10)
-        While lst.Items.Count < count AndAlso Date.Now < until
-            Threading.Thread.Sleep(20)
-        End While
         Assert.Equal(count, lst.Items.Count)
         Return lst
     End Function

@@ -125,4 +125,50 @@ Public Class ReminderTests
         main.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub EachMinuteIsCheckedOnceAndWelcomeBackKeepsUnopenedReminders()
+        Dim folder As DirectoryInfo = ProgramTests.InstallFolder()
+        Dim table As AppointmentHashTable = CoreTests.SavingTable(folder)
+        table.Save = False
+        If Date.Now.Second >= 55 Or Date.Now.Second = 0 Then Threading.Thread.Sleep(6000)
+        Dim due As Appointment = Appt(table, "Due", Date.Now)
+        Dim older As Appointment = Appt(table, "Older", Date.Now.AddDays(-1))
+        Dim away As Appointment = Appt(table, "Away", Date.Now.AddHours(-1))
+
+        Dim main As FrmMain = MainWindow(folder)
+        Dim reminded As IAppointmentCollection = CType(Field(main, "RemindCollection"), IAppointmentCollection)
+        reminded.Add(older)
+        ' remind put this one in both while the user was away.
+        reminded.Add(away)
+        CType(Field(main, "IdleAppts"), IAppointmentCollection).Add(away)
+        LROptions.Options.IdleSeconds = 300
+        LROptions.Options.CurrentMode = LROptions.Options.Mode.Idle
+        GetType(FrmMain).GetField("prevpos", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(main, New Point(-5, -5))
+        ' The last minute checked was the one before, and the ticks fall past second 0.
+        GetType(FrmMain).GetField("remindedminute", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(main, (Date.Now.Minute + 59) Mod 60)
+        Dim tick As MethodInfo = GetType(FrmMain).GetMethod("SecondTimerTick", BindingFlags.NonPublic Or BindingFlags.Instance)
+        tick.Invoke(main, New Object() {main, EventArgs.Empty})
+        tick.Invoke(main, New Object() {main, EventArgs.Empty})
+
+        Assert.Same(reminded, Field(main, "RemindCollection"))
+        Assert.Equal(New IAppointment() {older, away, due}, reminded.Cast(Of IAppointment).ToArray())
+        LROptions.Options.IdleSeconds = -1
+        For Each a As Appointment In New Appointment() {due, older, away}
+            a.Dispose()
+        Next
+        main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub FullScreenGivesBackTheMenuBar()
+        Dim main As FrmMain = MainWindow(ProgramTests.InstallFolder())
+        Dim padding As Padding = main.Padding
+        main.ctxmnuFullScreen.PerformClick()
+        Assert.Equal(padding.Top - main.myskin.Menu.Height, main.Padding.Top)
+        main.ctxmnuFullScreen.PerformClick()
+        Assert.Same(main.myskin.Menu, main.Menu)
+        Assert.Equal(padding, main.Padding)
+        main.Dispose()
+    End Sub
+
 End Class

@@ -90,7 +90,11 @@ Public Class EventImporter
                 For Each j As Appointment In AppointmentLinker.Appointments.CoreAppointments
                     appt.Add(j)
                 Next
-                appt.Serialize(filename)
+                Try
+                    appt.Serialize(filename)
+                Catch ex As Exception
+                    MsgBox("The events could not be exported:" & ControlChars.CrLf & ex.Message, MsgBoxStyle.Exclamation, "Export Events")
+                End Try
             End If
         End If
 

@@ -64,6 +64,7 @@ Partial Class UserControl1
         '
         'btnCancel
         '
+        Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btnCancel.Location = New System.Drawing.Point(80, 88)
         Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.TabIndex = 4

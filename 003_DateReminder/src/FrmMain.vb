@@ -148,6 +148,8 @@ Public Class FrmMain
 
 
     Private _blinkindex As Integer = 0
+    ' The minute remind last checked; the minute the window is made in is not checked.
+    Private remindedminute As Integer = Date.Now.Minute
     Private WithEvents Task As New CustomUIControls.TaskbarNotifier
 
     Private TaskThread As Thread
@@ -697,9 +699,11 @@ Public Class FrmMain
 
     Private Sub ctxmnuFullScreen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ctxmnuFullScreen.Click
         If Me.ctxmnuFullScreen.Checked = True Then
-            ' zoomsize holds the size from before entering full screen.
+            ' zoomsize holds the size from before entering full screen. The menu bar comes back
+            ' with the room it takes.
             Me.Size = Me.zoomsize
             Me.WindowState = FormWindowState.Normal
+            Me.Menu = Me.myskin.Menu
             Me.ctxmnuFullScreen.Checked = False
         Else
             Me.zoomsize = Me.Size
@@ -864,11 +868,10 @@ Public Class FrmMain
                     Options.CurrentMode = Options.Mode.active
 
                     If Me.IdleAppts.Count > 0 Then
-                        ' From here RemindCollection and IdleAppts are the same object. The
-                        ' Clear in ShowDetails therefore empties IdleAppts too, and anything
-                        ' later added to RemindCollection also shows up in IdleAppts.
-                        Me.RemindCollection = Me.IdleAppts
+                        ' remind has put these in RemindCollection too, beside any older
+                        ' unopened ones; IdleAppts only counts them for this message.
                         Me.ShowPopup("Welcome Back", "You Missed " & Me.IdleAppts.Count.ToString & " Reminders While you were away.  Click here to view them.")
+                        Me.IdleAppts.Clear()
                     End If
 
                 End If
@@ -879,9 +882,10 @@ Public Class FrmMain
         End If
 
         Dim now As DateTime = Date.Now
-        ' remind only runs on a tick that falls in second 0 of a minute. Reminders are matched
-        ' by hour and minute only, so one check per minute covers them.
-        If now.Second = 0 Then
+        ' remind runs on the first tick of each new minute, wherever in it the tick falls.
+        ' Reminders are matched by hour and minute only, so one check per minute covers them.
+        If now.Minute <> remindedminute Then
+            remindedminute = now.Minute
             remind()
         End If
 

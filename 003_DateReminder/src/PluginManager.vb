@@ -78,6 +78,7 @@ Public Class PluginManager
             ' Only the status cell is refreshed here; a full Reload would drop the current
             ' selection.
             lstplugins.SelectedItems(0).SubItems(2).Text = _plugin.Status.ToString
+            lstplugins_SelectedIndexChanged(lstplugins, EventArgs.Empty)
         End If
     End Sub
 

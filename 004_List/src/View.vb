@@ -37,8 +37,8 @@ Partial Public Class List_View
         AddHandler Life_Runner.AppointmentLinker.Appointments.NewAppointmentAdded, AddressOf AddToList
 
 
-        Dim AddFirstThread As New Thread(AddressOf AddFirst)
-        AddFirstThread.Start()
+        ' The list is filled on the thread that makes the control and owns the list.
+        AddFirst()
 
         myfilter.Text = "Filter Events"
         MyDetails.AddControl(myfilter)

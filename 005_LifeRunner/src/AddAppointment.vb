@@ -15,7 +15,8 @@ Public Class AddAppointment
     End Sub
 
     'handles add event position calculation, closing etc.
-    Private mycancel As Boolean = False
+    ' Only OK clears it, so closing the window any other way cancels.
+    Private mycancel As Boolean = True
     Private Sub AddAppointment_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Populate the cboType
         cboType.DisplayMember = "Name"
@@ -70,6 +71,7 @@ Public Class AddAppointment
                 Me.chkRepeat.Checked = True
                 Me.numinterval.Value = a.Repeats(0).Interval
                 Me.lstrepeat.SelectedItem = a.Repeats(0).IntervalType.ToString
+                Me.chkStop.Checked = a.Repeats(0).StopDate <> Nothing
                 Me.dtpStop.Value = a.Repeats(0).StopDate
             Catch ex As Exception
             End Try
@@ -199,10 +201,11 @@ Public Class AddAppointment
         End If
 
         ' errors stays Nothing only while every check passes. Only then is the dialog closed, with
-        ' mycancel left False.
+        ' mycancel set False.
         If Not errors Is Nothing Then
             MsgBox(errors, MsgBoxStyle.Exclamation + MsgBoxStyle.OKOnly, "Input Errors")
         Else
+            mycancel = False
             Me.Close()
         End If
     End Sub
@@ -272,10 +275,13 @@ Public Class AddAppointment
             If .SelectedNode Is Nothing Then
                 Exit Sub
             Else
-                If Not .SelectedNode.Tag Is Nothing Then
+                If TypeOf .SelectedNode.Tag Is Appointment_Classes.Reminder Then
                     Me.tempreminders.Remove(CType(Me.treeReminders.SelectedNode.Tag, Appointment_Classes.Reminder))
+                ElseIf Not .SelectedNode.Tag Is Nothing Then
+                    ' A script command node: the command leaves its reminder, the parent node.
+                    CType(.SelectedNode.Parent.Tag, Appointment_Classes.Reminder).Scripts.Remove(CType(.SelectedNode.Tag, Life_Runner.Plugin.ScriptCommand))
                 End If
-                .Nodes.Remove(.SelectedNode)
+                .SelectedNode.Remove()
             End If
         End With
     End Sub

@@ -195,15 +195,16 @@ Public Class ContactCollection
         End Get
     End Property
     ''' <summary>
-    ''' Each SearchField name is looked up as a property of Contact by reflection, so a member works
-    ''' only where Contact has a property with exactly that name. Matching is on the whole value and
-    ''' ignores case, so "smith" finds "Smith" but not "Smithson". The result holds the same Contact
-    ''' objects.
+    ''' Each SearchField name is looked up as a property of Contact by reflection, so a member finds
+    ''' contacts only where Contact has a property with exactly that name. Matching is on the whole
+    ''' value and ignores case, so "smith" finds "Smith" but not "Smithson"; an unset value matches
+    ''' nothing but "". The result holds the same Contact objects.
     ''' </summary>
     Function Search(ByVal SearchProperty As SearchField, ByVal SearchString As String) As ContactCollection
         Dim mytotal As New ContactCollection
+        Dim field As Reflection.PropertyInfo = GetType(Contact).GetProperty(SearchProperty.ToString)
         For Each tmpcontact As Contact In MyBase.List
-            If CStr(tmpcontact.GetType.GetProperty(SearchProperty.ToString).GetValue(tmpcontact, Nothing)).ToUpper = SearchString.ToUpper Then
+            If field IsNot Nothing AndAlso UCase(CStr(field.GetValue(tmpcontact, Nothing))) = UCase(SearchString) Then
                 mytotal.Add(tmpcontact)
             End If
         Next

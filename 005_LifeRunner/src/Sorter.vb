@@ -15,8 +15,7 @@ Public Class Sorter
     End Property
 
     Public Function PerformMergeSort(ByVal list() As Object) As Object()
-        MergeSort(list, 0, list.Length - 1)
-        Dim result() As Object
+        Dim result() As Object = MergeSort(list, 0, list.Length - 1)
         Return result
     End Function
 
@@ -26,7 +25,7 @@ Public Class Sorter
     ''' </summary>
     Public Function MergeSort(ByVal list() As Object, ByVal low As Integer, ByVal high As Integer) As Object()
         If low = high Then
-            Return list
+            Return New Object() {list(low)}
         End If
 
         Dim lowerhalf(), upperhalf(), merged() As Object
@@ -35,12 +34,11 @@ Public Class Sorter
         lowerhalf = MergeSort(list, low, high - half - 1)
         upperhalf = MergeSort(list, high - half, high)
         li = 0
-        merged = New Object(lowerhalf.Length + upperhalf.Length) {}
+        merged = New Object(lowerhalf.Length + upperhalf.Length - 1) {}
 
-        Do While mi < merged.Length Or li < lowerhalf.Length Or ri < upperhalf.Length
-            ' Only a result of exactly -1 takes from the lower half; ties and any other value take
-            ' from the upper half.
-            If mycompare.Compare(lowerhalf(li), upperhalf(ri)) = -1 Then
+        Do While li < lowerhalf.Length And ri < upperhalf.Length
+            ' Only a negative result takes from the lower half; ties take from the upper half.
+            If mycompare.Compare(lowerhalf(li), upperhalf(ri)) < 0 Then
                 merged(mi) = lowerhalf(li)
                 li += 1
             Else
@@ -51,14 +49,14 @@ Public Class Sorter
         Loop
 
         Dim k As Integer
-        If li < lowerhalf.Length - 1 Then
+        If li < lowerhalf.Length Then
             For k = li To lowerhalf.Length - 1
-                merged(mi) = lowerhalf(li)
+                merged(mi) = lowerhalf(k)
                 mi += 1
             Next
         Else
             For k = ri To upperhalf.Length - 1
-                merged(mi) = upperhalf(ri)
+                merged(mi) = upperhalf(k)
                 mi += 1
             Next
         End If

@@ -424,6 +424,8 @@ Partial Public Class SkinnedForm
             MyBase.DockPadding.Top -= mymenu.Height
          End If
          mymenu = Value
+         ' Nothing takes the menu bar away.
+         If mymenu Is Nothing Then Exit Property
          myskin.Add(mymenu.SkinBase, True)
          If mytitlebar Is Nothing Then
             mymenu.Location = New System.Drawing.Point(0, 0)

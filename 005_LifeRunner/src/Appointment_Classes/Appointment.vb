@@ -224,9 +224,9 @@ Public Class Appointment
 
 
     ''' <summary>
-    ''' Dates from every Repeat are all kept, duplicates included, and none is checked against
-    ''' IsRepeatException here. Each date becomes a new ShallowAppointment that refers back to this
-    ''' appointment.
+    ''' Dates from every Repeat are gathered, a date given by several of them is kept once, and the
+    ''' appointment's own exceptions, its start day among them, are left out. Each date becomes a
+    ''' new ShallowAppointment that refers back to this appointment.
     ''' </summary>
     Public Function FindRepetitions(ByVal checkmonth As System.DateTime) As IAppointmentCollection
         Dim unfilteredDates As New DateTimeCollection
@@ -239,9 +239,10 @@ Public Class Appointment
                 unfilteredDates.Add(repeatDate)
             Next
         Next
+        FilterDates(unfilteredDates)
         Dim d As DateTime
         For Each d In unfilteredDates
-            filteredAppointments.Add(New ShallowAppointment(Me, d))
+            If Not IsRepeatException(d) Then filteredAppointments.Add(New ShallowAppointment(Me, d))
         Next
         Return filteredAppointments
     End Function

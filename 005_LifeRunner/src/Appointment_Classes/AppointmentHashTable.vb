@@ -338,8 +338,9 @@ Public Class AppointmentHashTable
     ''' <summary>
     ''' Does nothing when Save is False. wlock turns away a save started while another is running
     ''' instead of waiting for it. Only CoreAppointments is serialized, so shallow repetitions never
-    ''' reach the file. The XML is written to tempappts.xml in SavePath, then copied over the
-    ''' target, which is overwritten.
+    ''' reach the file. The XML is written to tempappts.xml in SavePath, closed, then copied over
+    ''' the target, which is overwritten. A serializer error is only traced; after any failed step
+    ''' the target stays as it was, and the next save is tried again.
     ''' </summary>
     Public Sub SaveAppointments()
         'save appointments of course if synch lock not set
@@ -350,20 +351,24 @@ Public Class AppointmentHashTable
             wlock = True
             Dim sx As New Xml.Serialization.XmlSerializer(GetType(AppointmentCollection))
             Trace.WriteLine("Saving appointments to " & mySavePath & "\" & myFileName)
-            Dim sfs As New FileStream(mySavePath & "\tempappts.xml", FileMode.Create)
+            Dim sfs As FileStream = Nothing
             Dim albatross As Integer = 0
             Try
-                sx.Serialize(sfs, CoreAppointments)
-            Catch e As Exception
-                Trace.WriteLine(e.ToString)
-                Trace.WriteLine("----------------------------------internal errror--------")
+                sfs = New FileStream(mySavePath & "\tempappts.xml", FileMode.Create)
+                Try
+                    sx.Serialize(sfs, CoreAppointments)
+                Catch e As Exception
+                    Trace.WriteLine(e.ToString)
+                    Trace.WriteLine("----------------------------------internal errror--------")
+                    Exit Sub
+                End Try
                 sfs.Close()
+                File.Copy(mySavePath & "\tempappts.xml", mySavePath & "\" & myFileName, True)
+                Trace.WriteLine(CoreAppointments.Count.ToString & " Appointments saved")
+            Finally
+                If sfs IsNot Nothing Then sfs.Close()
+                wlock = False
             End Try
-
-            File.Copy(mySavePath & "\tempappts.xml", mySavePath & "\" & myFileName, True)
-            Trace.WriteLine(CoreAppointments.Count.ToString & " Appointments saved")
-            sfs.Close()
-            wlock = False
 
         End If
 
@@ -426,6 +431,12 @@ Public Class AppointmentHashTable
     End Function
     Public Sub LoadOldAppointments()
         Dim xmldoc As New XmlDocument
+        Try
+            xmldoc.Load(SavePath & "\" & myFileName)
+        Catch e As XmlException
+            Trace.WriteLine(e.Message)
+            Exit Sub
+        End Try
         Dim j As New AppointmentCollection
         Dim mynode As XmlNode = xmldoc.DocumentElement
         Work(j, rstate.start, mynode)

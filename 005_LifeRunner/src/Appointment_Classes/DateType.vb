@@ -49,7 +49,9 @@ Namespace Appointment_Classes
         Name = dname
         ' Every constructor and SetPicture scales to 16x16 regardless of source size or aspect
         ' ratio. This matches the ImageList built in GetImageList.
-        myPicture = New Bitmap(Bitmap.FromFile(imagepath), 16, 16)
+        Using source As Image = Bitmap.FromFile(imagepath)
+            myPicture = New Bitmap(source, 16, 16)
+        End Using
     End Sub
 
     ''' <summary>
@@ -81,7 +83,9 @@ Namespace Appointment_Classes
     ''' </summary>
     ''' <param name="imagepath">full path of file</param>
     Public Sub SetPicture(ByVal imagepath As String)
-        SetPicture(Bitmap.FromFile(imagepath))
+        Using source As Image = Bitmap.FromFile(imagepath)
+            SetPicture(source)
+        End Using
     End Sub
 
     ''' <summary>

@@ -235,13 +235,22 @@ Partial Public Class ShallowAppointment
     End Sub
 
     ''' <summary>
-    ''' Every value is copied before Dispose, because Dispose clears MySource. Repeat objects are
-    ''' shared with the source, not copied.
+    ''' Every value is copied before Dispose, because Dispose clears MySource. Repeat objects,
+    ''' this occurrence's reminders and the contacts are shared, not copied.
     ''' </summary>
     Public Function ConvetToAppointment() As Appointment
         Dim a As New Appointment
         a.AllDay = Me.AllDay
         a.AppointmentDate = Me.AppointmentDate
+        ' The end is set while HasDuration is still False, which accepts any end.
+        a.EndTime = Me.EndTime
+        a.HasDuration = Me.HasDuration
+        For Each r As Reminder In Me.Reminders
+            a.Reminders.Add(r)
+        Next
+        For Each c As Contact In Me.Contacts
+            a.Contacts.Add(c)
+        Next
         a.AppointmentType = Me.AppointmentType
         ' Note and Description must not be Nothing, or Clone throws.
         a.Note = CStr(Me.Note.Clone)
@@ -348,10 +357,11 @@ Public Class IAppointmentCollection : Inherits CollectionBase
 
 #Region " Methods "
     ''' <summary>
-    ''' Binds first, so the appointment's Dispose will remove it from this collection.
+    ''' Binds first, so the appointment's Dispose will remove it from this collection. Bind is a
+    ''' toggle, so a binding left from an earlier Add, which Remove keeps, is made again.
     ''' </summary>
     Public Function Add(ByVal A As IAppointment) As Integer Implements IAC.Add
-        A.Bind(Me)
+        If Not A.Bind(Me) Then A.Bind(Me)
         Return MyBase.List.Add(A)
     End Function
 
@@ -449,17 +459,15 @@ End Class
 
 
     ''' <summary>
-    ''' Overwrites any existing file. Any failure is swallowed, so callers get no sign that nothing
-    ''' was written.
+    ''' Overwrites any existing file. A failure reaches the caller, with the file closed.
     ''' </summary>
     Public Sub Serialize(ByVal path As String)
+        Dim x As New System.Xml.Serialization.XmlSerializer(GetType(AppointmentCollection))
+        Dim f As New IO.FileStream(path, IO.FileMode.Create)
         Try
-            Dim x As New System.Xml.Serialization.XmlSerializer(GetType(AppointmentCollection))
-            Dim f As New IO.FileStream(path, IO.FileMode.Create)
             x.Serialize(f, Me)
+        Finally
             f.Close()
-        Catch ex As Exception
-
         End Try
     End Sub
 

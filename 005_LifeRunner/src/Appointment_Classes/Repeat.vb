@@ -112,9 +112,10 @@ Namespace Appointment_Classes
     End Function
 
     ''' <summary>
-    ''' Returns the occurrences in the month and year of Month. Stepping stops at StopDate, so a
-    ''' StopDate of Nothing yields an empty list. Monthly steps from the 31st clamp to a shorter
-    ''' month's last day, such as the 30th, and later steps stay on that day.
+    ''' Returns the occurrences in the month and year of Month. Stepping stops at StopDate, or
+    ''' without one (Nothing) at the end of that month. A rule that never steps forward (an
+    ''' IntervalType of None or an Interval below 1) yields an empty list. Monthly steps from the
+    ''' 31st clamp to a shorter month's last day, such as the 30th, and later steps stay on that day.
     ''' </summary>
     Public Function FindRepeats(ByVal Month As Date) As DateTimeCollection
         Dim daycount As Integer
@@ -126,7 +127,8 @@ Namespace Appointment_Classes
 
         Dim sd As New Date
         sd = Me.StartDate
-        Do While sd < Me.StopDate
+        If Me.IntervalType = RepeatType.None Or Me.Interval < 1 Then Return repeats
+        Do While sd < Me.StopDate Or (Me.StopDate = Nothing And sd < New Date(Month.Year, Month.Month, 1).AddMonths(1))
             ' Every step from the start is visited; the year and month test keeps only those in
             ' the requested month.
             If Me.InBounds(sd) And Not Me.IsRepeatException(sd) And sd.Year = Month.Year And sd.Month = Month.Month Then
