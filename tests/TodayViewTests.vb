@@ -64,6 +64,16 @@ Public Class TodayViewTests
             ' The table is shared with other tests, so the next event is whichever comes first after now.
             Dim upcoming As IAppointment = Table().GetNextAppointment(Date.Now)
             Assert.Equal("Next Event : " & upcoming.Description & " At : " & Commons.TimeFormat(upcoming.AppointmentDate), view.Controls("lblnext").Text)
+
+            ' Unloaded (disposed), the view hears neither new events nor the clock.
+            Dim lbldate As Control = view.Controls("lbldate")
+            view.Dispose()
+            lbldate.Text = ""
+            Dim gone As Appointment = Appt(Date.Today.AddHours(23).AddMinutes(59), "After unload")
+            Table().Add(gone)
+            host.Tick()
+            Assert.Null(LabelOf(view, gone))
+            Assert.Equal("", lbldate.Text)
         Finally
             LRConfig.Config.ApplicationState = state
         End Try

@@ -4,6 +4,9 @@ Partial Class UserControl1
     'UserControl overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
+            ' The view leaves the shared appointment table and the form's clock.
+            RemoveHandler Life_Runner.AppointmentLinker.Appointments.NewAppointmentAdded, AddressOf Addnewappt
+            If baseform IsNot Nothing Then RemoveHandler baseform.SecondTimerTick, AddressOf tick
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If

@@ -30,7 +30,8 @@ Public Class UserControl1
 
     Public Sub Initialize(ByVal params As CCParams) Implements IView.Initialize
         params.BaseForm.ClientSize = Me.Size
-        ' The clock handler is attached once, however often the view is chosen.
+        ' The clock handler is attached once, however often the view is chosen; Dispose removes it.
+        baseform = params.BaseForm
         RemoveHandler params.BaseForm.SecondTimerTick, AddressOf tick
         AddHandler params.BaseForm.SecondTimerTick, AddressOf tick
     End Sub
@@ -54,6 +55,7 @@ Public Class UserControl1
 #Region "members"
 
     Private last As Control
+    Private baseform As ILRControlForm
 
 
     Private Sub tick(ByVal sender As Object, ByVal e As EventArgs)
