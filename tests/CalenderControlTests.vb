@@ -55,6 +55,9 @@ Public Class CalenderControlTests
             ' 1 March 2031 is a Saturday: the 12th sits in row 2, column 3 (Wednesday).
             Assert.Equal(3, s.Left \ CInt(g.Width / 7))
             Assert.Equal(2, s.Top \ CInt(g.Height / 6))
+            ' The weekday header over the grid names its columns from Sunday on.
+            Dim days As String() = Child(Of daysofweek)(view).Controls.Cast(Of Control).OrderBy(Function(c) c.Left).Select(Function(c) c.Text).ToArray()
+            Assert.Equal(New String() {"Sunday", "Monday", "Tuesday", "Wednesday", "Thursday", "Friday", "Saturday"}, days)
 
             Dim b As Appointment = Appt(New Date(2031, 3, 20, 9, 0, 0), "Meeting")
             Dim other As Appointment = Appt(New Date(2031, 4, 2, 9, 0, 0), "Other month")

@@ -39,6 +39,7 @@ Partial Class daysofweek
         'lblSun
         '
         Me.lblSun.BackColor = System.Drawing.Color.Transparent
+        Me.lblSun.Location = New System.Drawing.Point(616, 0)
         Me.lblSun.Name = "lblSun"
         Me.lblSun.TabIndex = 0
         Me.lblSun.Text = "Saturday"
@@ -47,7 +48,7 @@ Partial Class daysofweek
         'lblMon
         '
         Me.lblMon.BackColor = System.Drawing.Color.Transparent
-        Me.lblMon.Location = New System.Drawing.Point(104, 0)
+        Me.lblMon.Location = New System.Drawing.Point(520, 0)
         Me.lblMon.Name = "lblMon"
         Me.lblMon.TabIndex = 1
         Me.lblMon.Text = "Friday"
@@ -56,7 +57,7 @@ Partial Class daysofweek
         'lblTues
         '
         Me.lblTues.BackColor = System.Drawing.Color.Transparent
-        Me.lblTues.Location = New System.Drawing.Point(208, 0)
+        Me.lblTues.Location = New System.Drawing.Point(416, 0)
         Me.lblTues.Name = "lblTues"
         Me.lblTues.TabIndex = 2
         Me.lblTues.Text = "Thursday"
@@ -74,7 +75,7 @@ Partial Class daysofweek
         'lblthurs
         '
         Me.lblthurs.BackColor = System.Drawing.Color.Transparent
-        Me.lblthurs.Location = New System.Drawing.Point(416, 0)
+        Me.lblthurs.Location = New System.Drawing.Point(208, 0)
         Me.lblthurs.Name = "lblthurs"
         Me.lblthurs.TabIndex = 4
         Me.lblthurs.Text = "Tuesday"
@@ -83,7 +84,7 @@ Partial Class daysofweek
         'lblFri
         '
         Me.lblFri.BackColor = System.Drawing.Color.Transparent
-        Me.lblFri.Location = New System.Drawing.Point(520, 0)
+        Me.lblFri.Location = New System.Drawing.Point(104, 0)
         Me.lblFri.Name = "lblFri"
         Me.lblFri.TabIndex = 5
         Me.lblFri.Text = "Monday"
@@ -92,7 +93,7 @@ Partial Class daysofweek
         'lblSat
         '
         Me.lblSat.BackColor = System.Drawing.Color.Transparent
-        Me.lblSat.Location = New System.Drawing.Point(616, 0)
+        Me.lblSat.Location = New System.Drawing.Point(0, 0)
         Me.lblSat.Name = "lblSat"
         Me.lblSat.TabIndex = 6
         Me.lblSat.Text = "Sunday"
