@@ -160,7 +160,7 @@ Partial Public Class CalenderGrid
                     AddHandler helper.SubItemAction, AddressOf subItemAction
                     helper.Location = New Point(Column(count), Row(counter))
                     helper.AutoScroll = True
-                    If counter = 5 Then
+                    If counter < 5 Then
                         helper.Size = New Size(ColumnWidth, RowHeight)
                     Else
                         helper.Width = ColumnWidth()
@@ -286,19 +286,16 @@ Partial Public Class CalenderGrid
 
     Public Sub LoadBackground(ByVal image As Drawing.Image)
         MyImage = image
-        Dim a As New Form
-        a.BackgroundImage = image
-        a.Show()
         PaintBitmap()
     End Sub
     ''' <summary>
-    ''' Each cell gets its own bitmap, cropped from a grid-sized bitmap at the cell's own
-    ''' position and size. The control is hidden while every cell is changed.
+    ''' Each cell gets its own bitmap, cropped from the background image scaled to the grid, at
+    ''' the cell's own position and size. The control is hidden while every cell is changed.
     ''' </summary>
     Private Sub PaintBitmap()
         BeginUpdate()
         Visible = False
-        Dim mybitmap As New Bitmap(Me.Size.Width, Size.Height)
+        Dim mybitmap As Bitmap = If(MyImage Is Nothing, New Bitmap(Me.Size.Width, Size.Height), New Bitmap(MyImage, Me.Size))
         Dim item As CalenderItem
         For Each item In Me.Controls
             If UseBackgroundImage Then
