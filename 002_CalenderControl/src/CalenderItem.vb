@@ -64,7 +64,11 @@ Partial Public Class CalenderItem
     End Sub
     Public Sub Reset()
         ' Clearing Controls also removes LblDay, so it is added back to keep the day label as
-        ' the first child.
+        ' the first child. The old sub items are disposed first, last first, since each leaves
+        ' Controls as it goes.
+        For i As Integer = Controls.Count - 1 To 0 Step -1
+            If Controls(i) IsNot LblDay Then Controls(i).Dispose()
+        Next
         Controls.Clear()
         mysubitems.Clear()
         Controls.Add(LblDay)
@@ -116,6 +120,7 @@ Partial Public Class CalenderItem
         ' grid lines.
         e.Graphics.DrawLine(pen, 0, 0, Width, 0)
         e.Graphics.DrawLine(pen, 0, 0, 0, Height)
+        pen.Dispose()
     End Sub
     Protected Overrides Sub OnResize(ByVal e As System.EventArgs)
         Dim c As Control
