@@ -47,9 +47,11 @@ Public Class MultiBase
 #End Region
 
     Private Sub MultiBase_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
-        ' The image is read from the options path on every paint; Image.FromFile throws if that
-        ' file is missing or is not an image.
-        e.Graphics.DrawImage(Image.FromFile(LROptions.Options.BackgroundImagePath), New Rectangle(0, 0, Me.Width, Me.Size.Height / 2))
+        ' The image is read from the options path on every paint and released after it; Image.FromFile
+        ' throws if that file is missing or is not an image.
+        Using img As Image = Image.FromFile(LROptions.Options.BackgroundImagePath)
+            e.Graphics.DrawImage(img, New Rectangle(0, 0, Me.Width, Me.Size.Height / 2))
+        End Using
     End Sub
 #Region " IView Methods"
 
