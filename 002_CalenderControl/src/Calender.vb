@@ -118,18 +118,22 @@ Public Class newgrid
         If redrawing = False And MyBase.DesignMode = False Then
             Dim month As Integer = 0
             Dim day As Integer = 0
+            Dim mybrush As New SolidBrush(LROptions.Options.TextColor)
 
             Dim counter As Integer = 0
             day = 0
             For counter = 0 To 5
                 For month = 0 To 6
-                    g.DrawString(items.Item(day).Number, myfont, New SolidBrush(LROptions.Options.TextColor), Column(month) + 3, Row(counter) + 3)
+                    g.DrawString(items.Item(day).Number, myfont, mybrush, Column(month) + 3, Row(counter) + 3)
                     day += 1
                 Next
             Next
+            mybrush.Dispose()
 
 
         End If
+        myfont.Dispose()
+        mypen.Dispose()
     End Sub
 
     Public Sub ChangeDate(ByVal newdate As Date)
@@ -146,6 +150,9 @@ Public Class newgrid
         ' again at the end.
         Me.Hide()
         items.Clear()
+        For i As Integer = Controls.Count - 1 To 0 Step -1
+            Controls(i).Dispose()
+        Next
         Me.Controls.Clear()
         redrawing = True
         Dim c As CalendarItem
@@ -277,6 +284,7 @@ Public Class newgrid
                     g = Graphics.FromImage(img)
                     g.DrawImage(Me.BackgroundImage, 0, 0, New Rectangle(s2.Location.X, s2.Location.Y, s2.Width, s2.Height), GraphicsUnit.Pixel)
 
+                    If s2.BackgroundImage IsNot Nothing Then s2.BackgroundImage.Dispose()
                     s2.BackgroundImage = img
                     g.Dispose()
                 End If

@@ -47,7 +47,9 @@ Namespace Plugin
                         ' cut from it. With 600x480, Top 16 and Bottom 40, the grid gets
                         ' (0,16,600,424), the weekday header gets (0,0,width,16) and the bottom
                         ' strip gets (0,440,600,40).
-                        Dim thumb As Image = New Bitmap(System.Drawing.Image.FromFile(Life_Runner.LROptions.Options.BackgroundImagePath), Me.Size)
+                        Dim source As Image = System.Drawing.Image.FromFile(Life_Runner.LROptions.Options.BackgroundImagePath)
+                        Dim thumb As Image = New Bitmap(source, Me.Size)
+                        source.Dispose()
 
                         Dim clr As Bitmap = New Bitmap(mycontrol.Width, mycontrol.Height)
 
@@ -62,6 +64,7 @@ Namespace Plugin
 
 
 
+                        If mycontrol.BackgroundImage IsNot Nothing Then mycontrol.BackgroundImage.Dispose()
                         mycontrol.BackgroundImage = clr
                         mycontrol.RedrawSubs()
                         ' The header sits in the top padding, so its piece starts at the image
@@ -70,14 +73,17 @@ Namespace Plugin
                         gh = Graphics.FromImage(cld)
                         gh.DrawImage(thumb, 0, 0, New Rectangle(0, 0, Daysofweek1.Width, Daysofweek1.Height), GraphicsUnit.Pixel)
 
+                        If Daysofweek1.BackgroundImage IsNot Nothing Then Daysofweek1.BackgroundImage.Dispose()
                         Daysofweek1.BackgroundImage = cld
                         gh.Dispose()
                         ' This strip is not given to any child control. LRPlugin_Paint draws it
                         ' under the status label and date picker.
+                        If PaintImage IsNot Nothing Then PaintImage.Dispose()
                         PaintImage = New Bitmap(Me.Width, Me.DockPadding.Bottom)
                         gh = Graphics.FromImage(PaintImage)
                         gh.DrawImage(thumb, 0, 0, New Rectangle(0, Me.Height - Me.DockPadding.Bottom, Me.Width, Me.DockPadding.Bottom), GraphicsUnit.Pixel)
                         gh.Dispose()
+                        thumb.Dispose()
 
 
                         Me.Refresh()
