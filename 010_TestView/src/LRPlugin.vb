@@ -52,12 +52,17 @@ Partial Public Class LRPlugin
                 Try
                     Dim bb As Bitmap
                     ' The image is scaled to the panel, then drawn onto a fresh bitmap of the same
-                    ' size.
-                    bb = New Bitmap(System.Drawing.Image.FromFile _
-                            (Life_Runner.LROptions.Options.BackgroundImagePath), .Size)
+                    ' size, which replaces the old background; everything else is released.
+                    Using img As Image = System.Drawing.Image.FromFile _
+                            (Life_Runner.LROptions.Options.BackgroundImagePath)
+                        bb = New Bitmap(img, .Size)
+                    End Using
                     b = New Bitmap(.Width, .Height)
                     g = Graphics.FromImage(b)
                     g.DrawImage(bb, New Point(0, 0))
+                    g.Dispose()
+                    bb.Dispose()
+                    If .BackgroundImage IsNot Nothing Then .BackgroundImage.Dispose()
                     .BackgroundImage = b
                 Catch
                 End Try

@@ -74,9 +74,11 @@ Public Class SuperMiniMode
     End Sub
 
     Public Sub PaintBackground() Implements Life_Runner.Plugin.IView.PaintBackground
-        ' The background image is scaled to the calendar's size.
-        Dim img As New Bitmap(System.Drawing.Image.FromFile _
-            (Life_Runner.LROptions.Options.BackgroundImagePath), mycontrol.Size)
+        ' The background image is scaled to the calendar's size; the loaded file is released.
+        Dim source As Image = System.Drawing.Image.FromFile(Life_Runner.LROptions.Options.BackgroundImagePath)
+        Dim img As New Bitmap(source, mycontrol.Size)
+        source.Dispose()
+        If mycontrol.BackgroundImage IsNot Nothing Then mycontrol.BackgroundImage.Dispose()
         mycontrol.BackgroundImage = img
     End Sub
 
