@@ -69,4 +69,34 @@ Public Class SkinMakerTests
         End Try
     End Sub
 
+    ' A user presses End on a slider.
+    Private Shared Sub PressEnd(ByVal bar As Control)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bar, New Object() {New KeyEventArgs(Keys.End)})
+    End Sub
+
+    <Fact>
+    Public Sub SlidersReportTheNewColourWithItsAlphaUpToFullIntensity()
+        Using f As New Form
+            Dim tint As New RGBPicker With {.Alpha = True}
+            Dim plain As New RGBPicker
+            plain.Left = 100
+            f.Controls.AddRange(New Control() {tint, plain})
+            f.Show()
+            Dim got As New List(Of Color)
+            AddHandler tint.ColorChanged, Sub(sender, e) got.Add(e.Color)
+            AddHandler plain.ColorChanged, Sub(sender, e) got.Add(e.Color)
+            ' A half-transparent colour keeps its alpha.
+            tint.Color = Color.FromArgb(128, 10, 20, 30)
+            Assert.Equal(Color.FromArgb(128, 10, 20, 30), tint.Color)
+            got.Clear()
+            PressEnd(tint.Controls("hsRed"))
+            Assert.Equal(New Color() {Color.FromArgb(128, 255, 20, 30)}, got)
+            Assert.Equal(got(0), tint.Color)
+            ' A picker without alpha gives opaque colours.
+            got.Clear()
+            PressEnd(plain.Controls("hsGreen"))
+            Assert.Equal(New Color() {Color.FromArgb(255, 0, 255, 0)}, got)
+        End Using
+    End Sub
+
 End Class

@@ -44,7 +44,8 @@ Partial Class RGBPicker
         '
         Me.hsRed.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.hsRed.Location = New System.Drawing.Point(8, 72)
-        Me.hsRed.Maximum = 255
+        ' A user reaches Maximum - LargeChange + 1, which is 255.
+        Me.hsRed.Maximum = 264
         Me.hsRed.Name = "hsRed"
         Me.hsRed.TabIndex = 3
         '
@@ -62,7 +63,7 @@ Partial Class RGBPicker
         '
         Me.hsGreen.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.hsGreen.Location = New System.Drawing.Point(8, 120)
-        Me.hsGreen.Maximum = 255
+        Me.hsGreen.Maximum = 264
         Me.hsGreen.Name = "hsGreen"
         Me.hsGreen.TabIndex = 5
         '
@@ -80,7 +81,7 @@ Partial Class RGBPicker
         '
         Me.HsBlue.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.HsBlue.Location = New System.Drawing.Point(8, 168)
-        Me.HsBlue.Maximum = 255
+        Me.HsBlue.Maximum = 264
         Me.HsBlue.Name = "HsBlue"
         Me.HsBlue.TabIndex = 7
         '
@@ -96,7 +97,7 @@ Partial Class RGBPicker
         'hsAlpha
         '
         Me.hsAlpha.Location = New System.Drawing.Point(8, 24)
-        Me.hsAlpha.Maximum = 255
+        Me.hsAlpha.Maximum = 264
         Me.hsAlpha.Name = "hsAlpha"
         Me.hsAlpha.TabIndex = 9
         '

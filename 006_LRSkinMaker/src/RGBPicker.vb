@@ -2,6 +2,8 @@ Public Class RGBPicker
 
     Public Sub New()
         InitializeComponent()
+        ' Hides the alpha slider and pins it at 255 until Alpha is set True.
+        Alpha = False
     End Sub
 
     Public Class ColorChangedEventArgs
@@ -48,24 +50,25 @@ Public Class RGBPicker
         Set(ByVal Value As System.Drawing.Color)
             mycolor = Value
             ' Each assignment that moves a slider raises ColorChanged, so one set can raise up to
-            ' three events and leave mycolor rebuilt with alpha 255.
-            Me.HsBlue.Value = mycolor.B
-            Me.hsGreen.Value = mycolor.G
-            Me.hsRed.Value = mycolor.R
+            ' four events. Only a picker that shows alpha takes the colour's alpha.
+            If myalpha Then Me.hsAlpha.Value = Value.A
+            Me.HsBlue.Value = Value.B
+            Me.hsGreen.Value = Value.G
+            Me.hsRed.Value = Value.R
         End Set
     End Property
     ''' <summary>
-    ''' Changes made in code always report opaque colours; only user scrolling uses the alpha
-    ''' slider.
+    ''' Every slider change, in code or by the user, reports the sliders' colour; the alpha slider
+    ''' is pinned at 255 while Alpha is False.
     ''' </summary>
-    Private Sub HsBlue_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HsBlue.ValueChanged, hsGreen.ValueChanged, hsRed.ValueChanged
-        ' Raised before mycolor updates, so handlers reading Color see the previous colour.
-        RaiseEvent ColorChanged(Me, New ColorChangedEventArgs(System.Drawing.Color.FromArgb(255, Me.hsRed.Value, Me.hsGreen.Value, Me.HsBlue.Value)))
-        mycolor = System.Drawing.Color.FromArgb(255, Me.hsRed.Value, Me.hsGreen.Value, Me.HsBlue.Value)
+    Private Sub HsBlue_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HsBlue.ValueChanged, hsGreen.ValueChanged, hsRed.ValueChanged, hsAlpha.ValueChanged
+        ' mycolor updates first, so handlers reading Color see the new colour.
+        mycolor = System.Drawing.Color.FromArgb(Me.hsAlpha.Value, Me.hsRed.Value, Me.hsGreen.Value, Me.HsBlue.Value)
+        RaiseEvent ColorChanged(Me, New ColorChangedEventArgs(mycolor))
     End Sub
     Private Sub HsBlue_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HsBlue.Scroll, hsGreen.Scroll, hsRed.Scroll, hsAlpha.Scroll
-        RaiseEvent ColorChanged(Me, New ColorChangedEventArgs(System.Drawing.Color.FromArgb(Me.hsAlpha.Value, Me.hsRed.Value, Me.hsGreen.Value, Me.HsBlue.Value)))
-        mycolor = System.Drawing.Color.FromArgb(Me.hsAlpha.Value, Me.hsRed.Value, Me.hsGreen.Value, Me.HsBlue.Value)
+        ' Scroll comes before the slider takes its new value; setting it here raises ValueChanged.
+        CType(sender, HScrollBar).Value = e.NewValue
     End Sub
 
     Private Sub Label4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label4.Click
