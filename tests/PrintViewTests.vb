@@ -37,6 +37,10 @@ Public Class PrintViewTests
         Dim a As New Appointment(New Date(2034, 3, 15, 8, 0, 0), "Checkup", "")
         a.AppointmentType = New DateType(icon, "Test")
         AppointmentLinker.Appointments.Add(a)
+        ' The 29th holds a description too long for its cell at any font size.
+        Dim longer As New Appointment(New Date(2034, 3, 29, 9, 0, 0), String.Concat(Enumerable.Repeat("Quarterly planning review with the team ", 12)), "")
+        longer.AppointmentType = a.AppointmentType
+        AppointmentLinker.Appointments.Add(longer)
 
         Dim dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
         Dim oldback As String = LROptions.Options.BackgroundImagePath
@@ -66,6 +70,14 @@ Public Class PrintViewTests
             Dim text As Boolean = False
             For x As Integer = 480 To 600
                 For y As Integer = 322 To 336
+                    If p.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then text = True
+                Next
+            Next
+            Assert.True(text)
+            ' The 29th (row 4, column 3) shows its text in the smallest font.
+            text = False
+            For x As Integer = 480 To 600
+                For y As Integer = 520 To 540
                     If p.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then text = True
                 Next
             Next

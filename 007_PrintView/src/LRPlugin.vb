@@ -128,7 +128,9 @@ Public Class LRPlugin
 		Next
 
 		If [global].PrintBack = True Then
-			g.DrawImage(System.Drawing.Image.FromFile(LROptions.Options.BackgroundImagePath), e.MarginBounds.Left, e.MarginBounds.Top + 50, w, h)
+			Using back As Image = System.Drawing.Image.FromFile(LROptions.Options.BackgroundImagePath)
+				g.DrawImage(back, e.MarginBounds.Left, e.MarginBounds.Top + 50, w, h)
+			End Using
 		End If
 		' The counter sc walks the 42 items built by CreateGrid in the same row-by-row order.
 		For row = 0 To 5
@@ -155,12 +157,12 @@ Public Class LRPlugin
 							s += a.Description & vbCrLf
 						Next
 						' Starting at 10 points, the font shrinks by one point at a time until
-						' every description fits in the cell below the day number.
+						' every description fits in the cell below the day number, or it is at 1 point.
 						Do
 							C1 = New Font("Arial", fontheight)
 							sz = g.MeasureString(s, C1)
 							fontheight = fontheight - 1
-						Loop While sz.Height > rect.Height Or sz.Width > rect.Width - fontheight - 5
+						Loop While (sz.Height > rect.Height Or sz.Width > rect.Width - fontheight - 5) And fontheight > 0
 						Dim sizeI As SizeF = g.MeasureString(s, New Font("Arial", 10, GraphicsUnit.Point), New SizeF(rc.Width, rc.Height))
 						Dim iconloc As Point = New Drawing.Point(rect.Left, rect.Top)
 						Dim p As Point = iconloc
