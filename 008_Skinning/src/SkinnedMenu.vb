@@ -106,7 +106,8 @@ Public Class SkinnedMenu
     Public Sub OnButtonDown(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim here As Button = CType(sender, Button)
 
-        here.ContextMenu.Show(here, New Point(here.Location.X, here.Location.Y + here.Height))
+        ' The point is in the button's own coordinates: just below its bottom-left corner.
+        here.ContextMenu.Show(here, New Point(0, here.Height))
 
     End Sub
 
@@ -202,14 +203,19 @@ Public Class SkinnedMenu
             For xindex = 0 To mimage.Width - 1
                 pixelcolor = mimage.GetPixel(xindex, yindex)
                 If pixelcolor.Equals(Color.FromArgb(255, 255, 0, 255)) Then
-                    grafix.DrawLine(New Pen(Color.FromArgb(1, 255, 0, 255)), xindex, yindex, xindex, yindex)
+                    Using p As New Pen(Color.FromArgb(1, 255, 0, 255))
+                        grafix.DrawLine(p, xindex, yindex, xindex, yindex)
+                    End Using
                 Else
-                    grafix.DrawLine(New Pen(mimage.GetPixel(xindex, yindex)), xindex, yindex, xindex, yindex)
+                    Using p As New Pen(mimage.GetPixel(xindex, yindex))
+                        grafix.DrawLine(p, xindex, yindex, xindex, yindex)
+                    End Using
 
                 End If
             Next
 
         Next
+        grafix.Dispose()
         Return retbmp
     End Function
     Private mybordercolor As Color

@@ -162,12 +162,12 @@ Public Class SkinnedMenuItem
 
 
     ''' <summary>
-    ''' The index counts positions in the list's own button order, and the list is reset so it takes
-    ''' up the new entry.
+    ''' Like AddSkinnedMenuItem, but at index in both MenuItems and the list.
     ''' </summary>
     Public Sub InsertSkinnedMenuitem(ByVal index As Integer, ByVal s As SkinnedMenuItem)
-        mylist.mybuttons.Insert(index, s)
-        mylist.Reset()
+        s.ItemBehavior = Behavior.MenuItem
+        mysubitems.Insert(index, s)
+        mylist.InsertSkinnedMenuItem(index, s)
     End Sub
     Public Sub RemoveSkinnedMenuItem(ByVal item As SkinnedMenuItem)
         mysubitems.Remove(item)

@@ -117,6 +117,9 @@ Public Class SkinnedMenuList
         Reset()
     End Sub
     Public Sub InsertSkinnedMenuItem(ByVal index As Integer, ByVal m As SkinnedMenuItem)
+        ' Added first for its container form and handlers, then moved to index.
+        AddSkinnedMenuItem(m)
+        mybuttons.Remove(m)
         mybuttons.Insert(index, m)
         Reset()
     End Sub

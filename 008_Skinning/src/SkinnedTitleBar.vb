@@ -115,7 +115,9 @@ Public Class SkinnedTitleBar
         MyBase.OnPaint(e)
         If myicon IsNot Nothing Then e.Graphics.DrawIcon(myicon, New Rectangle(2, 2, 16, 16))
         ' The caption starts at x=20, just past the 16-pixel icon drawn at x=2.
-        e.Graphics.DrawString(Me.text, New Font("Arial", 16, 0, GraphicsUnit.Pixel), New SolidBrush(Me.ForeColor), 20, 2)
+        Using f As New Font("Arial", 16, 0, GraphicsUnit.Pixel), b As New SolidBrush(Me.ForeColor)
+            e.Graphics.DrawString(Me.text, f, b, 20, 2)
+        End Using
     End Sub
     Public Overrides Property BackColor() As Color Implements ISkinnable.BackColor
         Get

@@ -334,7 +334,9 @@ Friend Class testc
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
         MyBase.OnPaint(e)
         ' Each of the four fields must be 0-255, or FromArgb throws ArgumentException.
-        e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(alpha, red, green, blue)), e.ClipRectangle)
+        Using b As New SolidBrush(Color.FromArgb(alpha, red, green, blue))
+            e.Graphics.FillRectangle(b, e.ClipRectangle)
+        End Using
     End Sub
 End Class
 

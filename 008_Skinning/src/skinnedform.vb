@@ -31,6 +31,9 @@ Partial Public Class SkinnedForm
       Dim newmenu As New Skinning.SkinnedMenu(Me)
       Me.Menu = newmenu
 
+      ' The resize timer's ticks run on this form's thread, which alone may size the form.
+      TimerResize.SynchronizingObject = Me
+
       ' resize mainpanel
       Me.mainpanel.Size = New Drawing.Size(MyBase.ClientSize.Width - MyBase.DockPadding.Left - MyBase.DockPadding.Right, MyBase.ClientSize.Height - MyBase.DockPadding.Top - MyBase.DockPadding.Bottom)
       ' move control
@@ -158,9 +161,9 @@ Partial Public Class SkinnedForm
          ' The final size is applied before resizecontrols, so the layout uses the size the user
          ' released at.
          Me.Size = Rsize
+         ' resizecontrols raises DoneResizing.
          resizecontrols()
 
-         RaiseEvent DoneResizing(Me, New EventArgs())
 
          Trace.WriteLine("done resizing")
       End If
