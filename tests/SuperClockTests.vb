@@ -91,6 +91,10 @@ Public Class SuperClockTests
         Assert.Equal("me@x.test you@y.test cc@z.test Reminder", String.Join(" ", mails.Single().From, mails(0).To, mails(0).CarbonCopy, mails(0).Subject))
         Assert.StartsWith("Life Runner Reminder" & vbCrLf & "Event Catagory - Health" & vbCrLf & "Description - Dentist", mails(0).Message)
         Assert.Contains("Note - Bring card" & vbCrLf & vbCrLf & "See you", mails(0).Message)
+        ' Mail to each contact needs no To.
+        setup.Controls("txtTo").Text = ""
+        CType(setup.Controls("chkcontacts"), CheckBox).Checked = True
+        Assert.EndsWith("|True", setup.GetCommand().Arguements)
     End Sub
 
     <Fact>
@@ -105,6 +109,9 @@ Public Class SuperClockTests
         Assert.Equal("bob@y.test Hi Bob me@x.test", String.Join(" ", mails(1).To, mails(1).Subject, mails(1).From))
         Assert.Null(mails(1).CarbonCopy)
         Assert.StartsWith("Dear Bob Lee," & vbCrLf & "see you" & vbCrLf, mails(1).Message)
+        ' A message that starts with a new line.
+        command = New ScriptCommand(a, "Email Sender", "me@x.test|||Hi|" & vbLf & "see you|False|True")
+        Assert.StartsWith(vbCrLf & "see you", New EmailSender().CreateMailMessage(command)(0).Message)
     End Sub
 
     Private Class HostForm
@@ -140,6 +147,11 @@ Public Class SuperClockTests
                 Next
                 Assert.InRange(inked, 50, 3000)
             End Using
+            ' Squeezed to a sliver, it still paints.
+            view.ViewControl.Size = New Size(8, 4)
+            Using shot As New Bitmap(8, 4)
+                view.ViewControl.DrawToBitmap(shot, New Rectangle(0, 0, 8, 4))
+            End Using
         Finally
             LROptions.Options.BackgroundImagePath = oldpath
             File.Delete(bgfile)
@@ -163,6 +175,8 @@ Public Class SuperClockTests
             setup.Controls("txtfile").Text = target
             Dim command As ScriptCommand = setup.GetCommand()
             Assert.Equal(script.Name, command.Name)
+            ' The script's own GetCommand reads the same setup.
+            Assert.Equal(target, script.GetCommand(Nothing).Arguements)
             script.PendingCommands.Add(command)
             script.Execute()
             Assert.Equal(0, script.PendingCommands.Count)
@@ -203,6 +217,21 @@ Public Class SuperClockTests
         Finally
             plugin.Dispose()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClockOptionsShowsTheCurrentSettingsAndKeepsTheirFont()
+        Dim current As New ClockOptions.Results With {.ShowCountdown = True, .showDate = True}
+        Dim f As New ClockOptions
+        Dim shown As Boolean = False
+        AddHandler f.Shown, Sub()
+                                shown = CType(f.Controls.Find("RadioButton2", True)(0), RadioButton).Checked AndAlso CType(f.Controls.Find("chkdate", True)(0), CheckBox).Checked
+                                CType(f.Controls.Find("btnok", True)(0), Button).PerformClick()
+                            End Sub
+        Assert.Equal(DialogResult.OK, f.ShowDialog(current))
+        Assert.True(shown)
+        Assert.True(f.CurrentResults.ShowCountdown)
+        Assert.Same(current.DisplayFont, f.CurrentResults.DisplayFont)
     End Sub
 
 End Class

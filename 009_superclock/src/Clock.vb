@@ -27,12 +27,14 @@ Imports System.Drawing.Drawing2D
         Dim myfontsize As SizeF
         ' Measures a fixed sample instead of the current time, so the font size does not change
         ' from one second to the next. Starting at 200, the size drops by 2 until the sample fits
-        ' both the control's width and its height.
+        ' both the control's width and its height, or it is at 2.
         Do
             fontsize -= 2
+            Dim oldfont As Font = myfont
             myfont = New Font(myfont.FontFamily, fontsize)
+            oldfont.Dispose()
             myfontsize = pe.Graphics.MeasureString("88:88:88 MM", myfont)
-        Loop While myfontsize.Width > MyBase.Width Or myfontsize.Height > MyBase.Height
+        Loop While (myfontsize.Width > MyBase.Width Or myfontsize.Height > MyBase.Height) And fontsize > 2
 
         ' Centres the text vertically and starts it at x = 0. For example, a height of 150 and a
         ' text height of 60 give y = 45.
@@ -84,8 +86,9 @@ Imports System.Drawing.Drawing2D
     Protected Overrides Sub OnPaintBackground(ByVal pevent As System.Windows.Forms.PaintEventArgs)
 
         ' Reloads the background image and scales it to the control's current size on every paint.
-        Dim bm As New Bitmap(Bitmap.FromFile(LROptions.Options.BackgroundImagePath), MyBase.Size)
-        pevent.Graphics.DrawImage(bm, 0, 0)
+        Using img As Image = Bitmap.FromFile(LROptions.Options.BackgroundImagePath), bm As New Bitmap(img, MyBase.Size)
+            pevent.Graphics.DrawImage(bm, 0, 0)
+        End Using
 
     End Sub
 End Class

@@ -14,11 +14,15 @@ Partial Public Class ClockOptions
     Private myresult As DialogResult
     Private mysettings As Results
     ''' <summary>
-    ''' Returns the value set by the OK or Cancel handler. If the form closes another way, myresult
-    ''' stays at its default, DialogResult.None.
+    ''' Shows current, then returns the value set by the OK or Cancel handler. If the form closes
+    ''' another way, myresult stays at its default, DialogResult.None.
     ''' </summary>
     Public Overloads Function ShowDialog(ByVal current As Results) As System.Windows.Forms.DialogResult
-
+        mysettings = current
+        rdoShowTime.Checked = Not current.ShowCountdown
+        RadioButton2.Checked = current.ShowCountdown
+        chkdate.Checked = current.showDate
+        chknext.Checked = current.ShowEvent
         MyBase.ShowDialog()
         Return myresult
     End Function
@@ -42,21 +46,20 @@ Partial Public Class ClockOptions
         ' Countdown is on whenever Current Time is not checked, which means the second radio
         ' button is selected.
         fom.ShowCountdown = Not (rdoShowTime.Checked)
-        ' Keeps the font from the current settings, so CurrentResults must be set before OK is
-        ' pressed.
+        ' Keeps the font from the current settings.
         fom.DisplayFont = mysettings.DisplayFont
         fom.showDate = chkdate.Checked
         fom.ShowEvent = chknext.Checked
 
         mysettings = fom
         myresult = DialogResult.OK
-        Me.Dispose()
+        Me.Close()
 
     End Sub
 
     Private Sub btncancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncancel.Click
         myresult = DialogResult.Cancel
-        Me.Dispose()
+        Me.Close()
     End Sub
 
 End Class

@@ -141,7 +141,7 @@ Public Class EmailSender
                     myoutput.Append(c)
 
                 End If
-            ElseIf c = vbLf AndAlso Not message.Chars(i - 1) = vbCr Then
+            ElseIf c = vbLf AndAlso (i = 0 OrElse Not message.Chars(i - 1) = vbCr) Then
                 ' Turns a bare LF into CRLF, the line ending mail expects.
                 System.Diagnostics.Trace.WriteLine("found bare line feed character - fixing")
                 myoutput.Append(vbCrLf)

@@ -51,8 +51,9 @@ Public Class FileOpener
 
     Public ReadOnly Property SetupControl() As Life_Runner.Plugin.ScriptOptionControl Implements Life_Runner.Plugin.IScript.SetupControl
         Get
-            ' Builds a new Setup on each read, separate from mycontrol, which GetCommand reads.
-            Return New Setup
+            ' Builds a new Setup on each read and keeps it as mycontrol, which GetCommand reads.
+            mycontrol = New Setup
+            Return mycontrol
         End Get
     End Property
 

@@ -24,10 +24,11 @@ Public Class MakeMail
         Dim error_msg As String
         Dim info As New StringBuilder
         If txtFrom.Text = "" Then error_msg &= "Field 'From' cannot be blank " & vbNewLine
-        If txtTo.Text = "" Then error_msg &= "Field 'To' cannot be blank " & vbNewLine
+        ' Mail to each contact goes to the contacts' addresses, so To is checked only without it.
+        If txtTo.Text = "" And Not chkcontacts.Checked Then error_msg &= "Field 'To' cannot be blank " & vbNewLine
         If txtSubject.Text = "" Then error_msg &= "Field 'Subject' cannot be blank " & vbNewLine
         ' The only address check is that an "@" appears somewhere, so "a@b" passes.
-        If Me.txtTo.Text.LastIndexOf("@") = -1 Then error_msg &= "The email address in field 'To' does not appear to be valid" & vbNewLine
+        If Me.txtTo.Text.LastIndexOf("@") = -1 And Not chkcontacts.Checked Then error_msg &= "The email address in field 'To' does not appear to be valid" & vbNewLine
         If error_msg <> "" Then
             MsgBox(error_msg, MsgBoxStyle.Exclamation, "Input Errors")
             Return Nothing

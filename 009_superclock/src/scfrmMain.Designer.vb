@@ -67,6 +67,7 @@ Partial Public Class scfrmMain
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.BackColor = System.Drawing.Color.DodgerBlue
         Me.ClientSize = New System.Drawing.Size(304, 32)
+        Me.ContextMenu = Me.mnutray
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.Button1, Me.Label1})
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Name = "scfrmMain"
