@@ -62,6 +62,12 @@ Public Class SkinMakerTests
                 Assert.Equal(before.Backgroundcolor.ToArgb, LROptions.Options.BackgroundColor.ToArgb)
                 Assert.Equal(IO.Path.Combine(second, "back.bmp"), LROptions.Options.BackgroundImagePath)
             End Using
+            ' Made again over the skin in use, keeping its background, Second is saved whole.
+            ProgramTests.Answer("Yes")
+            MakeSkin("Second", Color.Red, Color.Orange, LROptions.Options.BackgroundImagePath)
+            Dim again As New LROptions.SkinConfig
+            again.Deserialize(IO.Path.Combine(second, "SkinConfig.xml"))
+            Assert.Equal(Color.Orange.ToArgb, again.Textcolor.ToArgb)
         Finally
             LRConfig.Config.CurrentConfig.ExecDirectory = exec
             before.SetOptions()

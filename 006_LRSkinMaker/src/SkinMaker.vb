@@ -94,23 +94,27 @@ Public Class SkinMaker
         tintColor = Rgbbuttons.Color
         TintImage(mBitmap, tintColor)
         mBitmap.Save(folder & "close.bmp")
+        mBitmap.Dispose()
 
         mBitmap = New Bitmap(IO.Path.Combine(skinDirectory, "Blank", "minimize.bmp"))
         TintImage(mBitmap, tintColor)
         mBitmap.Save(folder & "minimize.bmp")
+        mBitmap.Dispose()
 
         mBitmap = New Bitmap(IO.Path.Combine(skinDirectory, "Blank", "maximize.bmp"))
         TintImage(mBitmap, tintColor)
         mBitmap.Save(folder & "maximize.bmp")
+        mBitmap.Dispose()
 
         ' Both bars are saved from the same gradient.
         PictureBox2.Image.Save(folder & "TitleBar.bmp")
         PictureBox2.Image.Save(folder & "MenuBar.bmp")
 
-        ' If no background image has been chosen, the one in use is copied.
+        ' If no background image has been chosen, the one in use is copied, unless it already is
+        ' this skin's own.
         Dim t_fileinfo As New System.IO.FileInfo(mLROptions.BackgroundImagePath)
         Dim newpath As String = folder & t_fileinfo.Name
-        System.IO.File.Copy(mLROptions.BackgroundImagePath, newpath, True)
+        If t_fileinfo.FullName <> New System.IO.FileInfo(newpath).FullName Then System.IO.File.Copy(mLROptions.BackgroundImagePath, newpath, True)
         ' Points the settings at the copy in the skin folder before they are serialized.
         mLROptions.BackgroundImagePath = newpath
 
