@@ -75,13 +75,7 @@ Public Class PrintViewTests
             Next
             Assert.True(text)
             ' The 29th (row 4, column 3) shows its text in the smallest font.
-            text = False
-            For x As Integer = 480 To 600
-                For y As Integer = 520 To 540
-                    If p.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then text = True
-                Next
-            Next
-            Assert.True(text)
+            Assert.True(Enumerable.Range(480, 121).Any(Function(x) Enumerable.Range(520, 21).Any(Function(y) p.GetPixel(x, y).ToArgb <> Color.White.ToArgb)))
 
             ' Another month's page leaves that cell empty.
             PrintSetup(New Date(2034, 4, 1), False, False)
