@@ -37,6 +37,10 @@ Public Class PrintViewTests
         Dim a As New Appointment(New Date(2034, 3, 15, 8, 0, 0), "Checkup", "")
         a.AppointmentType = New DateType(icon, "Test")
         AppointmentLinker.Appointments.Add(a)
+        ' The 29th holds a description too long for its cell at any font size.
+        Dim longer As New Appointment(New Date(2034, 3, 29, 9, 0, 0), String.Concat(Enumerable.Repeat("Quarterly planning review with the team ", 12)), "")
+        longer.AppointmentType = a.AppointmentType
+        AppointmentLinker.Appointments.Add(longer)
 
         Dim dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
         Dim oldback As String = LROptions.Options.BackgroundImagePath
@@ -70,6 +74,8 @@ Public Class PrintViewTests
                 Next
             Next
             Assert.True(text)
+            ' The 29th (row 4, column 3) shows its text in the smallest font.
+            Assert.True(Enumerable.Range(480, 121).Any(Function(x) Enumerable.Range(520, 21).Any(Function(y) p.GetPixel(x, y).ToArgb <> Color.White.ToArgb)))
 
             ' Another month's page leaves that cell empty.
             PrintSetup(New Date(2034, 4, 1), False, False)
