@@ -57,6 +57,8 @@ Public Class ProgramTests
         LRConfig.Config.CurrentConfig = New LRConfig.ConfigClass
         LRConfig.Config.CurrentConfig.ExecDirectory = folder
         LRConfig.Config.SerializeCurrentConfig()
+        ' The program's table was made when Mono first met MainModule, maybe for another folder.
+        MainModule.myAppointments.SavePath = folder.FullName
 
         ' Sub Main: the licence call refuses, so the Unregistered dialog shows the days left;
         ' Register Now is not paid, so the dialog stays; Exit ends the program.
