@@ -128,7 +128,8 @@ Namespace Appointment_Classes
         Dim sd As New Date
         sd = Me.StartDate
         If Me.IntervalType = RepeatType.None Or Me.Interval < 1 Then Return repeats
-        Do While sd < Me.StopDate Or (Me.StopDate = Nothing And sd < New Date(Month.Year, Month.Month, 1).AddMonths(1))
+        Dim nextmonth As Date = New Date(Month.Year, Month.Month, 1).AddMonths(1)
+        Do While sd < Me.StopDate Or (Me.StopDate = Nothing And sd < nextmonth)
             ' Every step from the start is visited; the year and month test keeps only those in
             ' the requested month.
             If Me.InBounds(sd) And Not Me.IsRepeatException(sd) And sd.Year = Month.Year And sd.Month = Month.Month Then
