@@ -81,7 +81,7 @@ Partial Public Class SkinnedForm
       End If
    End Sub
 
-   Private Sub FrmMain_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Deactivate
+   Private Sub SkinnedForm_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Deactivate
       ' Clears a drag that never got its mouse-up, so the timer stops resizing once the window
       ' loses focus.
       resizing = False
@@ -91,7 +91,7 @@ Partial Public Class SkinnedForm
    Dim mousepos As mouselocation = mouselocation.None
    Dim resizing As Boolean = False
 
-   Private Sub FrmMain_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseEnter
+   Private Sub SkinnedForm_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseEnter
       ' The edge zone is frozen while a drag is in progress, so the resize direction cannot change
       ' mid-drag.
       If resizing Then
@@ -147,7 +147,7 @@ Partial Public Class SkinnedForm
       Return MousePosition.X < Me.Location.X + MyBase.DockPadding.Left
    End Function
 
-   Private Sub FrmMain_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
+   Private Sub SkinnedForm_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
       If e.Button = Windows.Forms.MouseButtons.Left Then
          ' The timer sets Rsize only on the edges it handles; elsewhere the size stays as it is.
          Rsize = Me.Size
@@ -228,7 +228,7 @@ Partial Public Class SkinnedForm
       End If
    End Sub
 
-   Private Sub FrmMain_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseLeave
+   Private Sub SkinnedForm_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseLeave
       If resizing Then
          Exit Sub
       End If
@@ -279,9 +279,9 @@ Partial Public Class SkinnedForm
 
    End Sub
 
-   Private Sub FrmMain_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+   Private Sub SkinnedForm_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
       ' Re-evaluates the edge zone on every move; the event arguments are not used.
-      FrmMain_MouseEnter(Me, Nothing)
+      SkinnedForm_MouseEnter(Me, Nothing)
    End Sub
 
 
