@@ -56,7 +56,7 @@ Public Class SkinnedMenuList
             myhighlightcolor = Value
         End Set
     End Property
-    Private Sub SkinnedMenuBar_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub SkinnedMenuList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
     ''' <summary>
     ''' Re-lays out every item from mybuttons. It passes create False so handlers are not attached
