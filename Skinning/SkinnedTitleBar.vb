@@ -13,7 +13,7 @@ Public Class SkinnedTitleBar
     ''' <summary>
     ''' A blank bitmap so that GetPic has an image to stretch before any skin is set.
     ''' </summary>
-    Private myfile As Bitmap = New Bitmap(10, 10)
+    Private myimage As Bitmap = New Bitmap(10, 10)
     Private myicon As Icon
     Private myskin As New Skin
 
@@ -40,15 +40,15 @@ Public Class SkinnedTitleBar
     ''' </summary>
     Sub New(ByVal skinfile As System.String)
         Me.New()
-        myfile = System.Drawing.Image.FromFile(skinfile)
+        myimage = System.Drawing.Image.FromFile(skinfile)
     End Sub
 
     Property SkinImage() As System.Drawing.Image Implements ISkinnedItem.SkinImage
         Get
-            Return myfile
+            Return myimage
         End Get
         Set(ByVal Value As System.Drawing.Image)
-            myfile = Value
+            myimage = Value
             Me.BackgroundImage = GetPic()
         End Set
     End Property
@@ -60,7 +60,7 @@ Public Class SkinnedTitleBar
         Try
             Dim bi As New Bitmap(Me.Width, 20)
             Dim g As Graphics = Graphics.FromImage(bi)
-            g.DrawImage(myfile, New Rectangle(0, 0, Me.Width, 20))
+            g.DrawImage(myimage, New Rectangle(0, 0, Me.Width, 20))
             g.Dispose()
             Return bi
         Catch
