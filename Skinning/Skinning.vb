@@ -225,8 +225,8 @@ Public Class Skin : Inherits ISkinnibleCollection
     ''' </summary>
     Private Shared Function Getname(ByVal s As ISkinnable) As String
         Try
-            Dim S_ As Control = CType(s, Control)
-            Return S_.GetType().ToString & " - " & S_.Text
+            Dim ctl As Control = CType(s, Control)
+            Return ctl.GetType().ToString & " - " & ctl.Text
         Catch ex As Exception
             Return s.GetType.ToString()
         End Try
