@@ -148,7 +148,7 @@ Public Class SkinnedMenu
                 m.ShowList()
             End If
         End If
-        Me.currentclick = CType(sender, SkinnedMenuItem)
+        Me.currentclick = m
 
     End Sub
     Public Sub StartClick(ByVal sender As Object, ByVal e As EventArgs)
