@@ -10,7 +10,7 @@ Public Class SkinnedMenuList
     ''' Every added item, in display order. Reset rebuilds the visible controls from this list, so
     ''' insert and remove only take effect through it.
     ''' </summary>
-    Friend mybuttons As New SkinnedMenuItemCollection
+    Friend myitems As New SkinnedMenuItemCollection
     Private myhighlightcolor As Color
     Private myhighlighttextcolor As Color
     Private mybordercolor As Color
@@ -59,7 +59,7 @@ Public Class SkinnedMenuList
     Private Sub SkinnedMenuList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
     ''' <summary>
-    ''' Re-lays out every item from mybuttons. It passes create False so handlers are not attached
+    ''' Re-lays out every item from myitems. It passes create False so handlers are not attached
     ''' twice and items are not added to the list again.
     ''' </summary>
     Friend Sub Reset()
@@ -68,7 +68,7 @@ Public Class SkinnedMenuList
         maxwidth = Nothing
         Me.Width = 2
         Me.Height = 2
-        For Each b As SkinnedMenuItem In mybuttons
+        For Each b As SkinnedMenuItem In myitems
             Me.Add(b, False)
         Next
     End Sub
@@ -104,7 +104,7 @@ Public Class SkinnedMenuList
         '=========
         myskin.Add(m.SkinBase, True)
         m.Font = Me.Font
-        If create Then mybuttons.Add(m)
+        If create Then myitems.Add(m)
         Me.Controls.Add(m)
         last = m
         m.Refresh()
@@ -113,14 +113,14 @@ Public Class SkinnedMenuList
         Me.ClientSize = New Size(Me.ClientSize.Width, Me.ClientSize.Height + m.Height)
     End Sub
     Public Sub RemoveSkinnedMenuItem(ByVal m As SkinnedMenuItem)
-        mybuttons.Remove(m)
+        myitems.Remove(m)
         Reset()
     End Sub
     Public Sub InsertSkinnedMenuItem(ByVal index As Integer, ByVal m As SkinnedMenuItem)
         ' Added first for its container form and handlers, then moved to index.
         AddSkinnedMenuItem(m)
-        mybuttons.Remove(m)
-        mybuttons.Insert(index, m)
+        myitems.Remove(m)
+        myitems.Insert(index, m)
         Reset()
     End Sub
     ''' <summary>
