@@ -31,13 +31,13 @@ Public Class SkinnedLabel
          MyBase.ForeColor = Value
       End Set
    End Property
-   Dim myhightlightcolor As System.Drawing.Color
+   Dim myhighlightcolor As System.Drawing.Color
    Property [HighLightColor]() As System.Drawing.Color Implements ISkinnable.HighLightColor
       Get
-         Return myhightlightcolor
+         Return myhighlightcolor
       End Get
       Set(ByVal Value As System.Drawing.Color)
-         myhightlightcolor = Value
+         myhighlightcolor = Value
       End Set
    End Property
    Dim myhtextcolor As System.Drawing.Color
@@ -73,7 +73,7 @@ Public Class SkinnedLabel
    Protected Overrides Sub OnPaint(ByVal e As Windows.Forms.PaintEventArgs)
       If highlighted Then
          ' The fill is drawn before the base paint so the text appears on top of it.
-         e.Graphics.FillRectangle(New SolidBrush(myhightlightcolor), New Rectangle(0, 0, Me.Width, Me.Height))
+         e.Graphics.FillRectangle(New SolidBrush(myhighlightcolor), New Rectangle(0, 0, Me.Width, Me.Height))
       End If
       MyBase.OnPaint(e)
    End Sub
