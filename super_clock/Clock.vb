@@ -22,7 +22,6 @@ Imports System.Drawing.Drawing2D
 
         MyBase.OnPaint(pe)
         Dim mytime As Date = Date.Now
-        Dim mygraph As System.Drawing.Graphics
         Dim fontsize As Integer = 200
         Dim myfontsize As SizeF
         ' Measures a fixed sample instead of the current time, so the font size does not change
@@ -40,7 +39,6 @@ Imports System.Drawing.Drawing2D
         ' text height of 60 give y = 45.
         pe.Graphics.DrawString(Format(mytime, "hh:mm:ss tt"), myfont, _
                            New System.Drawing.SolidBrush(LROptions.Options.TextColor), 0, (MyBase.Height - (myfontsize.Height)) / 2)
-        mygraph = pe.Graphics()
 
     End Sub
 
@@ -68,10 +66,8 @@ Imports System.Drawing.Drawing2D
         Dim mydiag As New FontDialog
         mydiag.ShowColor = False
         mydiag.ShowEffects = False
-        Dim f As System.Windows.Forms.DialogResult = mydiag.ShowDialog
-        ' 1 is DialogResult.OK. OnPaint rebuilds the font at a computed size, so only the chosen
-        ' family carries over.
-        If f = 1 Then
+        ' OnPaint rebuilds the font at a computed size, so only the chosen family carries over.
+        If mydiag.ShowDialog = DialogResult.OK Then
             myfont = mydiag.Font
         End If
 
