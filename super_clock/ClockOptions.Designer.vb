@@ -14,7 +14,7 @@ Partial Class ClockOptions
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoCountdown As System.Windows.Forms.RadioButton
     Friend WithEvents btnok As System.Windows.Forms.Button
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents btncancel As System.Windows.Forms.Button
@@ -28,7 +28,7 @@ Partial Class ClockOptions
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.rdoShowTime = New System.Windows.Forms.RadioButton
-        Me.RadioButton2 = New System.Windows.Forms.RadioButton
+        Me.rdoCountdown = New System.Windows.Forms.RadioButton
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.chkdate = New System.Windows.Forms.CheckBox
         Me.chknext = New System.Windows.Forms.CheckBox
@@ -47,17 +47,17 @@ Partial Class ClockOptions
         Me.rdoShowTime.TabStop = True
         Me.rdoShowTime.Text = "Current Time"
         '
-        'RadioButton2
+        'rdoCountdown
         '
-        Me.RadioButton2.Location = New System.Drawing.Point(8, 48)
-        Me.RadioButton2.Name = "RadioButton2"
-        Me.RadioButton2.Size = New System.Drawing.Size(152, 24)
-        Me.RadioButton2.TabIndex = 1
-        Me.RadioButton2.Text = "Countdown to next Event"
+        Me.rdoCountdown.Location = New System.Drawing.Point(8, 48)
+        Me.rdoCountdown.Name = "rdoCountdown"
+        Me.rdoCountdown.Size = New System.Drawing.Size(152, 24)
+        Me.rdoCountdown.TabIndex = 1
+        Me.rdoCountdown.Text = "Countdown to next Event"
         '
         'GroupBox1
         '
-        Me.GroupBox1.Controls.AddRange(New System.Windows.Forms.Control() {Me.RadioButton2, Me.rdoShowTime})
+        Me.GroupBox1.Controls.AddRange(New System.Windows.Forms.Control() {Me.rdoCountdown, Me.rdoShowTime})
         Me.GroupBox1.Location = New System.Drawing.Point(8, 8)
         Me.GroupBox1.Name = "GroupBox1"
         Me.GroupBox1.Size = New System.Drawing.Size(200, 80)

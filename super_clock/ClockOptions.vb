@@ -20,7 +20,7 @@ Partial Public Class ClockOptions
     Public Overloads Function ShowDialog(ByVal current As Results) As System.Windows.Forms.DialogResult
         mysettings = current
         rdoShowTime.Checked = Not current.ShowCountdown
-        RadioButton2.Checked = current.ShowCountdown
+        rdoCountdown.Checked = current.ShowCountdown
         chkdate.Checked = current.showDate
         chknext.Checked = current.ShowEvent
         MyBase.ShowDialog()
@@ -42,16 +42,16 @@ Partial Public Class ClockOptions
         End Set
     End Property
     Private Sub btnok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
-        Dim fom As New Results
+        Dim newresults As New Results
         ' Countdown is on whenever Current Time is not checked, which means the second radio
         ' button is selected.
-        fom.ShowCountdown = Not (rdoShowTime.Checked)
+        newresults.ShowCountdown = Not (rdoShowTime.Checked)
         ' Keeps the font from the current settings.
-        fom.DisplayFont = mysettings.DisplayFont
-        fom.showDate = chkdate.Checked
-        fom.ShowEvent = chknext.Checked
+        newresults.DisplayFont = mysettings.DisplayFont
+        newresults.showDate = chkdate.Checked
+        newresults.ShowEvent = chknext.Checked
 
-        mysettings = fom
+        mysettings = newresults
         myresult = DialogResult.OK
         Me.Close()
 

@@ -225,7 +225,7 @@ Public Class SuperClockTests
         Dim f As New ClockOptions
         Dim shown As Boolean = False
         AddHandler f.Shown, Sub()
-                                shown = CType(f.Controls.Find("RadioButton2", True)(0), RadioButton).Checked AndAlso CType(f.Controls.Find("chkdate", True)(0), CheckBox).Checked
+                                shown = CType(f.Controls.Find("rdoCountdown", True)(0), RadioButton).Checked AndAlso CType(f.Controls.Find("chkdate", True)(0), CheckBox).Checked
                                 CType(f.Controls.Find("btnok", True)(0), Button).PerformClick()
                             End Sub
         Assert.Equal(DialogResult.OK, f.ShowDialog(current))
