@@ -18,49 +18,49 @@ Partial Public Class scfrmMain
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     Friend WithEvents mnutray As System.Windows.Forms.ContextMenu
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuExit As System.Windows.Forms.MenuItem
     Friend WithEvents TimerShow As System.Windows.Forms.Timer
-    Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents lblNextEvent As System.Windows.Forms.Label
+    Friend WithEvents btnNew As System.Windows.Forms.Button
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Me.mnutray = New System.Windows.Forms.ContextMenu
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem
+        Me.mnuExit = New System.Windows.Forms.MenuItem
         Me.TimerShow = New System.Windows.Forms.Timer(Me.components)
-        Me.Label1 = New System.Windows.Forms.Label
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.lblNextEvent = New System.Windows.Forms.Label
+        Me.btnNew = New System.Windows.Forms.Button
         Me.SuspendLayout()
         '
         'mnutray
         '
-        Me.mnutray.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem1})
+        Me.mnutray.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuExit})
         '
-        'MenuItem1
+        'mnuExit
         '
-        Me.MenuItem1.Index = 0
-        Me.MenuItem1.Text = "Exit"
+        Me.mnuExit.Index = 0
+        Me.mnuExit.Text = "Exit"
         '
         'TimerShow
         '
         Me.TimerShow.Enabled = True
         Me.TimerShow.Interval = 50
         '
-        'Label1
+        'lblNextEvent
         '
-        Me.Label1.Dock = System.Windows.Forms.DockStyle.Top
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(304, 16)
-        Me.Label1.TabIndex = 0
-        Me.Label1.Text = "Label1"
+        Me.lblNextEvent.Dock = System.Windows.Forms.DockStyle.Top
+        Me.lblNextEvent.Name = "lblNextEvent"
+        Me.lblNextEvent.Size = New System.Drawing.Size(304, 16)
+        Me.lblNextEvent.TabIndex = 0
+        Me.lblNextEvent.Text = "Label1"
         '
-        'Button1
+        'btnNew
         '
-        Me.Button1.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Button1.Location = New System.Drawing.Point(0, 16)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(48, 16)
-        Me.Button1.TabIndex = 1
-        Me.Button1.Text = "New"
+        Me.btnNew.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnNew.Location = New System.Drawing.Point(0, 16)
+        Me.btnNew.Name = "btnNew"
+        Me.btnNew.Size = New System.Drawing.Size(48, 16)
+        Me.btnNew.TabIndex = 1
+        Me.btnNew.Text = "New"
         '
         'scfrmMain
         '
@@ -68,7 +68,7 @@ Partial Public Class scfrmMain
         Me.BackColor = System.Drawing.Color.DodgerBlue
         Me.ClientSize = New System.Drawing.Size(304, 32)
         Me.ContextMenu = Me.mnutray
-        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.Button1, Me.Label1})
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnNew, Me.lblNextEvent})
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Name = "scfrmMain"
         Me.Opacity = 0.75

@@ -15,7 +15,7 @@ Partial Public Class scfrmMain
         Me.BackColor = LROptions.Options.BackgroundColor
         ' The first slide shows the next event too.
         Dim appm As IAppointment = AppointmentLinker.Appointments.GetNextAppointment(Date.Now)
-        If Not appm Is Nothing Then Me.Label1.Text = appm.Description Else Me.Label1.Text = ""
+        If Not appm Is Nothing Then Me.lblNextEvent.Text = appm.Description Else Me.lblNextEvent.Text = ""
         'Add any initialization after the InitializeComponent() call
 
         Me.TimerShow.Enabled = True
@@ -23,7 +23,7 @@ Partial Public Class scfrmMain
     End Sub
 
     Private resetsize As Size = New System.Drawing.Size(300, 32)
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+    Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
         Me.Dispose()
     End Sub
     Private Sub NotifyIcon1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -76,10 +76,10 @@ Partial Public Class scfrmMain
                     Me.Activate()
                     Me.Size = resetsize
                     Dim appm As IAppointment = AppointmentLinker.Appointments.GetNextAppointment(Date.Now)
-                    Me.Label1.ForeColor = Life_Runner.LROptions.Options.TextColor
+                    Me.lblNextEvent.ForeColor = Life_Runner.LROptions.Options.TextColor
                     ' With no next appointment, the label keeps its previous text.
                     If Not appm Is Nothing Then
-                        Me.Label1.Text = appm.Description
+                        Me.lblNextEvent.Text = appm.Description
                     End If
                     Me.BackColor = Life_Runner.LROptions.Options.BackgroundColor
                     mystate = State.Showing
@@ -93,7 +93,7 @@ Partial Public Class scfrmMain
     Public Sub ButtonClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNew.Click
         Dim addwin As New AddAppointment
         Life_Runner.AppointmentLinker.Appointments.Add(addwin.ShowDate)
     End Sub

@@ -199,7 +199,7 @@ Public Class SuperClockTests
             Dim pop As Form = Application.OpenForms.OfType(Of scfrmMain)().Single()
             Dim area As Rectangle = Screen.PrimaryScreen.WorkingArea
             ' It shows the next event from its first appearance.
-            Assert.Equal("Tray popup test event", pop.Controls("Label1").Text)
+            Assert.Equal("Tray popup test event", pop.Controls("lblNextEvent").Text)
             ' Away from the corner it slides up, then hides; back at the corner it comes up again.
             Cursor.Position = New Point(area.Width \ 2, area.Height \ 2)
             Dim until As Date = Date.Now.AddSeconds(15)
