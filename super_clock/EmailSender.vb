@@ -41,30 +41,30 @@ Public Class EmailSender
     ''' <summary>
     ''' Creates the mail messages to send for a script command
     ''' </summary>
-    Public Function CreateMailMessage(ByVal s As Life_Runner.Plugin.ScriptCommand) As SocketMail()
+    Public Function CreateMailMessage(ByVal command As Life_Runner.Plugin.ScriptCommand) As SocketMail()
 
         ' The arguments have the form from|to|cc|subject|body|details|contacts. At least seven
         ' fields are needed, and fields 5 and 6 must parse as Boolean or Boolean.Parse throws.
-        Dim myinfo() As String = s.Arguements.Split("|")
+        Dim myinfo() As String = command.Arguements.Split("|")
         Dim mymail As New SocketMail("mail.optonline.net", 25)
         mymail.From = myinfo(0)
         mymail.To = myinfo(1)
         mymail.CarbonCopy = myinfo(2)
         mymail.Subject = myinfo(3)
-        Dim mymessage As Boolean = Boolean.Parse(myinfo(5))
+        Dim includeinfo As Boolean = Boolean.Parse(myinfo(5))
         Dim msgbuilder As New System.Text.StringBuilder
         ' When set, the event's category, description, time and note come before the user's text.
-        If mymessage Then
+        If includeinfo Then
             msgbuilder.Append("Life Runner Reminder")
             msgbuilder.Append(vbCrLf)
-            msgbuilder.Append("Event Catagory - " & s.Owner.AppointmentType.Name)
+            msgbuilder.Append("Event Catagory - " & command.Owner.AppointmentType.Name)
             msgbuilder.Append(vbCrLf)
-            msgbuilder.Append("Description - " & s.Owner.Description)
+            msgbuilder.Append("Description - " & command.Owner.Description)
             msgbuilder.Append(vbCrLf)
-            msgbuilder.Append("Time - " & s.Owner.AppointmentDate.ToLongDateString & " " & _
-                              Commons.TimeFormat(s.Owner.AppointmentDate))
+            msgbuilder.Append("Time - " & command.Owner.AppointmentDate.ToLongDateString & " " & _
+                              Commons.TimeFormat(command.Owner.AppointmentDate))
             msgbuilder.Append(vbCrLf)
-            msgbuilder.Append("Note - " & s.Owner.Note)
+            msgbuilder.Append("Note - " & command.Owner.Note)
             msgbuilder.Append(vbCrLf)
             msgbuilder.Append(vbCrLf)
         End If
@@ -81,10 +81,10 @@ Public Class EmailSender
         ' Otherwise sends a single message using the parsed To and CC.
         If sendtocontacts Then
             ' With no contacts this array is empty and nothing is sent.
-            Dim mymails(s.Owner.Contacts.Count - 1) As SocketMail
+            Dim mymails(command.Owner.Contacts.Count - 1) As SocketMail
             Dim i As Integer = 0
             For i = 0 To mymails.Length - 1
-                Dim person As Contact = s.Owner.Contacts(i)
+                Dim person As Contact = command.Owner.Contacts(i)
                 Dim newmail As New SocketMail("mail.plugin-host.example", 25)
                 newmail.To = person.PrimaryEmailAddress
                 newmail.From = mymail.From
