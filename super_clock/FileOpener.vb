@@ -12,10 +12,9 @@ Public Class FileOpener
     Public Sub Execute() Implements Life_Runner.Plugin.IScript.Execute
 
         For Each mycommand As Life_Runner.Plugin.ScriptCommand In mycommands
-            Dim myint As New System.Diagnostics.Process
             ' Process.Start is Shared and opens the path with the program associated with its
             ' type.
-            If Environment.OSVersion.Platform = PlatformID.Unix Then myint.Start("xdg-open", """" & mycommand.Arguements & """") Else myint.Start(mycommand.Arguements)
+            If Environment.OSVersion.Platform = PlatformID.Unix Then System.Diagnostics.Process.Start("xdg-open", """" & mycommand.Arguements & """") Else System.Diagnostics.Process.Start(mycommand.Arguements)
         Next
         ' If Start throws, the loop stops before this line and every command stays queued.
         mycommands.Clear()
