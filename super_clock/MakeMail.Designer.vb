@@ -33,7 +33,7 @@ Partial Class MakeMail
         Me.chkinfo = New System.Windows.Forms.CheckBox
         Me.chkcontacts = New System.Windows.Forms.CheckBox
         Me.lstfields = New System.Windows.Forms.ListBox
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.btnTest = New System.Windows.Forms.Button
         Me.SuspendLayout()
         '
         'Label1
@@ -154,18 +154,18 @@ Partial Class MakeMail
         Me.lstfields.Size = New System.Drawing.Size(96, 147)
         Me.lstfields.TabIndex = 13
         '
-        'Button1
+        'btnTest
         '
-        Me.Button1.Location = New System.Drawing.Point(368, 304)
-        Me.Button1.Name = "Button1"
-        Me.Button1.TabIndex = 14
-        Me.Button1.Text = "Test"
-        Me.Button1.Visible = False
+        Me.btnTest.Location = New System.Drawing.Point(368, 304)
+        Me.btnTest.Name = "btnTest"
+        Me.btnTest.TabIndex = 14
+        Me.btnTest.Text = "Test"
+        Me.btnTest.Visible = False
         '
         'MakeMail
         '
         Me.AutoScroll = True
-        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.Button1, Me.lstfields, Me.chkcontacts, Me.chkinfo, Me.BtnLoad, Me.btnSave, Me.txtMessage, Me.Label4, Me.txtSubject, Me.Label3, Me.txtcc, Me.txtFrom, Me.Label2, Me.txtTo, Me.Label1})
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnTest, Me.lstfields, Me.chkcontacts, Me.chkinfo, Me.BtnLoad, Me.btnSave, Me.txtMessage, Me.Label4, Me.txtSubject, Me.Label3, Me.txtcc, Me.txtFrom, Me.Label2, Me.txtTo, Me.Label1})
         Me.Name = "MakeMail"
         Me.Size = New System.Drawing.Size(472, 328)
         Me.ResumeLayout(False)
@@ -185,5 +185,5 @@ Partial Class MakeMail
     Friend WithEvents chkinfo As System.Windows.Forms.CheckBox
     Friend WithEvents chkcontacts As System.Windows.Forms.CheckBox
     Friend WithEvents lstfields As System.Windows.Forms.ListBox
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents btnTest As System.Windows.Forms.Button
 End Class

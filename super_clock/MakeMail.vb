@@ -54,7 +54,7 @@ Public Class MakeMail
         txtMessage.Focus()
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTest.Click
         Dim test As String = EmailSender.AddNames(txtMessage.Text, Life_Runner.AppointmentLinker.Contacts(0))
         For i As Integer = 0 To test.Length - 1
             Dim c As Integer = AscW(test(i))
