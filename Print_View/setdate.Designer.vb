@@ -11,7 +11,7 @@ Partial Class setdate
 		MyBase.Dispose(disposing)
 	End Sub
 
-	Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+	Friend WithEvents dtpMonth As System.Windows.Forms.DateTimePicker
 	Friend WithEvents btnok As System.Windows.Forms.Button
 	Friend WithEvents Label1 As System.Windows.Forms.Label
 	Friend WithEvents chkback As System.Windows.Forms.CheckBox
@@ -22,21 +22,21 @@ Partial Class setdate
 
 	'This call is required by the Windows Form Designer.
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-		Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker
+		Me.dtpMonth = New System.Windows.Forms.DateTimePicker
 		Me.btnok = New System.Windows.Forms.Button
 		Me.Label1 = New System.Windows.Forms.Label
 		Me.chkback = New System.Windows.Forms.CheckBox
 		Me.chkIcons = New System.Windows.Forms.CheckBox
 		Me.SuspendLayout()
 		'
-		'DateTimePicker1
+		'dtpMonth
 		'
-		Me.DateTimePicker1.CustomFormat = "MMMM - yyyy"
-		Me.DateTimePicker1.Format = System.Windows.Forms.DateTimePickerFormat.Custom
-		Me.DateTimePicker1.Location = New System.Drawing.Point(24, 40)
-		Me.DateTimePicker1.Name = "DateTimePicker1"
-		Me.DateTimePicker1.Size = New System.Drawing.Size(120, 20)
-		Me.DateTimePicker1.TabIndex = 0
+		Me.dtpMonth.CustomFormat = "MMMM - yyyy"
+		Me.dtpMonth.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+		Me.dtpMonth.Location = New System.Drawing.Point(24, 40)
+		Me.dtpMonth.Name = "dtpMonth"
+		Me.dtpMonth.Size = New System.Drawing.Size(120, 20)
+		Me.dtpMonth.TabIndex = 0
 		'
 		'btnok
 		'
@@ -74,7 +74,7 @@ Partial Class setdate
 		'
 		Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
 		Me.ClientSize = New System.Drawing.Size(264, 110)
-		Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.chkIcons, Me.chkback, Me.Label1, Me.btnok, Me.DateTimePicker1})
+		Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.chkIcons, Me.chkback, Me.Label1, Me.btnok, Me.dtpMonth})
 		Me.Name = "setdate"
 		Me.Text = "setdate"
 		Me.ResumeLayout(False)

@@ -10,7 +10,7 @@ Public Class setdate
 	''' them unchanged.
 	''' </summary>
 	Private Sub btnok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
-		[global].displaydate = DateTimePicker1.Value()
+		[global].displaydate = dtpMonth.Value()
 		[global].PrintBack = chkback.Checked
 		[global].PrintIcons = chkIcons.Checked
 		Me.Close()

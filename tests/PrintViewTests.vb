@@ -10,7 +10,7 @@ Public Class PrintViewTests
     Private Shared Sub PrintSetup(ByVal month As Date, ByVal back As Boolean, ByVal icons As Boolean)
         Using f As New Print_View.setdate
             f.Show()
-            CType(f.Controls.Find("DateTimePicker1", True)(0), DateTimePicker).Value = month
+            CType(f.Controls.Find("dtpMonth", True)(0), DateTimePicker).Value = month
             CType(f.Controls.Find("chkback", True)(0), CheckBox).Checked = back
             CType(f.Controls.Find("chkIcons", True)(0), CheckBox).Checked = icons
             CType(f.Controls.Find("btnok", True)(0), Button).PerformClick()
