@@ -138,8 +138,7 @@ Public Class LRPlugin
 				Dim x1 As Integer = e.MarginBounds.Left + (col * ColumnWidth)
 				Dim y1 As Integer = e.MarginBounds.Top + 50 + (row * RowHeight)
 				Dim rc As Rectangle = New Rectangle(x1, y1, ColumnWidth, RowHeight)
-				Dim d As Rectangle = rc
-				g.DrawRectangle(New Pen(LROptions.Options.BorderColor, 1), d)
+				g.DrawRectangle(New Pen(LROptions.Options.BorderColor, 1), rc)
 				g.DrawString(items.Item(sc).Number, New Font("Arial", 10, GraphicsUnit.Point), New SolidBrush(LROptions.Options.TextColor), x1 + 5, y1 + 5)
 				x1 += 5
 				y1 += 20
@@ -200,7 +199,6 @@ Public Class LRPlugin
 		Dim row As Integer = 0
 		number = 1
 		ended = False
-		Dim x As Integer = 0 + 1
 		For row = 0 To 5
 			For col = 0 To 6
 				newitem = New CalendarItem
