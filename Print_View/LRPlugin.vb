@@ -119,7 +119,7 @@ Public Class LRPlugin
 		Dim row As Object = 0
 		Dim col As Object = 0
 		Dim g As Graphics = e.Graphics
-		Dim sc As Integer = 0
+		Dim cellindex As Integer = 0
 		Dim sizeT As SizeF = g.MeasureString(MonthName([global].displaydate.Month, False) & " " & [global].displaydate.Year, New Font("Arial", 20, FontStyle.Regular, GraphicsUnit.Point))
 		g.DrawString(MonthName([global].displaydate.Month, False) & " " & [global].displaydate.Year, New Font("Arial", 20, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, e.MarginBounds.Left + (e.MarginBounds.Right - sizeT.Width) / 2, e.MarginBounds.Top)
 		For col = 0 To 6
@@ -132,52 +132,51 @@ Public Class LRPlugin
 				g.DrawImage(back, e.MarginBounds.Left, e.MarginBounds.Top + 50, w, h)
 			End Using
 		End If
-		' The counter sc walks the 42 items built by CreateGrid in the same row-by-row order.
+		' The counter cellindex walks the 42 items built by CreateGrid in the same row-by-row order.
 		For row = 0 To 5
 			For col = 0 To 6
 				Dim x1 As Integer = e.MarginBounds.Left + (col * ColumnWidth)
 				Dim y1 As Integer = e.MarginBounds.Top + 50 + (row * RowHeight)
 				Dim rc As Rectangle = New Rectangle(x1, y1, ColumnWidth, RowHeight)
 				g.DrawRectangle(New Pen(LROptions.Options.BorderColor, 1), rc)
-				g.DrawString(items.Item(sc).Number, New Font("Arial", 10, GraphicsUnit.Point), New SolidBrush(LROptions.Options.TextColor), x1 + 5, y1 + 5)
+				g.DrawString(items.Item(cellindex).Number, New Font("Arial", 10, GraphicsUnit.Point), New SolidBrush(LROptions.Options.TextColor), x1 + 5, y1 + 5)
 				x1 += 5
 				y1 += 20
 				' Blank cells before the first day and after the last day have no appointments to
 				' look up.
-				If items.Item(sc).Number <> "" Then
-					Dim c As IAppointmentCollection = AppointmentLinker.Appointments.DayIAC([global].displaydate.Year, [global].displaydate.Month, Val(items.Item(sc).Number))
+				If items.Item(cellindex).Number <> "" Then
+					Dim dayevents As IAppointmentCollection = AppointmentLinker.Appointments.DayIAC([global].displaydate.Year, [global].displaydate.Month, Val(items.Item(cellindex).Number))
 					Dim rect As RectangleF = New RectangleF(x1, y1, rc.Width - (x1 - rc.Left), rc.Height - (y1 - rc.Top))
 					Dim fontheight As Integer = 10
 					Dim sz As SizeF
-					Dim C1 As Font
-					Dim s As String
-					If c.Count > 0 Then
-						For Each a As IAppointment In c
-							s += a.Description & vbCrLf
+					Dim eventfont As Font
+					Dim descriptions As String
+					If dayevents.Count > 0 Then
+						For Each a As IAppointment In dayevents
+							descriptions += a.Description & vbCrLf
 						Next
 						' Starting at 10 points, the font shrinks by one point at a time until
 						' every description fits in the cell below the day number, or it is at 1 point.
 						Do
-							C1 = New Font("Arial", fontheight)
-							sz = g.MeasureString(s, C1)
+							eventfont = New Font("Arial", fontheight)
+							sz = g.MeasureString(descriptions, eventfont)
 							fontheight = fontheight - 1
 						Loop While (sz.Height > rect.Height Or sz.Width > rect.Width - fontheight - 5) And fontheight > 0
-						Dim sizeI As SizeF = g.MeasureString(s, New Font("Arial", 10, GraphicsUnit.Point), New SizeF(rc.Width, rc.Height))
+						Dim sizeI As SizeF = g.MeasureString(descriptions, New Font("Arial", 10, GraphicsUnit.Point), New SizeF(rc.Width, rc.Height))
 						Dim iconloc As Point = New Drawing.Point(rect.Left, rect.Top)
-						Dim p As Point = iconloc
 						' Each appointment gets its own line, moving down by the font size plus 5.
 						' When icons are on, its category icon is drawn in front.
-						For Each a As IAppointment In c
+						For Each a As IAppointment In dayevents
 							If [global].PrintIcons = True Then
-								g.DrawImage(a.AppointmentType.Picture, New Drawing.Rectangle(p.X, p.Y + 3, C1.Size, C1.Size))
+								g.DrawImage(a.AppointmentType.Picture, New Drawing.Rectangle(iconloc.X, iconloc.Y + 3, eventfont.Size, eventfont.Size))
 							End If
-							g.DrawString(a.Description, C1, New SolidBrush(LROptions.Options.TextColor), p.X + C1.Size + 1, p.Y)
-							p.Y += C1.Size + 5
+							g.DrawString(a.Description, eventfont, New SolidBrush(LROptions.Options.TextColor), iconloc.X + eventfont.Size + 1, iconloc.Y)
+							iconloc.Y += eventfont.Size + 5
 						Next
-						s = ""
+						descriptions = ""
 					End If
 				End If
-				sc += 1
+				cellindex += 1
 			Next
 		Next
 
