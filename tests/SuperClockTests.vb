@@ -199,7 +199,7 @@ Public Class SuperClockTests
             Dim pop As Form = Application.OpenForms.OfType(Of scfrmMain)().Single()
             Dim area As Rectangle = Screen.PrimaryScreen.WorkingArea
             ' It shows the next event from its first appearance.
-            Assert.Equal("Tray popup test event", pop.Controls("Label1").Text)
+            Assert.Equal("Tray popup test event", pop.Controls("lblNextEvent").Text)
             ' Away from the corner it slides up, then hides; back at the corner it comes up again.
             Cursor.Position = New Point(area.Width \ 2, area.Height \ 2)
             Dim until As Date = Date.Now.AddSeconds(15)
@@ -225,7 +225,7 @@ Public Class SuperClockTests
         Dim f As New ClockOptions
         Dim shown As Boolean = False
         AddHandler f.Shown, Sub()
-                                shown = CType(f.Controls.Find("RadioButton2", True)(0), RadioButton).Checked AndAlso CType(f.Controls.Find("chkdate", True)(0), CheckBox).Checked
+                                shown = CType(f.Controls.Find("rdoCountdown", True)(0), RadioButton).Checked AndAlso CType(f.Controls.Find("chkdate", True)(0), CheckBox).Checked
                                 CType(f.Controls.Find("btnok", True)(0), Button).PerformClick()
                             End Sub
         Assert.Equal(DialogResult.OK, f.ShowDialog(current))
