@@ -51,38 +51,36 @@ Namespace Plugin
                         Dim thumb As Image = New Bitmap(source, Me.Size)
                         source.Dispose()
 
-                        Dim clr As Bitmap = New Bitmap(mycontrol.Width, mycontrol.Height)
+                        Dim gridimage As Bitmap = New Bitmap(mycontrol.Width, mycontrol.Height)
 
 
-                        Dim gh As Graphics = Graphics.FromImage(clr)
+                        Dim g As Graphics = Graphics.FromImage(gridimage)
                         Dim orig As Rectangle = New Rectangle(Me.DockPadding.Left, Me.DockPadding.Top, Me.Width - Me.DockPadding.Left - Me.DockPadding.Right, Me.Height - (Me.DockPadding.Top + Me.DockPadding.Bottom))
 
-                        Dim clroring As Rectangle = orig
-
-                        gh.DrawImage(thumb, 0, 0, clroring, GraphicsUnit.Pixel)
-                        gh.Dispose()
+                        g.DrawImage(thumb, 0, 0, orig, GraphicsUnit.Pixel)
+                        g.Dispose()
 
 
 
                         If mycontrol.BackgroundImage IsNot Nothing Then mycontrol.BackgroundImage.Dispose()
-                        mycontrol.BackgroundImage = clr
+                        mycontrol.BackgroundImage = gridimage
                         mycontrol.RedrawSubs()
                         ' The header sits in the top padding, so its piece starts at the image
                         ' origin.
-                        Dim cld As Bitmap = New Bitmap(Daysofweek1.Width, Daysofweek1.Height)
-                        gh = Graphics.FromImage(cld)
-                        gh.DrawImage(thumb, 0, 0, New Rectangle(0, 0, Daysofweek1.Width, Daysofweek1.Height), GraphicsUnit.Pixel)
+                        Dim headerimage As Bitmap = New Bitmap(Daysofweek1.Width, Daysofweek1.Height)
+                        g = Graphics.FromImage(headerimage)
+                        g.DrawImage(thumb, 0, 0, New Rectangle(0, 0, Daysofweek1.Width, Daysofweek1.Height), GraphicsUnit.Pixel)
 
                         If Daysofweek1.BackgroundImage IsNot Nothing Then Daysofweek1.BackgroundImage.Dispose()
-                        Daysofweek1.BackgroundImage = cld
-                        gh.Dispose()
+                        Daysofweek1.BackgroundImage = headerimage
+                        g.Dispose()
                         ' This strip is not given to any child control. LRPlugin_Paint draws it
                         ' under the status label and date picker.
                         If PaintImage IsNot Nothing Then PaintImage.Dispose()
                         PaintImage = New Bitmap(Me.Width, Me.DockPadding.Bottom)
-                        gh = Graphics.FromImage(PaintImage)
-                        gh.DrawImage(thumb, 0, 0, New Rectangle(0, Me.Height - Me.DockPadding.Bottom, Me.Width, Me.DockPadding.Bottom), GraphicsUnit.Pixel)
-                        gh.Dispose()
+                        g = Graphics.FromImage(PaintImage)
+                        g.DrawImage(thumb, 0, 0, New Rectangle(0, Me.Height - Me.DockPadding.Bottom, Me.Width, Me.DockPadding.Bottom), GraphicsUnit.Pixel)
+                        g.Dispose()
                         thumb.Dispose()
 
 
