@@ -28,8 +28,7 @@ Namespace Plugin
         Public Sub Initialize(ByVal params As Life_Runner.Plugin.CCParams) Implements Life_Runner.Plugin.IView.Initialize
             ' Sized to match the designer size of this control, so the host form opens big enough
             ' to show the grid and the status area.
-            Dim B As Life_Runner.Plugin.ILRControlForm = params.BaseForm
-            B.Size = New System.Drawing.Size(600, 480)
+            params.BaseForm.Size = New System.Drawing.Size(600, 480)
             Paintbackground()
 
         End Sub
@@ -196,8 +195,8 @@ Namespace Plugin
         End Sub
 
         Private Sub plugin_SetOptions() Implements Life_Runner.Plugin.IPlugin.SetOptions
-            Dim aa As New options(mycontrol)
-            aa.ShowDialog()
+            Dim optionsform As New options(mycontrol)
+            optionsform.ShowDialog()
             Paintbackground()
         End Sub
 
