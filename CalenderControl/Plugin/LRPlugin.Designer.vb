@@ -2,7 +2,7 @@ Namespace Plugin
     Partial Class LRPlugin
         Inherits System.Windows.Forms.UserControl
 
-        Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+        Friend WithEvents dtpMonth As System.Windows.Forms.DateTimePicker
         Friend WithEvents TimerRedraw As System.Windows.Forms.Timer
         Friend WithEvents Daysofweek1 As CalenderControl.daysofweek
         Friend WithEvents StatusBar As System.Windows.Forms.StatusBar
@@ -20,7 +20,7 @@ Namespace Plugin
         'Do not modify it using the code editor.
         Private Sub InitializeComponent()
             Me.components = New System.ComponentModel.Container
-            Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker
+            Me.dtpMonth = New System.Windows.Forms.DateTimePicker
             Me.TimerRedraw = New System.Windows.Forms.Timer(Me.components)
             Me.Daysofweek1 = New CalenderControl.daysofweek
             Me.StatusBar = New System.Windows.Forms.StatusBar
@@ -36,15 +36,15 @@ Namespace Plugin
             CType(Me.PanelTime, System.ComponentModel.ISupportInitialize).BeginInit()
             Me.SuspendLayout()
             '
-            'DateTimePicker1
+            'dtpMonth
             '
-            Me.DateTimePicker1.Anchor = System.Windows.Forms.AnchorStyles.Bottom
-            Me.DateTimePicker1.CustomFormat = "MMMM - yyyy"
-            Me.DateTimePicker1.Format = System.Windows.Forms.DateTimePickerFormat.Custom
-            Me.DateTimePicker1.Location = New System.Drawing.Point(256, 436)
-            Me.DateTimePicker1.Name = "DateTimePicker1"
-            Me.DateTimePicker1.Size = New System.Drawing.Size(128, 20)
-            Me.DateTimePicker1.TabIndex = 0
+            Me.dtpMonth.Anchor = System.Windows.Forms.AnchorStyles.Bottom
+            Me.dtpMonth.CustomFormat = "MMMM - yyyy"
+            Me.dtpMonth.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+            Me.dtpMonth.Location = New System.Drawing.Point(256, 436)
+            Me.dtpMonth.Name = "dtpMonth"
+            Me.dtpMonth.Size = New System.Drawing.Size(128, 20)
+            Me.dtpMonth.TabIndex = 0
             '
             'Daysofweek1
             '
@@ -105,7 +105,7 @@ Namespace Plugin
             '
             'LRPlugin
             '
-            Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.LblStatus, Me.Daysofweek1, Me.DateTimePicker1})
+            Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.LblStatus, Me.Daysofweek1, Me.dtpMonth})
             Me.DockPadding.Bottom = 40
             Me.DockPadding.Top = 16
             Me.Name = "LRPlugin"

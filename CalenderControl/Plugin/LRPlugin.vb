@@ -120,8 +120,8 @@ Namespace Plugin
 
             'This call is required by the Windows Form Designer.
             InitializeComponent()
-            DateTimePicker1.BackColor = LROptions.Options.BackgroundColor
-            DateTimePicker1.ForeColor = LROptions.Options.TextColor
+            dtpMonth.BackColor = LROptions.Options.BackgroundColor
+            dtpMonth.ForeColor = LROptions.Options.TextColor
             AddHandler LROptions.Options.OptionChanged, AddressOf OChanged
             ' The grid is built here rather than by the designer. It must exist before
             ' Paintbackground or any option handler runs, because both use it without a null
@@ -168,8 +168,8 @@ Namespace Plugin
             End Select
 
         End Sub
-        Private Sub DateTimePicker1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DateTimePicker1.ValueChanged
-            mycontrol.ChangeDate(DateTimePicker1.Value)
+        Private Sub dtpMonth_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpMonth.ValueChanged
+            mycontrol.ChangeDate(dtpMonth.Value)
         End Sub
 
 
@@ -181,7 +181,7 @@ Namespace Plugin
                     .Location = New Point(Me.DockPadding.Left, Me.DockPadding.Top)
                     .Size = New Size(Me.ClientSize.Width - Me.DockPadding.Left - Me.DockPadding.Right, Me.ClientSize.Height - Me.DockPadding.Top - Me.DockPadding.Bottom)
                 End With
-                DateTimePicker1.ForeColor = LROptions.Options.TextColor
+                dtpMonth.ForeColor = LROptions.Options.TextColor
                 ' Hidden while the sub-items are rebuilt, so the grid does not repaint partway
                 ' through.
                 mycontrol.Hide()
