@@ -112,19 +112,18 @@ Public Class newgrid
         ' inside the control as well.
         g.DrawLine(mypen, 0, Height - 2, Width, Height - 2)
 
-        Dim drawimage As Boolean = False
         ' The loop reads all 42 cells, so it only runs once CreateGrid has finished filling
         ' the collection.
         If redrawing = False And MyBase.DesignMode = False Then
-            Dim month As Integer = 0
+            Dim col As Integer = 0
             Dim day As Integer = 0
             Dim mybrush As New SolidBrush(LROptions.Options.TextColor)
 
             Dim counter As Integer = 0
             day = 0
             For counter = 0 To 5
-                For month = 0 To 6
-                    g.DrawString(items.Item(day).Number, myfont, mybrush, Column(month) + 3, Row(counter) + 3)
+                For col = 0 To 6
+                    g.DrawString(items.Item(day).Number, myfont, mybrush, Column(col) + 3, Row(counter) + 3)
                     day += 1
                 Next
             Next
@@ -157,11 +156,11 @@ Public Class newgrid
         redrawing = True
         Dim c As CalendarItem
         Dim col As Integer = 0
-        Dim day As Integer = 0
+        Dim firstdaycol As Integer = 0
 
-        day = FindFirstDayOfmonth(mydate)
-        Dim pass As Integer = 1
-        Dim endrowstart As Boolean = False
+        firstdaycol = FindFirstDayOfmonth(mydate)
+        Dim daynumber As Integer = 1
+        Dim monthended As Boolean = False
 
         Dim foundfirstday As Boolean = False
         Dim counter As Integer = 0
@@ -173,21 +172,21 @@ Public Class newgrid
                 items.Add(c)
 
                 If foundfirstday = False Then
-                    If col = day Then
+                    If col = firstdaycol Then
                         foundfirstday = True
                     End If
                     c.Number = ""
                 End If
 
                 If foundfirstday = True Then
-                    If endrowstart = False Then
+                    If monthended = False Then
                         ' Number must be set before Add runs, because Add finds its cell by
                         ' matching Val(Number) to the day. Blank cells give 0 and never match.
-                        c.Number = pass
+                        c.Number = daynumber
 
                         'find appointment for this day that needs to be shown in the calendar
                         Dim i As IAppointment
-                        For Each i In AppointmentLinker.Appointments.DayIAC(mydate.Year, mydate.Month, pass)
+                        For Each i In AppointmentLinker.Appointments.DayIAC(mydate.Year, mydate.Month, daynumber)
 
                             ' No height pass here, because movesubs lays out every cell once
                             ' the whole grid exists.
@@ -198,13 +197,13 @@ Public Class newgrid
                     Else
                         c.Number = ""
                     End If
-                    pass += 1
+                    daynumber += 1
                 End If
 
                 ' After the last day of the month, the remaining cells stay blank.
-                If (pass - 1) >= DateTime.DaysInMonth(mydate.Year, mydate.Month) Then
-                    endrowstart = True
-                    pass = 1
+                If (daynumber - 1) >= DateTime.DaysInMonth(mydate.Year, mydate.Month) Then
+                    monthended = True
+                    daynumber = 1
 
 
                 End If
