@@ -325,7 +325,7 @@ Public Class newgrid
     Private Sub newgrid_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DoubleClick
         ' clickpoint still holds the pixel position stored by the preceding MouseUp. Integer
         ' division turns it into the grid column and row.
-        clickpoint = New Point((clickpoint.X \ ColumnWidth).ToString, (clickpoint.Y \ RowHeight).ToString)
+        clickpoint = New Point(clickpoint.X \ ColumnWidth, clickpoint.Y \ RowHeight)
 
         For Each c As CalendarItem In items
             ' Blank cells before and after the month do nothing.
@@ -333,7 +333,7 @@ Public Class newgrid
                 Dim addform As New AddAppointment
                 Dim newdate As Date
 
-                newdate = New Date(mydate.Year, mydate.Month, CInt(c.Number.ToString))
+                newdate = New Date(mydate.Year, mydate.Month, CInt(c.Number))
                 Dim app As Appointment
                 app = addform.ShowDate(newdate)
                 If app IsNot Nothing Then AppointmentLinker.Appointments.Add(app)
@@ -344,7 +344,7 @@ Public Class newgrid
     Private Sub newgrid_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseUp
         Me.clickpoint = New System.Drawing.Point(e.X, e.Y)
         If e.Button = MouseButtons.Right Then
-            Me.clickpoint = New Point((clickpoint.X \ ColumnWidth).ToString, (clickpoint.Y \ RowHeight).ToString)
+            Me.clickpoint = New Point(clickpoint.X \ ColumnWidth, clickpoint.Y \ RowHeight)
 
             For Each c As CalendarItem In items
                 If c.gridposition.Equals(clickpoint) AndAlso c.Number <> "" Then
