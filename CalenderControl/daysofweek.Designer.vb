@@ -39,28 +39,28 @@ Partial Class daysofweek
         'lblSun
         '
         Me.lblSun.BackColor = System.Drawing.Color.Transparent
-        Me.lblSun.Location = New System.Drawing.Point(616, 0)
+        Me.lblSun.Location = New System.Drawing.Point(0, 0)
         Me.lblSun.Name = "lblSun"
-        Me.lblSun.TabIndex = 0
-        Me.lblSun.Text = "Saturday"
+        Me.lblSun.TabIndex = 6
+        Me.lblSun.Text = "Sunday"
         Me.lblSun.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'lblMon
         '
         Me.lblMon.BackColor = System.Drawing.Color.Transparent
-        Me.lblMon.Location = New System.Drawing.Point(520, 0)
+        Me.lblMon.Location = New System.Drawing.Point(104, 0)
         Me.lblMon.Name = "lblMon"
-        Me.lblMon.TabIndex = 1
-        Me.lblMon.Text = "Friday"
+        Me.lblMon.TabIndex = 5
+        Me.lblMon.Text = "Monday"
         Me.lblMon.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'lblTues
         '
         Me.lblTues.BackColor = System.Drawing.Color.Transparent
-        Me.lblTues.Location = New System.Drawing.Point(416, 0)
+        Me.lblTues.Location = New System.Drawing.Point(208, 0)
         Me.lblTues.Name = "lblTues"
-        Me.lblTues.TabIndex = 2
-        Me.lblTues.Text = "Thursday"
+        Me.lblTues.TabIndex = 4
+        Me.lblTues.Text = "Tuesday"
         Me.lblTues.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'lblWednesday
@@ -75,39 +75,39 @@ Partial Class daysofweek
         'lblthurs
         '
         Me.lblthurs.BackColor = System.Drawing.Color.Transparent
-        Me.lblthurs.Location = New System.Drawing.Point(208, 0)
+        Me.lblthurs.Location = New System.Drawing.Point(416, 0)
         Me.lblthurs.Name = "lblthurs"
-        Me.lblthurs.TabIndex = 4
-        Me.lblthurs.Text = "Tuesday"
+        Me.lblthurs.TabIndex = 2
+        Me.lblthurs.Text = "Thursday"
         Me.lblthurs.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'lblFri
         '
         Me.lblFri.BackColor = System.Drawing.Color.Transparent
-        Me.lblFri.Location = New System.Drawing.Point(104, 0)
+        Me.lblFri.Location = New System.Drawing.Point(520, 0)
         Me.lblFri.Name = "lblFri"
-        Me.lblFri.TabIndex = 5
-        Me.lblFri.Text = "Monday"
+        Me.lblFri.TabIndex = 1
+        Me.lblFri.Text = "Friday"
         Me.lblFri.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'lblSat
         '
         Me.lblSat.BackColor = System.Drawing.Color.Transparent
-        Me.lblSat.Location = New System.Drawing.Point(0, 0)
+        Me.lblSat.Location = New System.Drawing.Point(616, 0)
         Me.lblSat.Name = "lblSat"
-        Me.lblSat.TabIndex = 6
-        Me.lblSat.Text = "Sunday"
+        Me.lblSat.TabIndex = 0
+        Me.lblSat.Text = "Saturday"
         Me.lblSat.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'daysofweek
         '
-        Me.Controls.Add(Me.lblSat)
-        Me.Controls.Add(Me.lblFri)
-        Me.Controls.Add(Me.lblthurs)
-        Me.Controls.Add(Me.lblWednesday)
-        Me.Controls.Add(Me.lblTues)
-        Me.Controls.Add(Me.lblMon)
         Me.Controls.Add(Me.lblSun)
+        Me.Controls.Add(Me.lblMon)
+        Me.Controls.Add(Me.lblTues)
+        Me.Controls.Add(Me.lblWednesday)
+        Me.Controls.Add(Me.lblthurs)
+        Me.Controls.Add(Me.lblFri)
+        Me.Controls.Add(Me.lblSat)
         Me.Name = "daysofweek"
         Me.Size = New System.Drawing.Size(720, 16)
         Me.ResumeLayout(False)

@@ -36,9 +36,9 @@ Public Class daysofweek
 
 
     ''' <summary>
-    ''' Header width follows the grid, one seventh per label. Columns follow Controls order, the
-    ''' reverse of the label names, so lblSat reading Sunday is leftmost, as the designer locations
-    ''' also place it, over the grid's Sunday column.
+    ''' Header width follows the grid, one seventh per label. Columns follow Controls order, so
+    ''' lblSun reading Sunday is leftmost, as the designer locations also place it, over the grid's
+    ''' Sunday column.
     ''' </summary>
     Private Sub mygrid_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles mygrid.SizeChanged
         Me.Width = mygrid.Width
