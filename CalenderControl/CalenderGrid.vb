@@ -104,9 +104,9 @@ Partial Public Class CalenderGrid
     ''' displayed month.
     ''' </summary>
     Private Sub AddToGrid()
-        Dim x As Life_Runner.Appointment_Classes.IAppointment
-        For Each x In myAppointments
-            myControls(x.AppointmentDate.Day).AddAppointment(x)
+        Dim a As Life_Runner.Appointment_Classes.IAppointment
+        For Each a In myAppointments
+            myControls(a.AppointmentDate.Day).AddAppointment(a)
         Next
     End Sub
     ''' <summary>
@@ -140,14 +140,12 @@ Partial Public Class CalenderGrid
         myControls.Add(New CalenderItem(Nothing))
         Dim count As Integer = 0
         Dim counter As Integer = 0
-        Dim mixed As Boolean = False
+        Dim foundfirstday As Boolean = False
         Dim i As Integer = 1
-        Dim b2 As Boolean = False
+        Dim monthended As Boolean = False
         Dim counter2 As Integer = 1
         Dim textcolor As Color
-        Dim mycolor As Color
         textcolor = LROptions.Options.TextColor
-        mycolor = Color.LightGray
         Dim IsClickable As Boolean = False
         counter = 0
         Do
@@ -174,20 +172,20 @@ Partial Public Class CalenderGrid
                     helper.Reset()
                     counter2 += 1
                 End If
-                If Not mixed Then
+                If Not foundfirstday Then
                     ' Leading cells before the first weekday stay blank and unclickable, and
                     ' they are not put in myControls. For example, a month starting on a
                     ' Wednesday gives 3, so columns 0 to 2 of the first row are blank.
                     If count = FindFirstDayOfmonth() Then
-                        mixed = True
+                        foundfirstday = True
                         IsClickable = True
                     End If
                     helper.LblDay.Text = ""
                     helper.LblDay.BackColor = Color.Transparent
                     helper.IsClickable = False
                 End If
-                If mixed Then
-                    If b2 = False Then
+                If foundfirstday Then
+                    If monthended = False Then
                         helper.LblDay.Text = i.ToString
                         Dim a As Appointment_Classes.IAppointment
                         ' Day cells take their appointments straight from the shared table,
@@ -208,7 +206,7 @@ Partial Public Class CalenderGrid
                 ' At most 14 trailing cells remain (42 - 28), so i never climbs back to the
                 ' month length and this does not fire a second time.
                 If i - 1 >= Date.DaysInMonth(mydate.Year, mydate.Month) Then
-                    b2 = True
+                    monthended = True
                     i = 1
                     textcolor = Color.Transparent
                     IsClickable = False
@@ -337,8 +335,7 @@ Partial Public Class CalenderGrid
     End Function
     Private Sub ItemAction(ByVal e As CalenderItemEventArgs)
 
-        Dim State As CalenderItemState = e.State
-        Select Case State
+        Select Case e.State
             Case CalenderItemState.Selected
                 ' Clears the highlight on the previous cell, so only one day shows as
                 ' selected.
@@ -367,7 +364,6 @@ Partial Public Class CalenderGrid
                 mySelectedSubItem = e.Target
             Case CalenderSubItemState.Delete
             Case CalenderSubItemState.Move
-                Dim cell As CalenderSubItem = e.Target
                 ' The sub item has already left its cell's list. Purging drops disposed or
                 ' empty entries from myAppointments.
                 myAppointments = Purge()
