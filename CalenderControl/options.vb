@@ -2,13 +2,13 @@
 ''' Dialog that toggles the background image of one grid.
 ''' </summary>
 Public Class options
-    Dim myc As newgrid
+    Dim grid As newgrid
     Dim mcolor As System.Drawing.Color
     Public Sub New(ByVal c As newgrid)
         Me.New()
-        myc = c
+        grid = c
         ' The plug-in repaints its background once this dialog closes.
-        chkimage.Checked = myc.drawBackimage
+        chkimage.Checked = grid.drawBackimage
     End Sub
     Private Sub New()
         MyBase.New()
@@ -24,7 +24,7 @@ Public Class options
     End Sub
 
     Private Sub btnok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
-        myc.drawBackimage = chkimage.Checked
+        grid.drawBackimage = chkimage.Checked
 
         Me.Close()
     End Sub

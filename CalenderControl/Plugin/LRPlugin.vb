@@ -152,18 +152,18 @@ Namespace Plugin
             Paintbackground()
             Select Case e.ChangedOption
                 Case LROptions.OptionEnum.backgroundcolor
-                    Dim s As System.Windows.Forms.Control
+                    Dim ctl As System.Windows.Forms.Control
 
-                    For Each s In mycontrol.Controls
-                        s.BackColor = LROptions.Options.BackgroundColor
+                    For Each ctl In mycontrol.Controls
+                        ctl.BackColor = LROptions.Options.BackgroundColor
                     Next
 
                 Case LROptions.OptionEnum.TextColor
-                    Dim w As CalenderSubItem
+                    Dim subitem As CalenderSubItem
                     ' Every child of the grid must be a CalenderSubItem, or the loop fails with a
                     ' cast error.
-                    For Each w In mycontrol.Controls
-                        w.mytext.ForeColor = LROptions.Options.TextColor
+                    For Each subitem In mycontrol.Controls
+                        subitem.mytext.ForeColor = LROptions.Options.TextColor
                     Next
             End Select
 
