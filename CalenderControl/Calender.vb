@@ -246,7 +246,6 @@ Public Class newgrid
     End Sub
     Private Sub recalcHeight(ByVal c As CalendarItem)
         If c.subs.Count <= 0 Then Exit Sub
-        Dim firstsub As CalenderSubItem = c.subs.Item(0)
 
         Dim counter As Integer
 
@@ -254,12 +253,12 @@ Public Class newgrid
         ' Each further pass shrinks every sub by 1 pixel until they all fit below the 17-pixel
         ' day number strip. With a row height of 33 and 2 subs, the total goes from 32 down to
         ' 16, so each sub is 8 pixels high.
-        Dim mydiff As Integer = 16
-        Dim s2 As CalenderSubItem
+        Dim startheight As Integer = 16
+        Dim subitem As CalenderSubItem
         'this will recalculate the sub heights for each object in the grid
         Dim Num As Integer = c.subs.Count
 
-        Dim totalheight As Integer = mydiff * Num
+        Dim totalheight As Integer = startheight * Num
         Do
             totalheight = totalheight - Num
         Loop While totalheight > RowHeight() - 17
@@ -267,24 +266,24 @@ Public Class newgrid
         c.subs.SetHeight(totalheight / Num)
 
         For counter = 0 To (c.subs.Count - 1)
-            s2 = c.subs.Item(counter)
+            subitem = c.subs.Item(counter)
             ' One pixel narrower than the column and offset by one, so the grid line stays
             ' visible.
-            s2.Width = ColumnWidth() - 1
+            subitem.Width = ColumnWidth() - 1
 
-            s2.Location = New Point(Column(c.gridposition.X) + 1, Row(c.gridposition.Y) + 17 + (s2.Height * counter))
+            subitem.Location = New Point(Column(c.gridposition.X) + 1, Row(c.gridposition.Y) + 17 + (subitem.Height * counter))
             Try
                 ' Copies the part of the grid's background lying under the sub into its own
                 ' bitmap, so the sub appears to sit on the grid image.
                 If drawBackimage = True AndAlso Me.BackgroundImage IsNot Nothing Then
                     Dim img As Bitmap
                     Dim g As Graphics
-                    img = New Bitmap(s2.Width, s2.Height)
+                    img = New Bitmap(subitem.Width, subitem.Height)
                     g = Graphics.FromImage(img)
-                    g.DrawImage(Me.BackgroundImage, 0, 0, New Rectangle(s2.Location.X, s2.Location.Y, s2.Width, s2.Height), GraphicsUnit.Pixel)
+                    g.DrawImage(Me.BackgroundImage, 0, 0, New Rectangle(subitem.Location.X, subitem.Location.Y, subitem.Width, subitem.Height), GraphicsUnit.Pixel)
 
-                    If s2.BackgroundImage IsNot Nothing Then s2.BackgroundImage.Dispose()
-                    s2.BackgroundImage = img
+                    If subitem.BackgroundImage IsNot Nothing Then subitem.BackgroundImage.Dispose()
+                    subitem.BackgroundImage = img
                     g.Dispose()
                 End If
             Catch
@@ -353,9 +352,9 @@ Public Class newgrid
                         Dim mycont As New SkinnedContextMenu
                         mycont.AddSkinnedMenuItem(New SkinnedMenuItem("Events for " + mydate.Month.ToString + " " + c.Number))
                         mycont.AddSkinnedMenuItem(New SkinnedMenuItem("-"))
-                        Dim n As CalenderSubItem
-                        For Each n In c.subs
-                            Dim newapp As IAppointment = n.Appointment
+                        Dim subitem As CalenderSubItem
+                        For Each subitem In c.subs
+                            Dim newapp As IAppointment = subitem.Appointment
                             Dim curitem As New SkinnedMenuItem(newapp.Description)
                             curitem.IconImage = newapp.AppointmentType.Picture
                             ' The appointment is carried in Tag for
