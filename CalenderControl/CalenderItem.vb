@@ -156,7 +156,7 @@ Partial Public Class CalenderItem
     Private Sub LblDay_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles LblDay.DoubleClick
         CalenderItem_DoubleClick(Me, e)
     End Sub
-    Public Sub AddCalenderSubItem(ByVal f As CalenderSubItem)
+    Public Sub AddCalenderSubItem(ByVal subitem As CalenderSubItem)
         Dim last As Control
         ' LblDay is normally the first child, so the first sub item goes below it. Label top 1
         ' plus height 13 plus the 5 px gap gives 19. With no children, a bare Control at 0,0
@@ -167,11 +167,11 @@ Partial Public Class CalenderItem
             last = New Control()
             last.Location() = New Point(0, 0)
         End If
-        Controls.Add(f)
-        f.Location = New Point(1, last.Location.Y + last.Height + 5)
-        f.Width = Me.Width - 7
-        f.BackColor = Color.Transparent
-        f.mytext.BackColor = Color.Transparent
+        Controls.Add(subitem)
+        subitem.Location = New Point(1, last.Location.Y + last.Height + 5)
+        subitem.Width = Me.Width - 7
+        subitem.BackColor = Color.Transparent
+        subitem.mytext.BackColor = Color.Transparent
         Refresh()
 
     End Sub

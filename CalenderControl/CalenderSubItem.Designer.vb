@@ -5,8 +5,8 @@ Partial Class CalenderSubItem
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
             If Life_Runner.LRConfig.Config.ApplicationState = Life_Runner.LRConfig.Config.AppState.Running Then
-                For Each Calendersubitemcollection1 As CalenderSubItemCollection In Me.mybinds
-                    Calendersubitemcollection1.Remove(Me)
+                For Each collection As CalenderSubItemCollection In Me.mybinds
+                    collection.Remove(Me)
                 Next
             End If
             If Not (components Is Nothing) Then
