@@ -50,18 +50,18 @@ Partial Public Class LRPlugin
             ' in place.
             If fn.Exists Then 'no need to try this if the file doen't exists
                 Try
-                    Dim bb As Bitmap
+                    Dim scaled As Bitmap
                     ' The image is scaled to the panel, then drawn onto a fresh bitmap of the same
                     ' size, which replaces the old background; everything else is released.
                     Using img As Image = System.Drawing.Image.FromFile _
                             (Life_Runner.LROptions.Options.BackgroundImagePath)
-                        bb = New Bitmap(img, .Size)
+                        scaled = New Bitmap(img, .Size)
                     End Using
                     b = New Bitmap(.Width, .Height)
                     g = Graphics.FromImage(b)
-                    g.DrawImage(bb, New Point(0, 0))
+                    g.DrawImage(scaled, New Point(0, 0))
                     g.Dispose()
-                    bb.Dispose()
+                    scaled.Dispose()
                     If .BackgroundImage IsNot Nothing Then .BackgroundImage.Dispose()
                     .BackgroundImage = b
                 Catch
@@ -82,11 +82,11 @@ Partial Public Class LRPlugin
             Return Me
         End Get
     End Property
-    Public Sub addnew(ByVal sender As Object, ByVal i As Life_Runner.Appointment_Classes.IAppointmentEventArgs)
+    Public Sub addnew(ByVal sender As Object, ByVal e As Life_Runner.Appointment_Classes.IAppointmentEventArgs)
         'here there was a sneaky little bug, all day appointments didn't show up here, just make a date only version of this comparison
-        Dim dat As Date = i.Target.AppointmentDate.Date
+        Dim dat As Date = e.Target.AppointmentDate.Date
         If Date.Compare(dat, Me.dtpDate.Value.Date) = 0 Then
-            addnewsubitem(i.Target)
+            addnewsubitem(e.Target)
         End If
 
 
@@ -94,20 +94,20 @@ Partial Public Class LRPlugin
     End Sub
     Public Sub addnewsubitem(ByVal I As Life_Runner.Appointment_Classes.IAppointment)
         Dim mynewitem As New CalenderSubItem(I)
-        Dim parentcontrol As Control
+        Dim lastcontrol As Control
         ' Rows are stacked 5 px below the last control. With no rows yet, an empty control at y 0
         ' with height 0 puts the first row at y 5. With 16 px rows, the next ones land at 26 and
         ' 47.
         If Panelsubitems.Controls.Count > 0 Then
-            parentcontrol = Panelsubitems.Controls.Item(Panelsubitems.Controls.Count - 1)
+            lastcontrol = Panelsubitems.Controls.Item(Panelsubitems.Controls.Count - 1)
         Else
-            parentcontrol = New System.Windows.Forms.Control()
-            parentcontrol.Location = New System.Drawing.Point(0, 0)
+            lastcontrol = New System.Windows.Forms.Control()
+            lastcontrol.Location = New System.Drawing.Point(0, 0)
 
         End If
         Panelsubitems.Controls.Add(mynewitem)
         ' Positions are set after adding the row to the panel.
-        mynewitem.Location = New System.Drawing.Point(1, parentcontrol.Location.Y + parentcontrol.Height + 5)
+        mynewitem.Location = New System.Drawing.Point(1, lastcontrol.Location.Y + lastcontrol.Height + 5)
         ' Each row is 7 px narrower than the panel and starts at x 1.
         mynewitem.Width = Panelsubitems.Width - 7
         mynewitem.BackColor = Color.Transparent
