@@ -43,15 +43,14 @@ Public Class SuperMiniMode
 
 
     Private Sub mycontrol_DateChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DateRangeEventArgs) Handles mycontrol.DateChanged
-        Dim firstday, tempdate, lastday As Date
+        Dim firstday, tempdate As Date
         ' Bold dates are recomputed for the whole month containing e.Start. For February 2024 the
         ' loop checks the 1st through the 29th and stops when the month rolls over.
         firstday = New Date(e.Start.Year, e.Start.Month, 1)
 
-        lastday = firstday
         tempdate = firstday
         Dim mycoll As New Life_Runner.Appointment_Classes.DateTimeCollection
-        Do Until tempdate.Month <> lastday.Month
+        Do Until tempdate.Month <> firstday.Month
             If Life_Runner.AppointmentLinker.Appointments.DayIAC(tempdate).Count > 0 Then
                 mycoll.Add(tempdate)
             End If
@@ -60,7 +59,7 @@ Public Class SuperMiniMode
 
         ' The collection is copied into an ArrayList so ToArray can produce the typed Date array
         ' that BoldedDates accepts.
-        Dim tmparr As New ArrayList(CType(mycoll, ICollection))
+        Dim tmparr As New ArrayList(mycoll)
         mycontrol.BoldedDates = DirectCast(tmparr.ToArray(GetType(Date)), Date())
     End Sub
 
