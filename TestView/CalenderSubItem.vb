@@ -47,7 +47,7 @@ Imports System.Drawing
     Public Sub New(ByVal Appointment As IAppointment)
         Me.New()
         Me.MyAppointment = Appointment
-        MyAppointment.Bind(CType(Me, IDisposable))
+        MyAppointment.Bind(Me)
         MyIcon = New PictureBox
         With MyIcon
             ' This is 16 px wide to fit inside the designer's DockPadding.Left of 17, so the
@@ -113,12 +113,12 @@ Imports System.Drawing
     End Sub
     Private tempapp As IAppointment
     Private Sub CalenderSubItem_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DoubleClick
-        Dim x As New Appointment_DetailsForm(MyAppointment)
-        AddHandler x.PrepareToEdit, AddressOf PrepareToEdit
+        Dim myappform As New Appointment_DetailsForm(MyAppointment)
+        AddHandler myappform.PrepareToEdit, AddressOf PrepareToEdit
         ' Kept so that PrepareToEdit, raised later by the details form, edits the appointment that
         ' was shown when the form opened.
         tempapp = MyAppointment
-        x.ShowDetails()
+        myappform.ShowDetails()
     End Sub
 
     Private Sub PrepareToEdit()
