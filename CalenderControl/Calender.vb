@@ -112,19 +112,18 @@ Public Class newgrid
         ' inside the control as well.
         g.DrawLine(mypen, 0, Height - 2, Width, Height - 2)
 
-        Dim drawimage As Boolean = False
         ' The loop reads all 42 cells, so it only runs once CreateGrid has finished filling
         ' the collection.
         If redrawing = False And MyBase.DesignMode = False Then
-            Dim month As Integer = 0
+            Dim col As Integer = 0
             Dim day As Integer = 0
             Dim mybrush As New SolidBrush(LROptions.Options.TextColor)
 
             Dim counter As Integer = 0
             day = 0
             For counter = 0 To 5
-                For month = 0 To 6
-                    g.DrawString(items.Item(day).Number, myfont, mybrush, Column(month) + 3, Row(counter) + 3)
+                For col = 0 To 6
+                    g.DrawString(items.Item(day).Number, myfont, mybrush, Column(col) + 3, Row(counter) + 3)
                     day += 1
                 Next
             Next
@@ -157,11 +156,11 @@ Public Class newgrid
         redrawing = True
         Dim c As CalendarItem
         Dim col As Integer = 0
-        Dim day As Integer = 0
+        Dim firstdaycol As Integer = 0
 
-        day = FindFirstDayOfmonth(mydate)
-        Dim pass As Integer = 1
-        Dim endrowstart As Boolean = False
+        firstdaycol = FindFirstDayOfmonth(mydate)
+        Dim daynumber As Integer = 1
+        Dim monthended As Boolean = False
 
         Dim foundfirstday As Boolean = False
         Dim counter As Integer = 0
@@ -173,21 +172,21 @@ Public Class newgrid
                 items.Add(c)
 
                 If foundfirstday = False Then
-                    If col = day Then
+                    If col = firstdaycol Then
                         foundfirstday = True
                     End If
                     c.Number = ""
                 End If
 
                 If foundfirstday = True Then
-                    If endrowstart = False Then
+                    If monthended = False Then
                         ' Number must be set before Add runs, because Add finds its cell by
                         ' matching Val(Number) to the day. Blank cells give 0 and never match.
-                        c.Number = pass
+                        c.Number = daynumber
 
                         'find appointment for this day that needs to be shown in the calendar
                         Dim i As IAppointment
-                        For Each i In AppointmentLinker.Appointments.DayIAC(mydate.Year, mydate.Month, pass)
+                        For Each i In AppointmentLinker.Appointments.DayIAC(mydate.Year, mydate.Month, daynumber)
 
                             ' No height pass here, because movesubs lays out every cell once
                             ' the whole grid exists.
@@ -198,13 +197,13 @@ Public Class newgrid
                     Else
                         c.Number = ""
                     End If
-                    pass += 1
+                    daynumber += 1
                 End If
 
                 ' After the last day of the month, the remaining cells stay blank.
-                If (pass - 1) >= DateTime.DaysInMonth(mydate.Year, mydate.Month) Then
-                    endrowstart = True
-                    pass = 1
+                If (daynumber - 1) >= DateTime.DaysInMonth(mydate.Year, mydate.Month) Then
+                    monthended = True
+                    daynumber = 1
 
 
                 End If
@@ -247,7 +246,6 @@ Public Class newgrid
     End Sub
     Private Sub recalcHeight(ByVal c As CalendarItem)
         If c.subs.Count <= 0 Then Exit Sub
-        Dim firstsub As CalenderSubItem = c.subs.Item(0)
 
         Dim counter As Integer
 
@@ -255,12 +253,12 @@ Public Class newgrid
         ' Each further pass shrinks every sub by 1 pixel until they all fit below the 17-pixel
         ' day number strip. With a row height of 33 and 2 subs, the total goes from 32 down to
         ' 16, so each sub is 8 pixels high.
-        Dim mydiff As Integer = 16
-        Dim s2 As CalenderSubItem
+        Dim startheight As Integer = 16
+        Dim subitem As CalenderSubItem
         'this will recalculate the sub heights for each object in the grid
         Dim Num As Integer = c.subs.Count
 
-        Dim totalheight As Integer = mydiff * Num
+        Dim totalheight As Integer = startheight * Num
         Do
             totalheight = totalheight - Num
         Loop While totalheight > RowHeight() - 17
@@ -268,24 +266,24 @@ Public Class newgrid
         c.subs.SetHeight(totalheight / Num)
 
         For counter = 0 To (c.subs.Count - 1)
-            s2 = c.subs.Item(counter)
+            subitem = c.subs.Item(counter)
             ' One pixel narrower than the column and offset by one, so the grid line stays
             ' visible.
-            s2.Width = ColumnWidth() - 1
+            subitem.Width = ColumnWidth() - 1
 
-            s2.Location = New Point(Column(c.gridposition.X) + 1, Row(c.gridposition.Y) + 17 + (s2.Height * counter))
+            subitem.Location = New Point(Column(c.gridposition.X) + 1, Row(c.gridposition.Y) + 17 + (subitem.Height * counter))
             Try
                 ' Copies the part of the grid's background lying under the sub into its own
                 ' bitmap, so the sub appears to sit on the grid image.
                 If drawBackimage = True AndAlso Me.BackgroundImage IsNot Nothing Then
                     Dim img As Bitmap
                     Dim g As Graphics
-                    img = New Bitmap(s2.Width, s2.Height)
+                    img = New Bitmap(subitem.Width, subitem.Height)
                     g = Graphics.FromImage(img)
-                    g.DrawImage(Me.BackgroundImage, 0, 0, New Rectangle(s2.Location.X, s2.Location.Y, s2.Width, s2.Height), GraphicsUnit.Pixel)
+                    g.DrawImage(Me.BackgroundImage, 0, 0, New Rectangle(subitem.Location.X, subitem.Location.Y, subitem.Width, subitem.Height), GraphicsUnit.Pixel)
 
-                    If s2.BackgroundImage IsNot Nothing Then s2.BackgroundImage.Dispose()
-                    s2.BackgroundImage = img
+                    If subitem.BackgroundImage IsNot Nothing Then subitem.BackgroundImage.Dispose()
+                    subitem.BackgroundImage = img
                     g.Dispose()
                 End If
             Catch
@@ -326,7 +324,7 @@ Public Class newgrid
     Private Sub newgrid_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DoubleClick
         ' clickpoint still holds the pixel position stored by the preceding MouseUp. Integer
         ' division turns it into the grid column and row.
-        clickpoint = New Point((clickpoint.X \ ColumnWidth).ToString, (clickpoint.Y \ RowHeight).ToString)
+        clickpoint = New Point(clickpoint.X \ ColumnWidth, clickpoint.Y \ RowHeight)
 
         For Each c As CalendarItem In items
             ' Blank cells before and after the month do nothing.
@@ -334,7 +332,7 @@ Public Class newgrid
                 Dim addform As New AddAppointment
                 Dim newdate As Date
 
-                newdate = New Date(mydate.Year, mydate.Month, CInt(c.Number.ToString))
+                newdate = New Date(mydate.Year, mydate.Month, CInt(c.Number))
                 Dim app As Appointment
                 app = addform.ShowDate(newdate)
                 If app IsNot Nothing Then AppointmentLinker.Appointments.Add(app)
@@ -345,7 +343,7 @@ Public Class newgrid
     Private Sub newgrid_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseUp
         Me.clickpoint = New System.Drawing.Point(e.X, e.Y)
         If e.Button = MouseButtons.Right Then
-            Me.clickpoint = New Point((clickpoint.X \ ColumnWidth).ToString, (clickpoint.Y \ RowHeight).ToString)
+            Me.clickpoint = New Point(clickpoint.X \ ColumnWidth, clickpoint.Y \ RowHeight)
 
             For Each c As CalendarItem In items
                 If c.gridposition.Equals(clickpoint) AndAlso c.Number <> "" Then
@@ -354,9 +352,9 @@ Public Class newgrid
                         Dim mycont As New SkinnedContextMenu
                         mycont.AddSkinnedMenuItem(New SkinnedMenuItem("Events for " + mydate.Month.ToString + " " + c.Number))
                         mycont.AddSkinnedMenuItem(New SkinnedMenuItem("-"))
-                        Dim n As CalenderSubItem
-                        For Each n In c.subs
-                            Dim newapp As IAppointment = n.Appointment
+                        Dim subitem As CalenderSubItem
+                        For Each subitem In c.subs
+                            Dim newapp As IAppointment = subitem.Appointment
                             Dim curitem As New SkinnedMenuItem(newapp.Description)
                             curitem.IconImage = newapp.AppointmentType.Picture
                             ' The appointment is carried in Tag for

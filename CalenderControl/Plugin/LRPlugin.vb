@@ -28,8 +28,7 @@ Namespace Plugin
         Public Sub Initialize(ByVal params As Life_Runner.Plugin.CCParams) Implements Life_Runner.Plugin.IView.Initialize
             ' Sized to match the designer size of this control, so the host form opens big enough
             ' to show the grid and the status area.
-            Dim B As Life_Runner.Plugin.ILRControlForm = params.BaseForm
-            B.Size = New System.Drawing.Size(600, 480)
+            params.BaseForm.Size = New System.Drawing.Size(600, 480)
             Paintbackground()
 
         End Sub
@@ -51,38 +50,36 @@ Namespace Plugin
                         Dim thumb As Image = New Bitmap(source, Me.Size)
                         source.Dispose()
 
-                        Dim clr As Bitmap = New Bitmap(mycontrol.Width, mycontrol.Height)
+                        Dim gridimage As Bitmap = New Bitmap(mycontrol.Width, mycontrol.Height)
 
 
-                        Dim gh As Graphics = Graphics.FromImage(clr)
+                        Dim g As Graphics = Graphics.FromImage(gridimage)
                         Dim orig As Rectangle = New Rectangle(Me.DockPadding.Left, Me.DockPadding.Top, Me.Width - Me.DockPadding.Left - Me.DockPadding.Right, Me.Height - (Me.DockPadding.Top + Me.DockPadding.Bottom))
 
-                        Dim clroring As Rectangle = orig
-
-                        gh.DrawImage(thumb, 0, 0, clroring, GraphicsUnit.Pixel)
-                        gh.Dispose()
+                        g.DrawImage(thumb, 0, 0, orig, GraphicsUnit.Pixel)
+                        g.Dispose()
 
 
 
                         If mycontrol.BackgroundImage IsNot Nothing Then mycontrol.BackgroundImage.Dispose()
-                        mycontrol.BackgroundImage = clr
+                        mycontrol.BackgroundImage = gridimage
                         mycontrol.RedrawSubs()
                         ' The header sits in the top padding, so its piece starts at the image
                         ' origin.
-                        Dim cld As Bitmap = New Bitmap(Daysofweek1.Width, Daysofweek1.Height)
-                        gh = Graphics.FromImage(cld)
-                        gh.DrawImage(thumb, 0, 0, New Rectangle(0, 0, Daysofweek1.Width, Daysofweek1.Height), GraphicsUnit.Pixel)
+                        Dim headerimage As Bitmap = New Bitmap(Daysofweek1.Width, Daysofweek1.Height)
+                        g = Graphics.FromImage(headerimage)
+                        g.DrawImage(thumb, 0, 0, New Rectangle(0, 0, Daysofweek1.Width, Daysofweek1.Height), GraphicsUnit.Pixel)
 
                         If Daysofweek1.BackgroundImage IsNot Nothing Then Daysofweek1.BackgroundImage.Dispose()
-                        Daysofweek1.BackgroundImage = cld
-                        gh.Dispose()
+                        Daysofweek1.BackgroundImage = headerimage
+                        g.Dispose()
                         ' This strip is not given to any child control. LRPlugin_Paint draws it
                         ' under the status label and date picker.
                         If PaintImage IsNot Nothing Then PaintImage.Dispose()
                         PaintImage = New Bitmap(Me.Width, Me.DockPadding.Bottom)
-                        gh = Graphics.FromImage(PaintImage)
-                        gh.DrawImage(thumb, 0, 0, New Rectangle(0, Me.Height - Me.DockPadding.Bottom, Me.Width, Me.DockPadding.Bottom), GraphicsUnit.Pixel)
-                        gh.Dispose()
+                        g = Graphics.FromImage(PaintImage)
+                        g.DrawImage(thumb, 0, 0, New Rectangle(0, Me.Height - Me.DockPadding.Bottom, Me.Width, Me.DockPadding.Bottom), GraphicsUnit.Pixel)
+                        g.Dispose()
                         thumb.Dispose()
 
 
@@ -123,8 +120,8 @@ Namespace Plugin
 
             'This call is required by the Windows Form Designer.
             InitializeComponent()
-            DateTimePicker1.BackColor = LROptions.Options.BackgroundColor
-            DateTimePicker1.ForeColor = LROptions.Options.TextColor
+            dtpMonth.BackColor = LROptions.Options.BackgroundColor
+            dtpMonth.ForeColor = LROptions.Options.TextColor
             AddHandler LROptions.Options.OptionChanged, AddressOf OChanged
             ' The grid is built here rather than by the designer. It must exist before
             ' Paintbackground or any option handler runs, because both use it without a null
@@ -155,24 +152,24 @@ Namespace Plugin
             Paintbackground()
             Select Case e.ChangedOption
                 Case LROptions.OptionEnum.backgroundcolor
-                    Dim s As System.Windows.Forms.Control
+                    Dim ctl As System.Windows.Forms.Control
 
-                    For Each s In mycontrol.Controls
-                        s.BackColor = LROptions.Options.BackgroundColor
+                    For Each ctl In mycontrol.Controls
+                        ctl.BackColor = LROptions.Options.BackgroundColor
                     Next
 
                 Case LROptions.OptionEnum.TextColor
-                    Dim w As CalenderSubItem
+                    Dim subitem As CalenderSubItem
                     ' Every child of the grid must be a CalenderSubItem, or the loop fails with a
                     ' cast error.
-                    For Each w In mycontrol.Controls
-                        w.mytext.ForeColor = LROptions.Options.TextColor
+                    For Each subitem In mycontrol.Controls
+                        subitem.mytext.ForeColor = LROptions.Options.TextColor
                     Next
             End Select
 
         End Sub
-        Private Sub DateTimePicker1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DateTimePicker1.ValueChanged
-            mycontrol.ChangeDate(DateTimePicker1.Value)
+        Private Sub dtpMonth_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpMonth.ValueChanged
+            mycontrol.ChangeDate(dtpMonth.Value)
         End Sub
 
 
@@ -184,7 +181,7 @@ Namespace Plugin
                     .Location = New Point(Me.DockPadding.Left, Me.DockPadding.Top)
                     .Size = New Size(Me.ClientSize.Width - Me.DockPadding.Left - Me.DockPadding.Right, Me.ClientSize.Height - Me.DockPadding.Top - Me.DockPadding.Bottom)
                 End With
-                DateTimePicker1.ForeColor = LROptions.Options.TextColor
+                dtpMonth.ForeColor = LROptions.Options.TextColor
                 ' Hidden while the sub-items are rebuilt, so the grid does not repaint partway
                 ' through.
                 mycontrol.Hide()
@@ -198,8 +195,8 @@ Namespace Plugin
         End Sub
 
         Private Sub plugin_SetOptions() Implements Life_Runner.Plugin.IPlugin.SetOptions
-            Dim aa As New options(mycontrol)
-            aa.ShowDialog()
+            Dim optionsform As New options(mycontrol)
+            optionsform.ShowDialog()
             Paintbackground()
         End Sub
 
