@@ -139,7 +139,7 @@ Public Class FrmMain
     Friend mnuHelp As SkinnedMenuItem
     Friend mnuHelpAbout As SkinnedMenuItem
     Friend mnuHelpHelp As SkinnedMenuItem
-    Friend mnutest As New SkinnedMenuItem("Register Life Runner")
+    Friend mnuOptionsRegister As New SkinnedMenuItem("Register Life Runner")
 
     Friend ctxmnuTray As SkinnedContextMenu
     Friend mnuTrayExit As SkinnedMenuItem
@@ -227,11 +227,11 @@ Public Class FrmMain
         Me.mnuOptions.AddSkinnedMenuItem(mnuOptionsPlugins)
         Me.mnuOptions.AddSkinnedMenuItem(mnuOptionsSkins)
 
-        ' The register entry only appears when unregistered, and Test removes it once
+        ' The register entry only appears when unregistered, and RegisterLifeRunner removes it once
         ' registration succeeds.
         If MainModule.Registered = False Then
-            AddHandler Me.mnutest.Click, AddressOf Me.Test
-            Me.mnuOptions.AddSkinnedMenuItem(mnutest)
+            AddHandler Me.mnuOptionsRegister.Click, AddressOf Me.RegisterLifeRunner
+            Me.mnuOptions.AddSkinnedMenuItem(mnuOptionsRegister)
 
         End If
 
@@ -616,10 +616,10 @@ Public Class FrmMain
         pevent.Graphics.DrawRectangle(mypen, 0, 0, MyBase.ClientSize.Width - DockPadding.Right, MyBase.ClientSize.Height - DockPadding.Bottom)
     End Sub
 
-    Private Sub Test(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RegisterLifeRunner(ByVal sender As Object, ByVal e As EventArgs)
         If MainModule.RegisterEsellerate Then
-            Me.mnuOptions.RemoveSkinnedMenuItem(mnutest)
-            mnutest.Dispose()
+            Me.mnuOptions.RemoveSkinnedMenuItem(mnuOptionsRegister)
+            mnuOptionsRegister.Dispose()
         End If
     End Sub
     Public Sub SkinSwitch(ByVal sender As Object, ByVal e As EventArgs)
