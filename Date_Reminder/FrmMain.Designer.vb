@@ -17,7 +17,7 @@ Partial Class FrmMain
     Friend WithEvents Notify As System.Windows.Forms.NotifyIcon
     Friend WithEvents ctxgrid As System.Windows.Forms.ContextMenu
     Friend WithEvents TimerReminder As System.Windows.Forms.Timer
-    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents SecondTimer As System.Windows.Forms.Timer
     Friend WithEvents ctxtray As System.Windows.Forms.ContextMenu
     Friend WithEvents ctxmnuFullScreen As System.Windows.Forms.MenuItem
     Friend WithEvents ctxmnuSilent As System.Windows.Forms.MenuItem
@@ -37,7 +37,7 @@ Partial Class FrmMain
         Me.mnuShow = New System.Windows.Forms.MenuItem
         Me.ctxgrid = New System.Windows.Forms.ContextMenu
         Me.TimerReminder = New System.Windows.Forms.Timer(Me.components)
-        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
+        Me.SecondTimer = New System.Windows.Forms.Timer(Me.components)
         Me.NotifyIcons = New System.Windows.Forms.ImageList(Me.components)
         Me.SuspendLayout()
         '
@@ -81,10 +81,10 @@ Partial Class FrmMain
         Me.TimerReminder.Enabled = True
         Me.TimerReminder.Interval = 60000
         '
-        'Timer1
+        'SecondTimer
         '
-        Me.Timer1.Enabled = True
-        Me.Timer1.Interval = 1000
+        Me.SecondTimer.Enabled = True
+        Me.SecondTimer.Interval = 1000
         '
         'NotifyIcons
         '

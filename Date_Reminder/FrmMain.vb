@@ -843,7 +843,7 @@ Public Class FrmMain
         Me.RemindCollection.Clear()
     End Sub
 
-    Private Sub SecondTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer1.Tick
+    Private Sub SecondTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles SecondTimer.Tick
 
 
         ' An IdleSeconds of -1 turns idle detection off entirely.
