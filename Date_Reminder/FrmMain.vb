@@ -666,7 +666,7 @@ Public Class FrmMain
         AppointmentLinker.Appointments.Add(a)
     End Sub
 
-    Private Sub Form1_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.SizeChanged, MyBase.DoneResizing
+    Private Sub FrmMain_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.SizeChanged, MyBase.DoneResizing
         SmartDock()
     End Sub
 
@@ -674,7 +674,7 @@ Public Class FrmMain
     ''' Closing the window ends the whole program, whereas the skinned title bar close button
     ''' only hides it.
     ''' </summary>
-    Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub FrmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' Application.Exit in Exit_Program raises Closing again under Mono; the program is then
         ' already closing.
         If LRConfig.Config.ApplicationState <> LRConfig.Config.AppState.Closing Then Exit_Program(sender, e)
@@ -813,7 +813,7 @@ Public Class FrmMain
     End Sub
 
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Plugins must be loaded before the startup view is selected by name.
         LoadPlugins()
