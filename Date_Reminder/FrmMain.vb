@@ -360,12 +360,12 @@ Public Class FrmMain
             Return Nothing
         End If
 
-        For Each [CType] As System.Type In mycoll
-            MyPluginInterface = New IPluginInterface([CType])
+        For Each PluginClass As System.Type In mycoll
+            MyPluginInterface = New IPluginInterface(PluginClass)
             ' Attached for every type, including ones skipped by Continue For below.
             AddHandler MyPluginInterface.Unloading, AddressOf Me.RemoveViewMenuitem
 
-            If Not [CType].GetInterface("IPlugin") Is Nothing Then
+            If Not PluginClass.GetInterface("IPlugin") Is Nothing Then
                 Select Case MyPluginInterface.PluginType
                     Case PluginStyle.View
                         If pluginType <> PluginStyle.View And pluginType <> PluginStyle.Any Then
@@ -989,14 +989,14 @@ Public Class FrmMain
 
                         'scripts that are not allowed to run in idle or silent mode are skipped in that mode
                         Dim sc As Life_Runner.Plugin.ScriptCommand
-                        Dim p1 As IPluginInterface
+                        Dim scriptplugin As IPluginInterface
 
                         For Each sc In [Rem].Scripts
                             ' Owner lets the script know which appointment the command belongs
                             ' to.
                             sc.Owner = a
-                            p1 = Me.Scripts.Item(sc.Name)
-                            If p1.Status = IPluginStatus.loaded AndAlso _
+                            scriptplugin = Me.Scripts.Item(sc.Name)
+                            If scriptplugin.Status = IPluginStatus.loaded AndAlso _
                                (Not (Options.CurrentMode = Options.Mode.Idle And sc.RunInIdleMode = False)) And _
                                (Not (Options.CurrentMode = Options.Mode.Silent And sc.RunInSilentMode = False)) Then
 
@@ -1024,12 +1024,12 @@ Public Class FrmMain
 
         If newreminds.Count > 0 Then
 
-            For Each p2 As IPluginInterface In Me.Scripts
-                If p2.Status = IPluginStatus.loaded Then
+            For Each scriptplugin As IPluginInterface In Me.Scripts
+                If scriptplugin.Status = IPluginStatus.loaded Then
                     ' Execute runs once per loaded script, after every due reminder has queued
                     ' its commands, so a script handles all of this minute's commands in one
                     ' call.
-                    CType(p2.PluginObject, Plugin.IScript).Execute()
+                    CType(scriptplugin.PluginObject, Plugin.IScript).Execute()
                 End If
             Next
 
