@@ -925,11 +925,10 @@ Public Class FrmMain
         ' hide.
         Me.Task.Show(PopupTitle, PopupText, 300, 6000, 300)
 
-        Dim a As String = "popup.wav"
         ' Flags 0 equals SND_SYNC, so the UI thread waits until the sound ends. The relative
         ' name is resolved against the current directory, and without SND_FILENAME Windows
         ' first tries it as a sound alias.
-        PlaySound(a, 0, 0)
+        PlaySound("popup.wav", 0, SND_SYNC)
     End Sub
 
     Private Sub checkmissedtime()
