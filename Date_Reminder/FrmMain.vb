@@ -95,7 +95,7 @@ Public Class FrmMain
     Private redraw As Boolean = False
     Private prevsize As Size = Me.Size
     Private HideWhenClosed As Boolean = False
-    Private myminutes As Integer = Options.IdleSeconds
+    Private idleseconds As Integer = Options.IdleSeconds
     Private countedseconds As Integer
     Private zoomsize As System.Drawing.Size
     Private prevpos As System.Drawing.Point
