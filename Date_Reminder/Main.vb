@@ -14,7 +14,7 @@ Module MainModule
     Friend myAppointments As New Appointment_Classes.AppointmentHashTable(LRConfig.Config.CurrentConfig.ExecDirectory.ToString, "Appointments.xml", True, False)
     Friend MainForm As FrmMain
     Friend mycontacts As ContactCollection
-    Dim shu As SystemEvents
+    Dim sessionEvents As SystemEvents
     Friend Registered As Boolean = False
 
 
