@@ -623,7 +623,7 @@ Public Class FrmMain
         End If
     End Sub
     Public Sub SkinSwitch(ByVal sender As Object, ByVal e As EventArgs)
-        Dim selector As New SkinSwitcher(CType(Me.myskin, Skin))
+        Dim selector As New SkinSwitcher(Me.myskin)
         selector.ShowDialog()
         Me.Activate()
     End Sub

@@ -24,8 +24,8 @@ Friend Class IPluginInterface
             myname = "UnNamed Plugin"
             mydesc = "No Description"
         Else
-            myname = CType(plugin.GetCustomAttributes(GetType(Life_Runner.Plugin.LRPluginAttribute), False)(0), LRPluginAttribute).Name
-            mydesc = CType(plugin.GetCustomAttributes(GetType(Life_Runner.Plugin.LRPluginAttribute), False)(0), LRPluginAttribute).Description
+            myname = attributes(0).Name
+            mydesc = attributes(0).Description
         End If
         myplugin = plugin
         If Not (plugin.GetInterface("IView", True) Is Nothing) Then
