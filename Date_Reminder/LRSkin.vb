@@ -30,10 +30,10 @@ Inherits Skinning.Skin
         End Get
         Set(ByVal varSkinDirectory As DirectoryInfo)
             Try
-                Dim o As New Life_Runner.LROptions.SkinConfig
-                o.GetOptions()
+                Dim oldconfig As New Life_Runner.LROptions.SkinConfig
+                oldconfig.GetOptions()
                 ' The first change applies the saved startup skin: the options in use are that skin's own.
-                o.Serialize(If(started, myfiles, varSkinDirectory).ToString & "\SkinConfig.xml")
+                oldconfig.Serialize(If(started, myfiles, varSkinDirectory).ToString & "\SkinConfig.xml")
                 started = True
 
                 myfiles = varSkinDirectory
@@ -43,9 +43,9 @@ Inherits Skinning.Skin
                 myTitleBar.MaximizeButton.SkinImage = Bitmap.FromFile(IO.Path.Combine(myfiles.FullName, "maximize.bmp"))
                 mymenu.SkinImage = Image.FromFile(IO.Path.Combine(myfiles.FullName, "MenuBar.bmp"))
 
-                Dim d As New LROptions.SkinConfig
-                d.Deserialize(myfiles.ToString & "\SkinConfig.xml")
-                d.SetOptions()
+                Dim newconfig As New LROptions.SkinConfig
+                newconfig.Deserialize(myfiles.ToString & "\SkinConfig.xml")
+                newconfig.SetOptions()
             Catch
             End Try
 
