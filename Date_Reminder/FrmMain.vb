@@ -150,7 +150,7 @@ Public Class FrmMain
     Private _blinkindex As Integer = 0
     ' The minute remind last checked; the minute the window is made in is not checked.
     Private remindedminute As Integer = Date.Now.Minute
-    Private WithEvents Task As New CustomUIControls.TaskbarNotifier
+    Private WithEvents Popup As New CustomUIControls.TaskbarNotifier
 
     Private TaskThread As Thread
     Private PopupTitle As String
@@ -548,12 +548,12 @@ Public Class FrmMain
         ' inside that size; content ends at 155 x 115. Image.FromFile throws if the image is
         ' missing.
         Dim basebmp As Bitmap = New Bitmap(Image.FromFile(Options.BackgroundImagePath), New Size(170, 140))
-        Me.Task.SetBackgroundBitmap(basebmp, Color.FromArgb(255, 0, 255))
-        Me.Task.SetCloseBitmap(LRConfig.Config.CurrentConfig.ExecDirectory.ToString & "\Close.bmp", Color.FromArgb(255, 0, 255), New Point(150, 10))
-        Me.Task.TitleRectangle = New Rectangle(10, 10, 150, 25)
-        Me.Task.ContentRectangle = New Rectangle(15, 35, 140, 80)
+        Me.Popup.SetBackgroundBitmap(basebmp, Color.FromArgb(255, 0, 255))
+        Me.Popup.SetCloseBitmap(LRConfig.Config.CurrentConfig.ExecDirectory.ToString & "\Close.bmp", Color.FromArgb(255, 0, 255), New Point(150, 10))
+        Me.Popup.TitleRectangle = New Rectangle(10, 10, 150, 25)
+        Me.Popup.ContentRectangle = New Rectangle(15, 35, 140, 80)
 
-        AddHandler Task.ContentClick, AddressOf Me.ShowDetails
+        AddHandler Popup.ContentClick, AddressOf Me.ShowDetails
         Me.tmrReminder = New System.Timers.Timer(60000)
 
     End Sub
@@ -595,7 +595,7 @@ Public Class FrmMain
             Case OptionEnum.BackgroundImagePath
                 ' Must match the size and transparent key used in initpopup.
                 Dim basebmp As Bitmap = New Bitmap(Image.FromFile(Options.BackgroundImagePath), New Size(170, 140))
-                Me.Task.SetBackgroundBitmap(basebmp, Color.FromArgb(255, 0, 255))
+                Me.Popup.SetBackgroundBitmap(basebmp, Color.FromArgb(255, 0, 255))
             Case OptionEnum.SkinForm
                 If Options.SkinForm Then
                     Me.ForeColor = Options.TextColor
@@ -923,7 +923,7 @@ Public Class FrmMain
         Me.PopupText = message
         ' TaskbarNotifier timings are in milliseconds: 300 to appear, 6000 visible, 300 to
         ' hide.
-        Me.Task.Show(PopupTitle, PopupText, 300, 6000, 300)
+        Me.Popup.Show(PopupTitle, PopupText, 300, 6000, 300)
 
         ' Flags 0 equals SND_SYNC, so the UI thread waits until the sound ends. The relative
         ' name is resolved against the current directory, and without SND_FILENAME Windows
