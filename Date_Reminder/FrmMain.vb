@@ -806,7 +806,7 @@ Public Class FrmMain
             CType(currentview.PluginObject, Life_Runner.Plugin.IView).ViewControl.Invalidate(True)
         End If
     End Sub
-    Private Sub MenuItem19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub GenerateException(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If MsgBox("Generate Exception (this will crash the program)?", MsgBoxStyle.YesNo, "Debugging") = MsgBoxResult.Yes Then
             Throw New Exception("This is a test exception")
         End If
