@@ -1101,10 +1101,10 @@ Public Class FrmMain
         Public Sub Remove(ByVal d As DoNotLoad)
             Me.List.Remove(d)
         End Sub
-        Public Function IsNoLoad(ByVal d As IPluginInterface) As Boolean
+        Public Function IsNoLoad(ByVal plugin As IPluginInterface) As Boolean
             For Each dn As DoNotLoad In Me.List
                 ' Both the name and the plugin style must match.
-                If dn.Name = d.Name And dn.Type = d.PluginType Then
+                If dn.Name = plugin.Name And dn.Type = plugin.PluginType Then
                     Return True
                 End If
             Next
