@@ -95,7 +95,7 @@ Public Class FrmMain
     Private redraw As Boolean = False
     Private prevsize As Size = Me.Size
     Private HideWhenClosed As Boolean = False
-    Private myminutes As Integer = Options.IdleSeconds
+    Private idleseconds As Integer = Options.IdleSeconds
     Private countedseconds As Integer
     Private zoomsize As System.Drawing.Size
     Private prevpos As System.Drawing.Point
@@ -139,7 +139,7 @@ Public Class FrmMain
     Friend mnuHelp As SkinnedMenuItem
     Friend mnuHelpAbout As SkinnedMenuItem
     Friend mnuHelpHelp As SkinnedMenuItem
-    Friend mnutest As New SkinnedMenuItem("Register Life Runner")
+    Friend mnuOptionsRegister As New SkinnedMenuItem("Register Life Runner")
 
     Friend ctxmnuTray As SkinnedContextMenu
     Friend mnuTrayExit As SkinnedMenuItem
@@ -150,7 +150,7 @@ Public Class FrmMain
     Private _blinkindex As Integer = 0
     ' The minute remind last checked; the minute the window is made in is not checked.
     Private remindedminute As Integer = Date.Now.Minute
-    Private WithEvents Task As New CustomUIControls.TaskbarNotifier
+    Private WithEvents Popup As New CustomUIControls.TaskbarNotifier
 
     Private TaskThread As Thread
     Private PopupTitle As String
@@ -227,11 +227,11 @@ Public Class FrmMain
         Me.mnuOptions.AddSkinnedMenuItem(mnuOptionsPlugins)
         Me.mnuOptions.AddSkinnedMenuItem(mnuOptionsSkins)
 
-        ' The register entry only appears when unregistered, and Test removes it once
+        ' The register entry only appears when unregistered, and RegisterLifeRunner removes it once
         ' registration succeeds.
         If MainModule.Registered = False Then
-            AddHandler Me.mnutest.Click, AddressOf Me.Test
-            Me.mnuOptions.AddSkinnedMenuItem(mnutest)
+            AddHandler Me.mnuOptionsRegister.Click, AddressOf Me.RegisterLifeRunner
+            Me.mnuOptions.AddSkinnedMenuItem(mnuOptionsRegister)
 
         End If
 
@@ -360,12 +360,12 @@ Public Class FrmMain
             Return Nothing
         End If
 
-        For Each [CType] As System.Type In mycoll
-            MyPluginInterface = New IPluginInterface([CType])
+        For Each PluginClass As System.Type In mycoll
+            MyPluginInterface = New IPluginInterface(PluginClass)
             ' Attached for every type, including ones skipped by Continue For below.
             AddHandler MyPluginInterface.Unloading, AddressOf Me.RemoveViewMenuitem
 
-            If Not [CType].GetInterface("IPlugin") Is Nothing Then
+            If Not PluginClass.GetInterface("IPlugin") Is Nothing Then
                 Select Case MyPluginInterface.PluginType
                     Case PluginStyle.View
                         If pluginType <> PluginStyle.View And pluginType <> PluginStyle.Any Then
@@ -548,12 +548,12 @@ Public Class FrmMain
         ' inside that size; content ends at 155 x 115. Image.FromFile throws if the image is
         ' missing.
         Dim basebmp As Bitmap = New Bitmap(Image.FromFile(Options.BackgroundImagePath), New Size(170, 140))
-        Me.Task.SetBackgroundBitmap(basebmp, Color.FromArgb(255, 0, 255))
-        Me.Task.SetCloseBitmap(LRConfig.Config.CurrentConfig.ExecDirectory.ToString & "\Close.bmp", Color.FromArgb(255, 0, 255), New Point(150, 10))
-        Me.Task.TitleRectangle = New Rectangle(10, 10, 150, 25)
-        Me.Task.ContentRectangle = New Rectangle(15, 35, 140, 80)
+        Me.Popup.SetBackgroundBitmap(basebmp, Color.FromArgb(255, 0, 255))
+        Me.Popup.SetCloseBitmap(LRConfig.Config.CurrentConfig.ExecDirectory.ToString & "\Close.bmp", Color.FromArgb(255, 0, 255), New Point(150, 10))
+        Me.Popup.TitleRectangle = New Rectangle(10, 10, 150, 25)
+        Me.Popup.ContentRectangle = New Rectangle(15, 35, 140, 80)
 
-        AddHandler Task.ContentClick, AddressOf Me.ShowDetails
+        AddHandler Popup.ContentClick, AddressOf Me.ShowDetails
         Me.tmrReminder = New System.Timers.Timer(60000)
 
     End Sub
@@ -595,7 +595,7 @@ Public Class FrmMain
             Case OptionEnum.BackgroundImagePath
                 ' Must match the size and transparent key used in initpopup.
                 Dim basebmp As Bitmap = New Bitmap(Image.FromFile(Options.BackgroundImagePath), New Size(170, 140))
-                Me.Task.SetBackgroundBitmap(basebmp, Color.FromArgb(255, 0, 255))
+                Me.Popup.SetBackgroundBitmap(basebmp, Color.FromArgb(255, 0, 255))
             Case OptionEnum.SkinForm
                 If Options.SkinForm Then
                     Me.ForeColor = Options.TextColor
@@ -616,14 +616,14 @@ Public Class FrmMain
         pevent.Graphics.DrawRectangle(mypen, 0, 0, MyBase.ClientSize.Width - DockPadding.Right, MyBase.ClientSize.Height - DockPadding.Bottom)
     End Sub
 
-    Private Sub Test(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RegisterLifeRunner(ByVal sender As Object, ByVal e As EventArgs)
         If MainModule.RegisterEsellerate Then
-            Me.mnuOptions.RemoveSkinnedMenuItem(mnutest)
-            mnutest.Dispose()
+            Me.mnuOptions.RemoveSkinnedMenuItem(mnuOptionsRegister)
+            mnuOptionsRegister.Dispose()
         End If
     End Sub
     Public Sub SkinSwitch(ByVal sender As Object, ByVal e As EventArgs)
-        Dim selector As New SkinSwitcher(CType(Me.myskin, Skin))
+        Dim selector As New SkinSwitcher(Me.myskin)
         selector.ShowDialog()
         Me.Activate()
     End Sub
@@ -666,7 +666,7 @@ Public Class FrmMain
         AppointmentLinker.Appointments.Add(a)
     End Sub
 
-    Private Sub Form1_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.SizeChanged, MyBase.DoneResizing
+    Private Sub FrmMain_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.SizeChanged, MyBase.DoneResizing
         SmartDock()
     End Sub
 
@@ -674,7 +674,7 @@ Public Class FrmMain
     ''' Closing the window ends the whole program, whereas the skinned title bar close button
     ''' only hides it.
     ''' </summary>
-    Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub FrmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' Application.Exit in Exit_Program raises Closing again under Mono; the program is then
         ' already closing.
         If LRConfig.Config.ApplicationState <> LRConfig.Config.AppState.Closing Then Exit_Program(sender, e)
@@ -806,14 +806,14 @@ Public Class FrmMain
             CType(currentview.PluginObject, Life_Runner.Plugin.IView).ViewControl.Invalidate(True)
         End If
     End Sub
-    Private Sub MenuItem19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub GenerateException(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If MsgBox("Generate Exception (this will crash the program)?", MsgBoxStyle.YesNo, "Debugging") = MsgBoxResult.Yes Then
             Throw New Exception("This is a test exception")
         End If
     End Sub
 
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Plugins must be loaded before the startup view is selected by name.
         LoadPlugins()
@@ -843,7 +843,7 @@ Public Class FrmMain
         Me.RemindCollection.Clear()
     End Sub
 
-    Private Sub SecondTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer1.Tick
+    Private Sub SecondTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles SecondTimer.Tick
 
 
         ' An IdleSeconds of -1 turns idle detection off entirely.
@@ -923,13 +923,12 @@ Public Class FrmMain
         Me.PopupText = message
         ' TaskbarNotifier timings are in milliseconds: 300 to appear, 6000 visible, 300 to
         ' hide.
-        Me.Task.Show(PopupTitle, PopupText, 300, 6000, 300)
+        Me.Popup.Show(PopupTitle, PopupText, 300, 6000, 300)
 
-        Dim a As String = "popup.wav"
         ' Flags 0 equals SND_SYNC, so the UI thread waits until the sound ends. The relative
         ' name is resolved against the current directory, and without SND_FILENAME Windows
         ' first tries it as a sound alias.
-        PlaySound(a, 0, 0)
+        PlaySound("popup.wav", 0, SND_SYNC)
     End Sub
 
     Private Sub checkmissedtime()
@@ -989,14 +988,14 @@ Public Class FrmMain
 
                         'scripts that are not allowed to run in idle or silent mode are skipped in that mode
                         Dim sc As Life_Runner.Plugin.ScriptCommand
-                        Dim p1 As IPluginInterface
+                        Dim scriptplugin As IPluginInterface
 
                         For Each sc In [Rem].Scripts
                             ' Owner lets the script know which appointment the command belongs
                             ' to.
                             sc.Owner = a
-                            p1 = Me.Scripts.Item(sc.Name)
-                            If p1.Status = IPluginStatus.loaded AndAlso _
+                            scriptplugin = Me.Scripts.Item(sc.Name)
+                            If scriptplugin.Status = IPluginStatus.loaded AndAlso _
                                (Not (Options.CurrentMode = Options.Mode.Idle And sc.RunInIdleMode = False)) And _
                                (Not (Options.CurrentMode = Options.Mode.Silent And sc.RunInSilentMode = False)) Then
 
@@ -1024,12 +1023,12 @@ Public Class FrmMain
 
         If newreminds.Count > 0 Then
 
-            For Each p2 As IPluginInterface In Me.Scripts
-                If p2.Status = IPluginStatus.loaded Then
+            For Each scriptplugin As IPluginInterface In Me.Scripts
+                If scriptplugin.Status = IPluginStatus.loaded Then
                     ' Execute runs once per loaded script, after every due reminder has queued
                     ' its commands, so a script handles all of this minute's commands in one
                     ' call.
-                    CType(p2.PluginObject, Plugin.IScript).Execute()
+                    CType(scriptplugin.PluginObject, Plugin.IScript).Execute()
                 End If
             Next
 
@@ -1102,10 +1101,10 @@ Public Class FrmMain
         Public Sub Remove(ByVal d As DoNotLoad)
             Me.List.Remove(d)
         End Sub
-        Public Function IsNoLoad(ByVal d As IPluginInterface) As Boolean
+        Public Function IsNoLoad(ByVal plugin As IPluginInterface) As Boolean
             For Each dn As DoNotLoad In Me.List
                 ' Both the name and the plugin style must match.
-                If dn.Name = d.Name And dn.Type = d.PluginType Then
+                If dn.Name = plugin.Name And dn.Type = plugin.PluginType Then
                     Return True
                 End If
             Next
