@@ -11,9 +11,9 @@ Partial Class AddAppointment
         MyBase.Dispose(disposing)
     End Sub
 
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
-    Friend WithEvents l As System.Windows.Forms.ImageList
+    Friend WithEvents imlTypes As System.Windows.Forms.ImageList
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
     Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
@@ -61,9 +61,9 @@ Partial Class AddAppointment
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(AddAppointment))
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.btnOK = New System.Windows.Forms.Button
         Me.btnCancel = New System.Windows.Forms.Button
-        Me.l = New System.Windows.Forms.ImageList(Me.components)
+        Me.imlTypes = New System.Windows.Forms.ImageList(Me.components)
         Me.TabControl1 = New System.Windows.Forms.TabControl
         Me.TabPage1 = New System.Windows.Forms.TabPage
         Me.Label9 = New System.Windows.Forms.Label
@@ -109,13 +109,13 @@ Partial Class AddAppointment
         Me.TabPage3.SuspendLayout()
         Me.SuspendLayout()
         '
-        'Button1
+        'btnOK
         '
-        Me.Button1.Anchor = System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right
-        Me.Button1.Location = New System.Drawing.Point(344, 352)
-        Me.Button1.Name = "Button1"
-        Me.Button1.TabIndex = 6
-        Me.Button1.Text = "OK"
+        Me.btnOK.Anchor = System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right
+        Me.btnOK.Location = New System.Drawing.Point(344, 352)
+        Me.btnOK.Name = "btnOK"
+        Me.btnOK.TabIndex = 6
+        Me.btnOK.Text = "OK"
         '
         'btnCancel
         '
@@ -125,12 +125,12 @@ Partial Class AddAppointment
         Me.btnCancel.TabIndex = 10
         Me.btnCancel.Text = "Cancel"
         '
-        'l
+        'imlTypes
         '
-        Me.l.ColorDepth = System.Windows.Forms.ColorDepth.Depth8Bit
-        Me.l.ImageSize = New System.Drawing.Size(16, 16)
-        Me.l.ImageStream = CType(resources.GetObject("l.ImageStream"), System.Windows.Forms.ImageListStreamer)
-        Me.l.TransparentColor = System.Drawing.Color.Transparent
+        Me.imlTypes.ColorDepth = System.Windows.Forms.ColorDepth.Depth8Bit
+        Me.imlTypes.ImageSize = New System.Drawing.Size(16, 16)
+        Me.imlTypes.ImageStream = CType(resources.GetObject("imlTypes.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.imlTypes.TransparentColor = System.Drawing.Color.Transparent
         '
         'TabControl1
         '
@@ -453,7 +453,7 @@ Partial Class AddAppointment
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(522, 376)
         Me.ControlBox = False
-        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.TabControl1, Me.btnCancel, Me.Button1})
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.TabControl1, Me.btnCancel, Me.btnOK})
         CType(Me, System.Windows.Forms.ScrollableControl).DockPadding.Bottom = 30
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)

@@ -8,7 +8,7 @@ Public Class AddAppointment
         'This call is required by the Windows Form Designer.
         InitializeComponent()
 
-        tempdatetype = New Appointment_Classes.DateType(l.Images(0), "Event")
+        tempdatetype = New Appointment_Classes.DateType(imlTypes.Images(0), "Event")
         dtpdate.Value = Date.Today
         cntAll.AddContacts(AppointmentLinker.Contacts)
         'Add any initialization after the InitializeComponent() call
@@ -125,10 +125,10 @@ Public Class AddAppointment
 
         If Not Me.cboType.Text = "" Then 'type selected
             ' A name not yet known becomes a new type from tempdatetype, which the text handlers
-            ' rebuilt for that name. With no picture chosen it gets the first image in l.
+            ' rebuilt for that name. With no picture chosen it gets the first image in imlTypes.
             If Not DateTypes.Exists(Me.cboType.text) Then 'if type is new
                 If tempdatetype.Picture Is Nothing Then
-                    tempdatetype.SetPicture(l.Images(0))
+                    tempdatetype.SetPicture(imlTypes.Images(0))
                 End If
                 DateTypes.Add(tempdatetype)
                 sc.AppointmentType = tempdatetype
@@ -140,8 +140,8 @@ Public Class AddAppointment
         End If
         If Me.chkduration.Checked = False Then ' has a duration
             ' The end keeps only the hour and minute of dtpEndTime, the same minute precision
-            ' Button1_Click uses to check it against the start. It is set before HasDuration, so
-            ' an end equal to the start, which Button1_Click allows, is accepted.
+            ' btnOK_Click uses to check it against the start. It is set before HasDuration, so
+            ' an end equal to the start, which btnOK_Click allows, is accepted.
             sc.EndTime = New Date(Me.dtpEndDate.Value.Year, Me.dtpEndDate.Value.Month, Me.dtpEndDate.Value.Day, Me.dtpEndTime.Value.Hour, Me.dtpEndTime.Value.Minute, 0)
             sc.HasDuration = True
         Else
@@ -160,7 +160,7 @@ Public Class AddAppointment
             End If
             tr.Interval = Convert.ToInt32(Me.numinterval.Value)
             ' The list items Days, Weeks, Months and Years are parsed by name, ignoring case.
-            ' Button1_Click refuses OK when repeat is checked and nothing is selected.
+            ' btnOK_Click refuses OK when repeat is checked and nothing is selected.
             tr.IntervalType = CType([Enum].Parse(GetType(Appointment_Classes.RepeatType), lstrepeat.SelectedItem, True), Appointment_Classes.RepeatType)
             ' sc itself is the first occurrence, so its date is listed as an exception of its own
             ' repeat rule.
@@ -177,7 +177,7 @@ Public Class AddAppointment
         Return sc
     End Function
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Dim errors As String = Nothing
         ' Comparing a String with Nothing is also true for "", so an empty category becomes
         ' "Event" before validation.
@@ -286,12 +286,12 @@ Public Class AddAppointment
         End With
     End Sub
 
-    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAddReminder.Click
+    Private Sub BtnAddReminder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAddReminder.Click
         Dim ar As New AddReminder
         Dim newdate As Date
-        Dim dawn As Date = Me.dtpDate.Value
-        Dim et As Date = Me.dtpTime.Value
-        newdate = New Date(dawn.Year, dawn.Month, dawn.Day, et.Hour, et.Minute, et.Second) 'removes milliseconds
+        Dim startday As Date = Me.dtpDate.Value
+        Dim starttime As Date = Me.dtpTime.Value
+        newdate = New Date(startday.Year, startday.Month, startday.Day, starttime.Hour, starttime.Minute, starttime.Second) 'removes milliseconds
         Dim re As Life_Runner.Appointment_Classes.Reminder = ar.ShowDialog(newdate)
         Me.AddReminder(re)
     End Sub

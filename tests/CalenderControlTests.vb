@@ -82,7 +82,7 @@ Public Class CalenderControlTests
                                                          CoreTests.Find(Of TextBox)(d, "txtPerson").Text = "Picnic"
                                                          ' A day the dialog would refuse is cancelled instead of stopping at its message.
                                                          Dim ends As Date = CoreTests.Find(Of DateTimePicker)(d, "dtpEndDate").Value.Date
-                                                         CoreTests.Find(Of Button)(d, If(ends = New Date(2031, 8, 22), "Button1", "btnCancel")).PerformClick()
+                                                         CoreTests.Find(Of Button)(d, If(ends = New Date(2031, 8, 22), "btnOK", "btnCancel")).PerformClick()
                                                      End Sub)
             ' 1 August 2031 is a Friday: the 22nd is row 3, column 5.
             Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance

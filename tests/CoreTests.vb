@@ -63,7 +63,7 @@ Public Class CoreTests
                                    Find(Of ContactViewer)(form, "cntAll").ListView.Items(0).Selected = True
                                    Find(Of Button)(form, "btnaddcontacts").PerformClick()
                                    addedFirstName = Find(Of ContactViewer)(form, "cntAdded").ListView.Items(0).SubItems(1).Text
-                                   Find(Of Button)(form, "Button1").PerformClick()
+                                   Find(Of Button)(form, "btnOK").PerformClick()
                                End Sub
         Dim a As Appointment = form.ShowDate()
 
