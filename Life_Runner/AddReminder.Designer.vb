@@ -29,7 +29,7 @@ Partial Class AddReminder
     Friend WithEvents LstAddedScripts As System.Windows.Forms.ListBox
     Friend WithEvents btnok As System.Windows.Forms.Button
     Friend WithEvents btncancel As System.Windows.Forms.Button
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents btnAddScript As System.Windows.Forms.Button
     Friend WithEvents btnremove As System.Windows.Forms.Button
     Friend WithEvents lbldesc As System.Windows.Forms.Label
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -43,7 +43,7 @@ Partial Class AddReminder
         Me.lstremind = New System.Windows.Forms.ListBox
         Me.grpScripts = New System.Windows.Forms.GroupBox
         Me.btnremove = New System.Windows.Forms.Button
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.btnAddScript = New System.Windows.Forms.Button
         Me.LstAddedScripts = New System.Windows.Forms.ListBox
         Me.btnok = New System.Windows.Forms.Button
         Me.btncancel = New System.Windows.Forms.Button
@@ -119,7 +119,7 @@ Partial Class AddReminder
         '
         'grpScripts
         '
-        Me.grpScripts.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnremove, Me.Button1, Me.LstAddedScripts})
+        Me.grpScripts.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnremove, Me.btnAddScript, Me.LstAddedScripts})
         Me.grpScripts.Dock = System.Windows.Forms.DockStyle.Fill
         Me.grpScripts.Location = New System.Drawing.Point(0, 150)
         Me.grpScripts.Name = "grpScripts"
@@ -137,13 +137,13 @@ Partial Class AddReminder
         Me.btnremove.TabIndex = 4
         Me.btnremove.Text = "Remove Selected Script"
         '
-        'Button1
+        'btnAddScript
         '
-        Me.Button1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button1.Location = New System.Drawing.Point(352, 24)
-        Me.Button1.Name = "Button1"
-        Me.Button1.TabIndex = 3
-        Me.Button1.Text = "Add Script"
+        Me.btnAddScript.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnAddScript.Location = New System.Drawing.Point(352, 24)
+        Me.btnAddScript.Name = "btnAddScript"
+        Me.btnAddScript.TabIndex = 3
+        Me.btnAddScript.Text = "Add Script"
         '
         'LstAddedScripts
         '

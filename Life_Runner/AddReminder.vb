@@ -17,49 +17,45 @@ Public Class AddReminder
     End Sub
     Dim initdate As Date
     ''' <summary>
-    ''' Returns Nothing when the user cancels, because r is only set by OK.
+    ''' Returns Nothing when the user cancels, because newreminder is only set by OK.
     ''' </summary>
     Public Function ShowDialog(ByVal appointmentdate As Object) As Appointment_Classes.Reminder
         initdate = appointmentdate
         MyBase.ShowDialog()
-        Return r
+        Return newreminder
     End Function
-    Dim r As Appointment_Classes.Reminder
+    Dim newreminder As Appointment_Classes.Reminder
     Private Sub btnok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
         Dim realdate As Date
         If rdoBefore.Checked = True Then
             Dim time As TimeSpan
             Dim number As Integer = numNumber.Value
-            Dim dt As Date = initdate
             ' With no unit selected, time stays zero and the reminder falls at the appointment
             ' time itself.
             Select Case lstremind.SelectedItem
                 Case "Hours"
-                    Dim j As New TimeSpan(number, 0, 0)
-                    time = j
+                    time = New TimeSpan(number, 0, 0)
                 Case "Days"
-                    Dim j As New TimeSpan(number, 0, 0, 0)
-                    time = j
+                    time = New TimeSpan(number, 0, 0, 0)
                 Case "Minutes"
-                    Dim j As New TimeSpan(0, number, 0)
-                    time = j
+                    time = New TimeSpan(0, number, 0)
             End Select
             ' For example, 2 Hours before an appointment at 10:00 gives 08:00.
-            realdate = dt.Subtract(time)
+            realdate = initdate.Subtract(time)
         Else
             ' The date comes from one picker and the time of day from the other.
             realdate = dtpremind.Value.Date.Add(dtpRemindTime.Value.TimeOfDay)
         End If
-        r = New Appointment_Classes.Reminder(realdate)
+        newreminder = New Appointment_Classes.Reminder(realdate)
         For Each s As Plugin.ScriptCommand In LstAddedScripts.Items
-            r.Scripts.Add(s)
+            newreminder.Scripts.Add(s)
         Next
-        ' Closing ends the modal dialog; r stays set, so ShowDialog still returns it. A dialog
+        ' Closing ends the modal dialog; newreminder stays set, so ShowDialog still returns it. A dialog
         ' disposed while modal leaves the dialog beneath it disabled under Mono.
         Me.Close()
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnAddScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddScript.Click
         Dim dlg As New AddScript
         Dim r As Plugin.ScriptCommand = dlg.ShowDialog
         If r Is Nothing Then Exit Sub
