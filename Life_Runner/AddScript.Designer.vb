@@ -24,7 +24,7 @@ Partial Class AddScript
 	'It can be modified using the Windows Form Designer.  
 	'Do not modify it using the code editor.
   Friend WithEvents grpset As System.Windows.Forms.GroupBox
-  Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
+  Friend WithEvents lstScripts As System.Windows.Forms.ListBox
   Friend WithEvents chkSilent As System.Windows.Forms.CheckBox
   Friend WithEvents chkIdle As System.Windows.Forms.CheckBox
   Friend WithEvents btnok As System.Windows.Forms.Button
@@ -32,7 +32,7 @@ Partial Class AddScript
   <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
     Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(AddScript))
     Me.grpset = New System.Windows.Forms.GroupBox
-    Me.ListBox1 = New System.Windows.Forms.ListBox
+    Me.lstScripts = New System.Windows.Forms.ListBox
     Me.chkIdle = New System.Windows.Forms.CheckBox
     Me.chkSilent = New System.Windows.Forms.CheckBox
     Me.btnok = New System.Windows.Forms.Button
@@ -49,12 +49,12 @@ Partial Class AddScript
     Me.grpset.TabStop = False
     Me.grpset.Text = "Options"
     '
-    'ListBox1
+    'lstScripts
     '
-    Me.ListBox1.Dock = System.Windows.Forms.DockStyle.Top
-    Me.ListBox1.Name = "ListBox1"
-    Me.ListBox1.Size = New System.Drawing.Size(416, 121)
-    Me.ListBox1.TabIndex = 2
+    Me.lstScripts.Dock = System.Windows.Forms.DockStyle.Top
+    Me.lstScripts.Name = "lstScripts"
+    Me.lstScripts.Size = New System.Drawing.Size(416, 121)
+    Me.lstScripts.TabIndex = 2
     '
     'chkIdle
     '
@@ -99,7 +99,7 @@ Partial Class AddScript
     Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
     Me.ClientSize = New System.Drawing.Size(416, 374)
     Me.ControlBox = False
-    Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnCancel, Me.btnok, Me.chkSilent, Me.chkIdle, Me.grpset, Me.ListBox1})
+    Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnCancel, Me.btnok, Me.chkSilent, Me.chkIdle, Me.grpset, Me.lstScripts})
     Me.DockPadding.Bottom = 100
     Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
     Me.Name = "AddScript"

@@ -16,12 +16,12 @@ Public Class AddScript
 	Dim currentopt As Plugin.ScriptOptionControl
 	Private Sub AddScript_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
     Dim scripts() As Plugin.IScript = LRAPI.GetScript.Invoke()
-		ListBox1.DisplayMember = "Name"
+		lstScripts.DisplayMember = "Name"
 		Dim curscript As Plugin.IScript
     For Each curscript In scripts
       ' Null entries from the script list are skipped so the list box only holds real scripts.
       If Not curscript Is Nothing Then
-        ListBox1.Items.Add(curscript)
+        lstScripts.Items.Add(curscript)
       End If
     Next
   End Sub
@@ -35,13 +35,13 @@ Public Class AddScript
     Return myscript
   End Function
 
-  Private Sub ListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
+  Private Sub lstScripts_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstScripts.SelectedIndexChanged
     ' Remove the previous script's options control first, otherwise both controls would stay
     ' docked in the group box.
     If Not currentopt Is Nothing Then
       grpset.Controls.Remove(currentopt)
     End If
-    Dim cur As Plugin.IScript = ListBox1.SelectedItem
+    Dim cur As Plugin.IScript = lstScripts.SelectedItem
     If Not cur Is Nothing Then
       currentopt = cur.SetupControl
       grpset.Controls.Add(currentopt)
