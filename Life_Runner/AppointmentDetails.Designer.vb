@@ -12,7 +12,7 @@ Partial Class AppointmentDetails
         MyBase.Dispose(disposing)
     End Sub
     Friend WithEvents tabgeneral As System.Windows.Forms.TabPage
-    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents picType As System.Windows.Forms.PictureBox
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label
@@ -27,7 +27,7 @@ Partial Class AppointmentDetails
     Friend WithEvents ContactViewer1 As Life_Runner.ContactViewer
     Friend WithEvents tabDetails As System.Windows.Forms.TabControl
     Friend WithEvents lblRepeat As System.Windows.Forms.Label
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents btnCollapse As System.Windows.Forms.Button
     Friend WithEvents lblEnd As System.Windows.Forms.Label
     Friend WithEvents lblStart As System.Windows.Forms.Label
 
@@ -43,7 +43,7 @@ Partial Class AppointmentDetails
         Me.tabDetails = New System.Windows.Forms.TabControl
         Me.tabgeneral = New System.Windows.Forms.TabPage
         Me.lblRepeat = New System.Windows.Forms.Label
-        Me.PictureBox1 = New System.Windows.Forms.PictureBox
+        Me.picType = New System.Windows.Forms.PictureBox
         Me.Label5 = New System.Windows.Forms.Label
         Me.Label4 = New System.Windows.Forms.Label
         Me.Label3 = New System.Windows.Forms.Label
@@ -58,7 +58,7 @@ Partial Class AppointmentDetails
         Me.ReminderViewer1 = New Life_Runner.ReminderViewer
         Me.tabcontacts = New System.Windows.Forms.TabPage
         Me.ContactViewer1 = New Life_Runner.ContactViewer
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.btnCollapse = New System.Windows.Forms.Button
         Me.tabDetails.SuspendLayout()
         Me.tabgeneral.SuspendLayout()
         Me.tabreminders.SuspendLayout()
@@ -80,7 +80,7 @@ Partial Class AppointmentDetails
         '
         'tabgeneral
         '
-        Me.tabgeneral.Controls.AddRange(New System.Windows.Forms.Control() {Me.lblRepeat, Me.PictureBox1, Me.Label5, Me.Label4, Me.Label3, Me.Label2, Me.Label1, Me.lblEnd, Me.lblStart, Me.txtNote, Me.lblDescription, Me.lblType})
+        Me.tabgeneral.Controls.AddRange(New System.Windows.Forms.Control() {Me.lblRepeat, Me.picType, Me.Label5, Me.Label4, Me.Label3, Me.Label2, Me.Label1, Me.lblEnd, Me.lblStart, Me.txtNote, Me.lblDescription, Me.lblType})
         Me.tabgeneral.Location = New System.Drawing.Point(4, 25)
         Me.tabgeneral.Name = "tabgeneral"
         Me.tabgeneral.Size = New System.Drawing.Size(416, 223)
@@ -96,13 +96,13 @@ Partial Class AppointmentDetails
         Me.lblRepeat.TabIndex = 25
         Me.lblRepeat.Text = "Does not repeat"
         '
-        'PictureBox1
+        'picType
         '
-        Me.PictureBox1.Location = New System.Drawing.Point(8, 32)
-        Me.PictureBox1.Name = "PictureBox1"
-        Me.PictureBox1.Size = New System.Drawing.Size(20, 20)
-        Me.PictureBox1.TabIndex = 24
-        Me.PictureBox1.TabStop = False
+        Me.picType.Location = New System.Drawing.Point(8, 32)
+        Me.picType.Name = "picType"
+        Me.picType.Size = New System.Drawing.Size(20, 20)
+        Me.picType.TabIndex = 24
+        Me.picType.TabStop = False
         '
         'Label5
         '
@@ -228,19 +228,19 @@ Partial Class AppointmentDetails
         Me.ContactViewer1.Size = New System.Drawing.Size(416, 223)
         Me.ContactViewer1.TabIndex = 0
         '
-        'Button1
+        'btnCollapse
         '
-        Me.Button1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button1.FlatStyle = System.Windows.Forms.FlatStyle.Popup
-        Me.Button1.Location = New System.Drawing.Point(392, 0)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(30, 20)
-        Me.Button1.TabIndex = 10
-        Me.Button1.Text = ">>"
+        Me.btnCollapse.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnCollapse.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.btnCollapse.Location = New System.Drawing.Point(392, 0)
+        Me.btnCollapse.Name = "btnCollapse"
+        Me.btnCollapse.Size = New System.Drawing.Size(30, 20)
+        Me.btnCollapse.TabIndex = 10
+        Me.btnCollapse.Text = ">>"
         '
         'AppointmentDetails
         '
-        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.Button1, Me.tabDetails})
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnCollapse, Me.tabDetails})
         Me.DockPadding.Top = 20
         Me.Name = "AppointmentDetails"
         Me.Size = New System.Drawing.Size(424, 272)

@@ -48,13 +48,12 @@ Public Class AppointmentDetails
 
                 Me.txtNote.Text = .Note
                 Me.lblType.Text = .AppointmentType.Name
-                Me.PictureBox1.Image = .AppointmentType.Picture
+                Me.picType.Image = .AppointmentType.Picture
                 Me.ReminderViewer1.AddReminders(.Reminders)
                 If .Repeats.Count > 0 Then
                     ' Only the first repeat rule is shown.
                     Dim r As Repeat = .Repeats(0)
-                    Dim rs As String = "Repeats Every " & r.Interval.ToString & " " & r.IntervalType.ToString & " Until " & r.StopDate.ToLongDateString
-                    Me.lblRepeat.Text = rs
+                    Me.lblRepeat.Text = "Repeats Every " & r.Interval.ToString & " " & r.IntervalType.ToString & " Until " & r.StopDate.ToLongDateString
                 End If
 
                 Me.ContactViewer1.AddContacts(.Contacts)
@@ -62,17 +61,17 @@ Public Class AppointmentDetails
         End With
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnCollapse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCollapse.Click
         If expanded Then
             expanded = False
-            Button1.Text = "<<"
+            btnCollapse.Text = "<<"
             recheight = Me.Height
-            ' 20 matches the top dock padding strip that holds Button1, so only the button row
+            ' 20 matches the top dock padding strip that holds btnCollapse, so only the button row
             ' stays visible.
             Me.Height = 20
         Else
             expanded = True
-            Button1.Text = ">>"
+            btnCollapse.Text = ">>"
             Me.Height = recheight
         End If
     End Sub
@@ -82,7 +81,7 @@ Public Class AppointmentDetails
             Return mycollapseable
         End Get
         Set(ByVal Value As Boolean)
-            ' The 20-pixel top padding reserves the strip above the tabs where Button1 sits.
+            ' The 20-pixel top padding reserves the strip above the tabs where btnCollapse sits.
             If Value = False Then
                 Me.DockPadding.Top = 0
             Else : Me.DockPadding.Top = 20
@@ -97,7 +96,7 @@ Public Class AppointmentDetails
 
     Private Sub AppointmentDetails_ForeColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.ForeColorChanged
         Dim c As Control
-        ' Me.Controls holds only Button1 and tabDetails, so the tab pages are coloured in a
+        ' Me.Controls holds only btnCollapse and tabDetails, so the tab pages are coloured in a
         ' separate loop.
         For Each c In Me.Controls
             c.ForeColor = Me.ForeColor
