@@ -24,7 +24,7 @@ Partial Class ContactViewer
 	Friend WithEvents lstContacts As System.Windows.Forms.ListView
 	Friend WithEvents ContextMenu1 As System.Windows.Forms.ContextMenu
 	Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
-	Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+	Friend WithEvents mnuRemove As System.Windows.Forms.MenuItem
 
 
     'NOTE: The following procedure is required by the Windows Form Designer
@@ -42,7 +42,7 @@ Partial Class ContactViewer
         Me.btnSearch = New System.Windows.Forms.Button
         Me.ContextMenu1 = New System.Windows.Forms.ContextMenu
         Me.MenuItem1 = New System.Windows.Forms.MenuItem
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem
+        Me.mnuRemove = New System.Windows.Forms.MenuItem
         Me.SuspendLayout()
         '
         'lstContacts
@@ -106,17 +106,17 @@ Partial Class ContactViewer
         '
         'ContextMenu1
         '
-        Me.ContextMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem1, Me.MenuItem2})
+        Me.ContextMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem1, Me.mnuRemove})
         '
         'MenuItem1
         '
         Me.MenuItem1.Index = 0
         Me.MenuItem1.Text = "Add New Contact"
         '
-        'MenuItem2
+        'mnuRemove
         '
-        Me.MenuItem2.Index = 1
-        Me.MenuItem2.Text = "Remove Selected Contacts"
+        Me.mnuRemove.Index = 1
+        Me.mnuRemove.Text = "Remove Selected Contacts"
         '
         'ContactViewer
         '

@@ -76,18 +76,18 @@ Public Class ContactViewer
         End Get
     End Property
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSearch.Click
+    Private Sub btnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSearch.Click
         ' Nothing happens unless both a field and a search value are given.
         If cbofield.Text = "" Or txtinfo.Text = "" Then Exit Sub
         Dim item As ContactListviewItem
-        Dim e2 As ContactCollection.SearchField = CType(System.Enum.Parse(GetType(ContactCollection.SearchField), cbofield.Text), ContactCollection.SearchField)
+        Dim field As ContactCollection.SearchField = CType(System.Enum.Parse(GetType(ContactCollection.SearchField), cbofield.Text), ContactCollection.SearchField)
         Dim criteria As String = txtinfo.Text
         ' Every row must be a ContactListviewItem, as AddContact makes them, or this loop's cast
         ' fails.
         For Each item In lstContacts.Items
             ' Matching is whole-value and case-insensitive; matching rows are added to the
             ' selection, and earlier selections stay selected.
-            If CStr(item.Contact.GetType.GetProperty(CStr(e2.ToString)).GetValue(item.Contact, Nothing)).ToUpper = criteria.ToUpper Then
+            If CStr(item.Contact.GetType.GetProperty(field.ToString).GetValue(item.Contact, Nothing)).ToUpper = criteria.ToUpper Then
                 item.Selected = True
                 item.EnsureVisible()
             End If
@@ -123,7 +123,7 @@ Public Class ContactViewer
     ''' SelectedItems is never Nothing, so Removing is raised even with no selection, carrying an
     ''' empty collection.
     ''' </summary>
-    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+    Private Sub mnuRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRemove.Click
         If lstContacts.SelectedItems Is Nothing = False Then
 
             Dim cc As New ContactCollection
