@@ -75,14 +75,14 @@ Partial Public Class ReminderViewer
     ''' <summary>
     ''' Only direct child controls get the new color; controls nested inside them keep their own.
     ''' </summary>
-    Private Sub ContactViewer_ForeColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.ForeColorChanged
+    Private Sub ReminderViewer_ForeColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.ForeColorChanged
         Dim m As System.Windows.Forms.Control
         For Each m In Me.Controls()
             m.ForeColor = Me.ForeColor
         Next
     End Sub
 
-    Private Sub ContactViewer_BackColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.BackColorChanged
+    Private Sub ReminderViewer_BackColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.BackColorChanged
         Dim m As System.Windows.Forms.Control
         For Each m In Me.Controls
             m.BackColor = Me.BackColor
