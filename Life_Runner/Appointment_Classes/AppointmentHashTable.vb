@@ -76,12 +76,12 @@ Public Class AppointmentHashTable
     ''' </summary>
     Public ReadOnly Default Property YearNode(ByVal year As Integer) As NODE
         Get
-            Dim count As NODE = HEAD
-            While (count IsNot Nothing)
-                If Val(count.Name) = year Then
-                    Return count
+            Dim current As NODE = HEAD
+            While (current IsNot Nothing)
+                If Val(current.Name) = year Then
+                    Return current
                 End If
-                count = count.NextNode
+                current = current.NextNode
             End While
             Return Nothing
         End Get
@@ -93,16 +93,16 @@ Public Class AppointmentHashTable
     Public ReadOnly Property MonthNode(ByVal year As Integer, ByVal month As Integer) As NODE
         Get
 
-            Dim count As NODE = YearNode(year)
+            Dim current As NODE = YearNode(year)
             Dim i As Integer
-            If count Is Nothing Then Return Nothing
-            count = count.ChildNode
+            If current Is Nothing Then Return Nothing
+            current = current.ChildNode
             i = 0
-            While i < month And count IsNot Nothing
-                count = count.NextNode
+            While i < month And current IsNot Nothing
+                current = current.NextNode
                 i += 1
             End While
-            Return count
+            Return current
 
         End Get
     End Property
@@ -113,16 +113,16 @@ Public Class AppointmentHashTable
     Public ReadOnly Property DayNode(ByVal year As Integer, ByVal month As Integer, ByVal day As Integer) As NODE
         Get
 
-            Dim count As NODE = MonthNode(year, month)
+            Dim current As NODE = MonthNode(year, month)
             Dim i As Integer
-            If count Is Nothing Then Return Nothing
-            count = count.ChildNode
+            If current Is Nothing Then Return Nothing
+            current = current.ChildNode
             i = 0
-            While i < day And count IsNot Nothing
-                count = count.NextNode
+            While i < day And current IsNot Nothing
+                current = current.NextNode
                 i += 1
             End While
-            Return count
+            Return current
 
         End Get
     End Property
@@ -147,32 +147,32 @@ Public Class AppointmentHashTable
         End Get
     End Property
     ''' <summary>
-    ''' Links a new year node after count. Its child is a "Base Month NODE" sentinel followed by
+    ''' Links a new year node after tail. Its child is a "Base Month NODE" sentinel followed by
     ''' twelve month nodes. Each month's child is a "Base Day NODE" sentinel followed by one node
     ''' per day. MonthNode and DayNode count steps from these sentinels, so each sentinel must stay
     ''' first in its chain.
     ''' </summary>
     Private Sub CreateYear(ByVal year As Integer)
-        Dim count As NODE = HEAD
+        Dim tail As NODE = HEAD
         Dim i As Integer
-        While count.NextNode IsNot Nothing
-            If Val(count.Name) > year Then Exit While
-            count = count.NextNode
+        While tail.NextNode IsNot Nothing
+            If Val(tail.Name) > year Then Exit While
+            tail = tail.NextNode
         End While
         Dim current As New NODE
         current.Name = CType(year, String)
-        current.NextNode = count.NextNode
-        count.NextNode = current
-        count = current
-        Dim ctsave As NODE = count
+        current.NextNode = tail.NextNode
+        tail.NextNode = current
+        tail = current
+        Dim newyear As NODE = tail
 
 
         current = New NODE
         current.Name = "Base Month NODE"
-        count.ChildNode = current
-        count = current
+        tail.ChildNode = current
+        tail = current
         For i = 1 To 12
-            Dim x As Integer
+            Dim day As Integer
             current = New NODE
             ' MonthName follows the current culture. The name is only a label, because lookups go
             ' by position.
@@ -180,18 +180,18 @@ Public Class AppointmentHashTable
             Dim mnode As NODE = current
             mnode.ChildNode = New NODE
             mnode.ChildNode.Name = "Base Day NODE"
-            Dim btmp As NODE = mnode.ChildNode
+            Dim lastday As NODE = mnode.ChildNode
             ' Leap years come from Date.DaysInMonth, so February 2024 gets 29 day nodes and
             ' February 2023 gets 28.
-            For x = 1 To Date.DaysInMonth(CInt(Val(ctsave.Name)), i)
+            For day = 1 To Date.DaysInMonth(CInt(Val(newyear.Name)), i)
                 current = New NODE
-                current.Name = CType(x, String)
-                current.NodeDate = New Date(year, i, x)
-                btmp.NextNode = current
-                btmp = current
+                current.Name = CType(day, String)
+                current.NodeDate = New Date(year, i, day)
+                lastday.NextNode = current
+                lastday = current
             Next
-            count.NextNode = mnode
-            count = mnode
+            tail.NextNode = mnode
+            tail = mnode
         Next
 
     End Sub
@@ -269,26 +269,26 @@ Public Class AppointmentHashTable
             End If
         Next
 
-        Dim i As NODE = HEAD
-        While i IsNot Nothing
-            If Val(i.Name) >= a.AppointmentDate.Year Then
-                Dim b As NODE = i.ChildNode
-                ' Skips the month sentinel, so j counts 1 for January through 12 for December.
-                b = b.NextNode
-                Dim j As Integer = 1
-                While b IsNot Nothing
-                    For Each temp As IAppointment In a.FindRepetitions(New Date(CInt(Val(i.Name)), j, 1))
+        Dim currentyear As NODE = HEAD
+        While currentyear IsNot Nothing
+            If Val(currentyear.Name) >= a.AppointmentDate.Year Then
+                Dim currentmonth As NODE = currentyear.ChildNode
+                ' Skips the month sentinel, so month counts 1 for January through 12 for December.
+                currentmonth = currentmonth.NextNode
+                Dim month As Integer = 1
+                While currentmonth IsNot Nothing
+                    For Each repetition As IAppointment In a.FindRepetitions(New Date(CInt(Val(currentyear.Name)), month, 1))
                         ' FindRepetitions must return ShallowAppointment items, or this cast
                         ' throws.
-                        CType(temp, ShallowAppointment).Owner = Me
-                        RaiseEvent NewAppointmentAdded(Nothing, New IAppointmentEventArgs(temp))
-                        DayIAC(temp.AppointmentDate).Add(temp)
+                        CType(repetition, ShallowAppointment).Owner = Me
+                        RaiseEvent NewAppointmentAdded(Nothing, New IAppointmentEventArgs(repetition))
+                        DayIAC(repetition.AppointmentDate).Add(repetition)
                     Next
-                    b = b.NextNode
-                    j += 1
+                    currentmonth = currentmonth.NextNode
+                    month += 1
                 End While
             End If
-            i = i.NextNode
+            currentyear = currentyear.NextNode
         End While
 
     End Sub
@@ -352,7 +352,6 @@ Public Class AppointmentHashTable
             Dim sx As New Xml.Serialization.XmlSerializer(GetType(AppointmentCollection))
             Trace.WriteLine("Saving appointments to " & mySavePath & "\" & myFileName)
             Dim sfs As FileStream = Nothing
-            Dim albatross As Integer = 0
             Try
                 sfs = New FileStream(mySavePath & "\tempappts.xml", FileMode.Create)
                 Try
@@ -403,7 +402,6 @@ Public Class AppointmentHashTable
                 Exit Function
             End If
             Dim sX As New Xml.Serialization.XmlSerializer(GetType(AppointmentCollection))
-            Dim i As Integer = 0
             Trace.WriteLine("Loading Appointments from " & SavePath & "\" & myFileName)
             sfs = New FileStream(SavePath & "\" & myFileName, FileMode.Open)
             Dim mytotal As New AppointmentCollection
@@ -437,12 +435,12 @@ Public Class AppointmentHashTable
             Trace.WriteLine(e.Message)
             Exit Sub
         End Try
-        Dim j As New AppointmentCollection
+        Dim converted As New AppointmentCollection
         Dim mynode As XmlNode = xmldoc.DocumentElement
-        Work(j, rstate.start, mynode)
+        ReadOldNode(converted, rstate.start, mynode)
         Dim a As Appointment
-        Trace.WriteLine("Adding " & j.Count & " converted appointments")
-        For Each a In j
+        Trace.WriteLine("Adding " & converted.Count & " converted appointments")
+        For Each a In converted
             Add(a)
         Next
 
@@ -452,7 +450,7 @@ Public Class AppointmentHashTable
     ''' AppointmentCollection at start, then an Appointment, ReminderCollection, Reminder,
     ''' RepeatCollection or Repeat.
     ''' </summary>
-    Private Sub Work(ByVal target As Object, ByVal state As rstate, ByVal node As XmlNode)
+    Private Sub ReadOldNode(ByVal target As Object, ByVal state As rstate, ByVal node As XmlNode)
         If node Is Nothing Then
             Exit Sub
         End If
@@ -466,7 +464,7 @@ Public Class AppointmentHashTable
                     Dim b As XmlNode
                     b = node.FirstChild
                     While b IsNot Nothing
-                        Work(a, rstate.appointment, b)
+                        ReadOldNode(a, rstate.appointment, b)
                         b = b.NextSibling
                     End While
                     Trace.WriteLine("Created Appointment " + a.Description)
@@ -476,13 +474,13 @@ Public Class AppointmentHashTable
                     ' tried, not its siblings.
                     node = node.NextSibling
                     If node IsNot Nothing Then
-                        Work(target, rstate.start, node)
+                        ReadOldNode(target, rstate.start, node)
                     Else
                         Exit Sub
                     End If
                 Else
                     Trace.WriteLine("NO APPOINTMENT HERE - CHECKING CHILD")
-                    Work(target, state, node.FirstChild)
+                    ReadOldNode(target, state, node.FirstChild)
                 End If
             Case rstate.appointment
                 Dim a As Appointment
@@ -513,14 +511,14 @@ Public Class AppointmentHashTable
                         Dim b As XmlNode
                         b = node.FirstChild
                         While b IsNot Nothing
-                            Work(a.Reminders, rstate.reminders, b)
+                            ReadOldNode(a.Reminders, rstate.reminders, b)
                             b = b.NextSibling
                         End While
                     Case "REPEATS"
                         Dim b As XmlNode
                         b = node.FirstChild
                         While b IsNot Nothing
-                            Work(a.Repeats, rstate.repeats, b)
+                            ReadOldNode(a.Repeats, rstate.repeats, b)
                             b = b.NextSibling
                         End While
                 End Select
@@ -531,7 +529,7 @@ Public Class AppointmentHashTable
                         b = node.FirstChild
                         Dim a As New Reminder
                         While b IsNot Nothing
-                            Work(a, rstate.reminder, b)
+                            ReadOldNode(a, rstate.reminder, b)
                             b = b.NextSibling
                         End While
                         CType(target, ReminderCollection).Add(a)
@@ -552,7 +550,7 @@ Public Class AppointmentHashTable
                         Dim a As New Repeat
                         b = node.FirstChild
                         While b IsNot Nothing
-                            Work(a, rstate.repeat, b)
+                            ReadOldNode(a, rstate.repeat, b)
                             b = b.NextSibling
                         End While
                         CType(target, RepeatCollection).Add(a)
