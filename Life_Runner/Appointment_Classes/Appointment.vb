@@ -72,7 +72,6 @@ Public Class Appointment
     Public Overrides Sub Dispose(ByVal disposing As Boolean)
         If Not Disposed Then
             If Not Shallows Is Nothing Then
-                Dim j As Integer = Shallows.Count - 1
                 ' The first item is taken on every pass until the list is empty, so the loop does
                 ' not depend on a changing count.
                 Do Until Shallows.Count < 1

@@ -76,7 +76,7 @@ Namespace Appointment_Classes
         ' and the loop ends.
         Do While Binds.Count > 0
             Dim o As IDisposable
-            o = CType(Binds(0), IDisposable)
+            o = Binds(0)
             Binds.Remove(o)
             o.Dispose()
         Loop
@@ -409,7 +409,7 @@ End Class
 
 #Region " Methods "
     Public Overloads Function Add(ByVal A As Appointment) As Integer
-        Return MyBase.Add(CType(A, Appointment))
+        Return MyBase.Add(A)
     End Function
 
     Public Overloads Sub Remove(ByVal A As Appointment)
