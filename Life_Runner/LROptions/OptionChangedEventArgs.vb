@@ -5,14 +5,14 @@ Namespace LROptions
 Public Class OptionChangedEventArgs
     Inherits EventArgs
     Public Sub New(ByVal COption As OptionEnum)
-        t = COption
+        myoption = COption
     End Sub
 
-    Private t As OptionEnum
+    Private myoption As OptionEnum
 
     Public ReadOnly Property ChangedOption() As OptionEnum
         Get
-            Return t
+            Return myoption
         End Get
     End Property
 
