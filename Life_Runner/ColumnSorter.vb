@@ -19,7 +19,7 @@ Public Class ColumnSorter
 
     End Function
 
-    Private num As Integer
+    Private lastcolumn As Integer
     Private clickcol As Integer = 0
     ''' <summary>
     ''' Always -1 or 1, and multiplies every comparison result. Starting at -1 means the first sort
@@ -41,16 +41,16 @@ Public Class ColumnSorter
         End Get
         Set(ByVal Value As Integer)
             clickcol = Value
-            If clickcol = num Then
+            If clickcol = lastcolumn Then
                 Sortstyle = Sortstyle * -1
             Else
-                num = clickcol
+                lastcolumn = clickcol
             End If
         End Set
     End Property
 
     Public Sub New(ByVal index As Integer)
-        num = index
+        lastcolumn = index
     End Sub
 
     ''' <summary>
