@@ -136,12 +136,12 @@ Namespace Appointment_Classes
             Return Nothing
         End If
 
-        Dim sd() As String
-        sd = bitstring.Split("|"c)
+        Dim fields() As String
+        fields = bitstring.Split("|"c)
         Dim cx, cy, count, pixel As Integer
         Dim swide, shigh As Integer
-        swide = CType(sd(0), Integer)
-        shigh = CType(sd(1), Integer)
+        swide = CType(fields(0), Integer)
+        shigh = CType(fields(1), Integer)
         cy = 0
         cx = 0
         ' Fields 0 and 1 hold the size, so pixel data starts at field 2.
@@ -150,7 +150,7 @@ Namespace Appointment_Classes
 
         For cy = 0 To shigh - 1
             For cx = 0 To swide - 1
-                b.SetPixel(cx, cy, Color.FromArgb(CType(sd(count), Integer)))
+                b.SetPixel(cx, cy, Color.FromArgb(CType(fields(count), Integer)))
                 count += 1
             Next
         Next
@@ -345,13 +345,13 @@ End Structure
     ''' Images are added in collection order, so image index i is the icon of item i.
     ''' </summary>
     Public Function GetImageList() As ImageList
-        Dim i As New ImageList
-        i.ImageSize = New Size(16, 16)
+        Dim icons As New ImageList
+        icons.ImageSize = New Size(16, 16)
         Dim d As DateType
         For Each d In List
-            i.Images.Add(d.Picture)
+            icons.Images.Add(d.Picture)
         Next
-        Return i
+        Return icons
     End Function
 End Class
 End Namespace
