@@ -113,15 +113,15 @@ Public Class AddAppointment
         Dim s As New TimeSpan(0, 0, 0, mydate.Second, mydate.Millisecond)
         mydate = mydate.Subtract(s)
 
-        Dim sc As New Appointment_Classes.Appointment(mydate, Me.txtPerson.Text, Me.txtNote.Text)
+        Dim newappt As New Appointment_Classes.Appointment(mydate, Me.txtPerson.Text, Me.txtNote.Text)
 
         Dim r As Appointment_Classes.Reminder
         For Each r In tempreminders
-            sc.Reminders.Add(r)
+            newappt.Reminders.Add(r)
         Next
 
         'Date
-        sc.AllDay = chkEvent.Checked
+        newappt.AllDay = chkEvent.Checked
 
         If Not Me.cboType.Text = "" Then 'type selected
             ' A name not yet known becomes a new type from tempdatetype, which the text handlers
@@ -131,27 +131,27 @@ Public Class AddAppointment
                     tempdatetype.SetPicture(imlTypes.Images(0))
                 End If
                 DateTypes.Add(tempdatetype)
-                sc.AppointmentType = tempdatetype
+                newappt.AppointmentType = tempdatetype
             Else
-                sc.AppointmentType = DateTypes(Me.cboType.Text)
+                newappt.AppointmentType = DateTypes(Me.cboType.Text)
             End If
         Else
-            sc.AppointmentType = New Life_Runner.Appointment_Classes.DateType("Event")
+            newappt.AppointmentType = New Life_Runner.Appointment_Classes.DateType("Event")
         End If
         If Me.chkduration.Checked = False Then ' has a duration
             ' The end keeps only the hour and minute of dtpEndTime, the same minute precision
             ' btnOK_Click uses to check it against the start. It is set before HasDuration, so
             ' an end equal to the start, which btnOK_Click allows, is accepted.
-            sc.EndTime = New Date(Me.dtpEndDate.Value.Year, Me.dtpEndDate.Value.Month, Me.dtpEndDate.Value.Day, Me.dtpEndTime.Value.Hour, Me.dtpEndTime.Value.Minute, 0)
-            sc.HasDuration = True
+            newappt.EndTime = New Date(Me.dtpEndDate.Value.Year, Me.dtpEndDate.Value.Month, Me.dtpEndDate.Value.Day, Me.dtpEndTime.Value.Hour, Me.dtpEndTime.Value.Minute, 0)
+            newappt.HasDuration = True
         Else
-            sc.HasDuration = False
+            newappt.HasDuration = False
         End If
 
         'Repeat
         If Me.chkRepeat.Checked Then
             Dim tr As New Appointment_Classes.Repeat
-            tr.StartDate = sc.AppointmentDate
+            tr.StartDate = newappt.AppointmentDate
             If Me.chkStop.Checked Then
                 ' The stop date is a day: an occurrence at any time on it belongs to the series.
                 tr.StopDate = dtpStop.Value.Date.Add(New TimeSpan(23, 59, 59))
@@ -162,19 +162,19 @@ Public Class AddAppointment
             ' The list items Days, Weeks, Months and Years are parsed by name, ignoring case.
             ' btnOK_Click refuses OK when repeat is checked and nothing is selected.
             tr.IntervalType = CType([Enum].Parse(GetType(Appointment_Classes.RepeatType), lstrepeat.SelectedItem, True), Appointment_Classes.RepeatType)
-            ' sc itself is the first occurrence, so its date is listed as an exception of its own
+            ' newappt itself is the first occurrence, so its date is listed as an exception of its own
             ' repeat rule.
-            tr.RepeatExceptions.Add(sc.AppointmentDate)
-            sc.Repeats.Add(tr)
+            tr.RepeatExceptions.Add(newappt.AppointmentDate)
+            newappt.Repeats.Add(tr)
         End If
 
         Dim lvi As Life_Runner.ContactViewer.ContactListviewItem
         ' Contacts come from the items of cntAdded. A contact added twice through btnaddcontacts
         ' is added twice here.
         For Each lvi In cntAdded.lstContacts.Items
-            sc.Contacts.Add(lvi.Contact)
+            newappt.Contacts.Add(lvi.Contact)
         Next
-        Return sc
+        Return newappt
     End Function
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
