@@ -41,15 +41,15 @@ Public Class EventImporter
         myimportmenu.Dispose()
     End Sub
     Public Sub Import_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim Imp As New UserControl1
+        Dim Imp As New ImportForm
         If Imp.ShowDialog = DialogResult.OK Then
-            Dim info As UserControl1.ImportInfo = Imp.Info
+            Dim info As ImportForm.ImportInfo = Imp.Info
             ' An empty path ends here without importing anything.
             If info.File = "" Then Exit Sub
             Import(info)
         End If
     End Sub
-    Public Function Import(ByVal z As UserControl1.ImportInfo) As Boolean
+    Public Function Import(ByVal z As ImportForm.ImportInfo) As Boolean
         Dim f As New FileInfo(z.File)
         ' A missing file adds nothing and shows no message.
         If f.Exists Then

@@ -45,7 +45,7 @@ Public Class ImporterTests
         Try
             Dim file As String = Export(New Date(2033, 5, 10, 9, 30, 0), "Round trip", dir)
             Dim core As Integer = Table().CoreAppointments.Count
-            Assert.True(New EventImporter().Import(New UserControl1.ImportInfo(False, file)))
+            Assert.True(New EventImporter().Import(New ImportForm.ImportInfo(False, file)))
 
             Dim day As List(Of IAppointment) = Named(Table().DayIAC(2033, 5, 10), "Round trip")
             Assert.Equal(2, day.Count)
@@ -70,7 +70,7 @@ Public Class ImporterTests
             Dim file As String = Export(New Date(2033, 7, 5, 18, 0, 0), "Temporary", dir)
             Dim core As Integer = Table().CoreAppointments.Count
             Dim importer As New EventImporter
-            Assert.True(importer.Import(New UserControl1.ImportInfo(True, file)))
+            Assert.True(importer.Import(New ImportForm.ImportInfo(True, file)))
 
             ' The event itself and its occurrence both come in as ShallowAppointments.
             For Each d As Integer In New Integer() {5, 12}
@@ -81,7 +81,7 @@ Public Class ImporterTests
             Next
             Assert.Equal(core, Table().CoreAppointments.Count)
 
-            Assert.True(importer.Import(New UserControl1.ImportInfo(False, IO.Path.Combine(dir, "missing.xml"))))
+            Assert.True(importer.Import(New ImportForm.ImportInfo(False, IO.Path.Combine(dir, "missing.xml"))))
             Assert.Equal(core, Table().CoreAppointments.Count)
         Finally
             IO.Directory.Delete(dir, True)
@@ -90,7 +90,7 @@ Public Class ImporterTests
 
     <Fact>
     Public Sub CancelClosesTheImportAndExportDialogs()
-        For Each dialog As Form In New Form() {New UserControl1, New ExportForm}
+        For Each dialog As Form In New Form() {New ImportForm, New ExportForm}
             Dim result As DialogResult = DialogResult.None
             AddHandler dialog.Shown, Sub()
                                          CType(dialog.Controls("btnCancel"), Button).PerformClick()

@@ -1,4 +1,4 @@
-Partial Class UserControl1
+Partial Class ImportForm
     Inherits System.Windows.Forms.Form
 
 #Region " Dispose "
@@ -24,7 +24,7 @@ Partial Class UserControl1
     Private components As System.ComponentModel.IContainer
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(UserControl1))
+        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(ImportForm))
         Me.txtfile = New System.Windows.Forms.TextBox
         Me.btnimport = New System.Windows.Forms.Button
         Me.chktemp = New System.Windows.Forms.CheckBox
@@ -70,14 +70,14 @@ Partial Class UserControl1
         Me.btnCancel.TabIndex = 4
         Me.btnCancel.Text = "Cancel"
         '
-        'UserControl1
+        'ImportForm
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(248, 118)
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnCancel, Me.btnOK, Me.chktemp, Me.btnimport, Me.txtfile})
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
-        Me.Name = "UserControl1"
+        Me.Name = "ImportForm"
         Me.Text = "Import XML List"
         Me.ResumeLayout(False)
 

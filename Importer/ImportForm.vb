@@ -1,4 +1,4 @@
-Public Class UserControl1
+Public Class ImportForm
 
     Public Info As ImportInfo
     ''' <summary>
