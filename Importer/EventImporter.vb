@@ -82,7 +82,7 @@ Public Class EventImporter
     Private Sub ExportClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim x As New ExportForm
         If x.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Dim info As ExportForm.ImportInfo = x.Info
+            Dim info As ExportForm.ExportInfo = x.Info
             Dim validated As Boolean = True
             Dim filename As String = info.File
             If validated And Not filename = "" Then

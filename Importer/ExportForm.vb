@@ -3,9 +3,9 @@ Public Class ExportForm
     ''' <summary>
     ''' Only File is read by the export; Temp comes from a hidden checkbox.
     ''' </summary>
-    Public Info As ImportInfo
+    Public Info As ExportInfo
 
-    Public Class ImportInfo
+    Public Class ExportInfo
         Public Temp As Boolean = False
         Public File As String
         Public Sub New(ByVal saveTemp As Boolean, ByVal filename As String)
@@ -42,7 +42,7 @@ Public Class ExportForm
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
         r = DialogResult.OK
         ' Set before Close ends the dialog; otherwise Info stays Nothing.
-        Info = New ImportInfo(Me.chktemp.Checked, Me.txtfile.Text)
+        Info = New ExportInfo(Me.chktemp.Checked, Me.txtfile.Text)
         Me.Close()
     End Sub
 End Class
