@@ -41,36 +41,36 @@ Public Class EventImporter
         myimportmenu.Dispose()
     End Sub
     Public Sub Import_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim Imp As New ImportForm
-        If Imp.ShowDialog = DialogResult.OK Then
-            Dim info As ImportForm.ImportInfo = Imp.Info
+        Dim importDialog As New ImportForm
+        If importDialog.ShowDialog = DialogResult.OK Then
+            Dim info As ImportForm.ImportInfo = importDialog.Info
             ' An empty path ends here without importing anything.
             If info.File = "" Then Exit Sub
             Import(info)
         End If
     End Sub
-    Public Function Import(ByVal z As ImportForm.ImportInfo) As Boolean
-        Dim f As New FileInfo(z.File)
+    Public Function Import(ByVal info As ImportForm.ImportInfo) As Boolean
+        Dim f As New FileInfo(info.File)
         ' A missing file adds nothing and shows no message.
         If f.Exists Then
             Dim appointmhash As New AppointmentHashTable(f.Directory.ToString, f.Name, False, True)
 
-            If z.Temp Then
+            If info.Temp Then
 
-                For Each x As IAppointment In appointmhash.GetAllAppointments
+                For Each appointment As IAppointment In appointmhash.GetAllAppointments
                     ' Full Appointment entries are wrapped as ShallowAppointment with their own
                     ' date; any other type is cast to ShallowAppointment directly.
-                    If x.IType.Equals(GetType(Appointment)) Then
-                        AppointmentLinker.Appointments.Add(New ShallowAppointment(CType(x, Appointment), _
-                                                            x.AppointmentDate))
+                    If appointment.IType.Equals(GetType(Appointment)) Then
+                        AppointmentLinker.Appointments.Add(New ShallowAppointment(CType(appointment, Appointment), _
+                                                            appointment.AppointmentDate))
                     Else
-                        AppointmentLinker.Appointments.Add(CType(x, ShallowAppointment))
+                        AppointmentLinker.Appointments.Add(CType(appointment, ShallowAppointment))
                     End If
                 Next
             Else
                 ' The permanent path adds only CoreAppointments.
-                For Each x As Appointment In appointmhash.CoreAppointments
-                    AppointmentLinker.Appointments.Add(x)
+                For Each appointment As Appointment In appointmhash.CoreAppointments
+                    AppointmentLinker.Appointments.Add(appointment)
                 Next
 
             End If
@@ -80,15 +80,15 @@ Public Class EventImporter
     End Function
 
     Private Sub ExportClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim x As New ExportForm
-        If x.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Dim info As ExportForm.ExportInfo = x.Info
+        Dim exportDialog As New ExportForm
+        If exportDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+            Dim info As ExportForm.ExportInfo = exportDialog.Info
             Dim validated As Boolean = True
             Dim filename As String = info.File
             If validated And Not filename = "" Then
                 Dim appt As New AppointmentCollection
-                For Each j As Appointment In AppointmentLinker.Appointments.CoreAppointments
-                    appt.Add(j)
+                For Each appointment As Appointment In AppointmentLinker.Appointments.CoreAppointments
+                    appt.Add(appointment)
                 Next
                 Try
                     appt.Serialize(filename)
