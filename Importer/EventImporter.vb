@@ -83,9 +83,8 @@ Public Class EventImporter
         Dim exportDialog As New ExportForm
         If exportDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
             Dim info As ExportForm.ExportInfo = exportDialog.Info
-            Dim validated As Boolean = True
             Dim filename As String = info.File
-            If validated And Not filename = "" Then
+            If Not filename = "" Then
                 Dim appt As New AppointmentCollection
                 For Each appointment As Appointment In AppointmentLinker.Appointments.CoreAppointments
                     appt.Add(appointment)
