@@ -32,10 +32,10 @@ Public Class ExportForm
         Return r
     End Function
     Private Sub btnimport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnimport.Click
-        Dim ofd As New SaveFileDialog
-        ofd.Filter = "Event save file (.xml)|*.xml"
-        If ofd.ShowDialog = DialogResult.OK Then
-            Me.txtfile.Text = ofd.FileName
+        Dim sfd As New SaveFileDialog
+        sfd.Filter = "Event save file (.xml)|*.xml"
+        If sfd.ShowDialog = DialogResult.OK Then
+            Me.txtfile.Text = sfd.FileName
         End If
     End Sub
 
