@@ -102,8 +102,8 @@ Partial Class List_View
     Friend WithEvents colDate As System.Windows.Forms.ColumnHeader
     Friend WithEvents colDesc As System.Windows.Forms.ColumnHeader
     Friend WithEvents btnadd As System.Windows.Forms.Button
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents btnDelete As System.Windows.Forms.Button
+    Friend WithEvents btnEdit As System.Windows.Forms.Button
     Friend WithEvents MyDetails As Life_Runner.AppointmentDetails
     Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
 
@@ -118,8 +118,8 @@ Partial Class List_View
         Me.colDate = New System.Windows.Forms.ColumnHeader
         Me.coltime = New System.Windows.Forms.ColumnHeader
         Me.btnadd = New System.Windows.Forms.Button
-        Me.Button1 = New System.Windows.Forms.Button
-        Me.Button2 = New System.Windows.Forms.Button
+        Me.btnDelete = New System.Windows.Forms.Button
+        Me.btnEdit = New System.Windows.Forms.Button
         Me.MyDetails = New Life_Runner.AppointmentDetails
         Me.Splitter1 = New System.Windows.Forms.Splitter
         Me.SuspendLayout()
@@ -165,23 +165,23 @@ Partial Class List_View
         Me.btnadd.TabIndex = 4
         Me.btnadd.Text = "Add New Event"
         '
-        'Button1
+        'btnDelete
         '
-        Me.Button1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Button1.Location = New System.Drawing.Point(144, 448)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(128, 23)
-        Me.Button1.TabIndex = 5
-        Me.Button1.Text = "Delete Selected Event"
+        Me.btnDelete.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.btnDelete.Location = New System.Drawing.Point(144, 448)
+        Me.btnDelete.Name = "btnDelete"
+        Me.btnDelete.Size = New System.Drawing.Size(128, 23)
+        Me.btnDelete.TabIndex = 5
+        Me.btnDelete.Text = "Delete Selected Event"
         '
-        'Button2
+        'btnEdit
         '
-        Me.Button2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Button2.Location = New System.Drawing.Point(280, 448)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(128, 23)
-        Me.Button2.TabIndex = 6
-        Me.Button2.Text = "Edit Selected Event"
+        Me.btnEdit.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.btnEdit.Location = New System.Drawing.Point(280, 448)
+        Me.btnEdit.Name = "btnEdit"
+        Me.btnEdit.Size = New System.Drawing.Size(128, 23)
+        Me.btnEdit.TabIndex = 6
+        Me.btnEdit.Text = "Edit Selected Event"
         '
         'MyDetails
         '
@@ -204,7 +204,7 @@ Partial Class List_View
         '
         'List_View
         '
-        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.Splitter1, Me.lstappts, Me.MyDetails, Me.Button2, Me.Button1, Me.btnadd})
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.Splitter1, Me.lstappts, Me.MyDetails, Me.btnEdit, Me.btnDelete, Me.btnadd})
         Me.DockPadding.Bottom = 25
         Me.Name = "List_View"
         Me.Size = New System.Drawing.Size(416, 472)

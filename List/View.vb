@@ -140,7 +140,7 @@ Partial Public Class List_View
         AppointmentLinker.Appointments.Add(d.ShowDate(DateTime.Today))
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
         If lstappts.SelectedItems.Count = 0 Then Exit Sub
 
         Dim edit As New AddAppointment
@@ -195,7 +195,7 @@ Partial Public Class List_View
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         If selecteditem Is Nothing Then Exit Sub
         Dim i As IAppointment = selecteditem.Appointment
         ' A plain appointment is deleted after a Yes/No prompt. For a ShallowAppointment, Yes
