@@ -190,7 +190,6 @@ Partial Public Class List_View
 
 
         Next
-        Dim i As Appointment_Classes.IAppointment = selecteditem.Appointment
         MyDetails.Updateappointment(selecteditem.Appointment)
 
     End Sub
