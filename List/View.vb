@@ -128,11 +128,11 @@ Partial Public Class List_View
         Dim l As ImageList = AppointmentLinker.Appointments.DateTypes.GetImageList
         lstappts.SmallImageList = l
 
-        Dim x As New XListviewItem(New String() {i.AppointmentType.Name, i.Description, i.AppointmentDate.ToLongDateString, time})
-        x.ImageIndex = AppointmentLinker.Appointments.DateTypes.IndexOf(i.AppointmentType)
-        x.Appointment = i
+        Dim item As New XListviewItem(New String() {i.AppointmentType.Name, i.Description, i.AppointmentDate.ToLongDateString, time})
+        item.ImageIndex = AppointmentLinker.Appointments.DateTypes.IndexOf(i.AppointmentType)
+        item.Appointment = i
 
-        lstappts.Items.Add(x)
+        lstappts.Items.Add(item)
     End Sub
 
     Private Sub btnadd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnadd.Click
@@ -152,10 +152,10 @@ Partial Public Class List_View
     ''' The host form is made normal-sized and its client area is set to this control's size.
     ''' </summary>
     Public Sub Initialize(ByVal params As Life_Runner.Plugin.CCParams) Implements Life_Runner.Plugin.IView.Initialize
-        Dim i As Plugin.ILRControlForm = params.BaseForm
-        i.FormWindowState = FormWindowState.Normal
-        i.ClientSize = Me.Size
-        i = Nothing
+        Dim baseForm As Plugin.ILRControlForm = params.BaseForm
+        baseForm.FormWindowState = FormWindowState.Normal
+        baseForm.ClientSize = Me.Size
+        baseForm = Nothing
     End Sub
 
     Public Sub PaintBackground() Implements Life_Runner.Plugin.IView.PaintBackground
