@@ -216,13 +216,13 @@ Partial Public Class List_View
             End If
         End If
     End Sub
-    Private cs As New ColumnSorter(2)
+    Private sorter As New ColumnSorter(2)
     ''' <summary>
     ''' A single sorter is reused. Each click sets its column and sorts again.
     ''' </summary>
     Private Sub lstappts_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstappts.ColumnClick
-        lstappts.ListViewItemSorter = cs
-        cs.Column = e.Column
+        lstappts.ListViewItemSorter = sorter
+        sorter.Column = e.Column
         lstappts.Sort()
     End Sub
 
