@@ -16,10 +16,10 @@ Public Class UserControl1
         InitializeComponent()
         ' InitializeComponent must run first, because Addnewappt positions labels against
         ' lbltoday.
-        Dim a As IAppointment
-        For Each a In AppointmentLinker.Appointments.DayIAC(Date.Today)
+        Dim appointment As IAppointment
+        For Each appointment In AppointmentLinker.Appointments.DayIAC(Date.Today)
             ' Addnewappt ignores sender, so Nothing can be passed here.
-            Addnewappt(Nothing, New IAppointmentEventArgs(a))
+            Addnewappt(Nothing, New IAppointmentEventArgs(appointment))
         Next
         AddHandler AppointmentLinker.Appointments.NewAppointmentAdded, AddressOf Addnewappt
         'Add any initialization after the InitializeComponent() call
@@ -60,10 +60,10 @@ Public Class UserControl1
 
     Private Sub tick(ByVal sender As Object, ByVal e As EventArgs)
         Me.lbldate.Text = Today.ToLongDateString + " - " + Date.Now.ToLongTimeString
-        Dim a As IAppointment = AppointmentLinker.Appointments.GetNextAppointment(Date.Now)
+        Dim nextAppointment As IAppointment = AppointmentLinker.Appointments.GetNextAppointment(Date.Now)
         ' With no upcoming appointment, lblnext keeps its previous text.
-        If a IsNot Nothing Then
-            Me.lblnext.Text = "Next Event : " & a.Description & " At : " & Commons.TimeFormat(a.AppointmentDate)
+        If nextAppointment IsNot Nothing Then
+            Me.lblnext.Text = "Next Event : " & nextAppointment.Description & " At : " & Commons.TimeFormat(nextAppointment.AppointmentDate)
         End If
     End Sub
 
