@@ -120,18 +120,18 @@ Public Class UserControl1
         Me.Controls.Add(lab)
     End Sub
 
-    Private tempapp As IAppointment
+    Private shownAppointment As IAppointment
     Private Sub labelDoubleclick(ByVal sender As Object, ByVal e As EventArgs)
         'show the appointment form
-        tempapp = DirectCast(DirectCast(sender, SkinnedLabel).Tag, IAppointment)
-        Dim f As New Appointment_DetailsForm(tempapp)
+        shownAppointment = DirectCast(DirectCast(sender, SkinnedLabel).Tag, IAppointment)
+        Dim f As New Appointment_DetailsForm(shownAppointment)
         AddHandler f.PrepareToEdit, AddressOf PrepareToEdit
         f.ShowDetails()
     End Sub
 
     Private Sub PrepareToEdit()
         Dim frm As New AddAppointment
-        frm.EditDate(tempapp)
+        frm.EditDate(shownAppointment)
     End Sub
 
 #End Region
