@@ -54,7 +54,7 @@ Public Class UserControl1
 
 #Region "members"
 
-    Private last As Control
+    Private lastLabel As Control
     Private baseform As ILRControlForm
 
 
@@ -98,16 +98,16 @@ Public Class UserControl1
         Else
             lab.Text &= " - " & Commons.TimeFormat(e.Target.AppointmentDate)
         End If
-        If last Is Nothing Then
+        If lastLabel Is Nothing Then
             ' The first label sits 2 pixels below lbltoday; with its designer height of 13 at top
             ' 120, that is y = 135.
             lab.Location = New Point(Me.lbltoday.Left, Me.lbltoday.Top + Me.lbltoday.Height + 2)
         Else
             ' Each later label sits 2 pixels below the one added before it, so the list grows in
             ' the order of the calls.
-            lab.Location = New Point(last.Left, last.Top + last.Height + 2)
+            lab.Location = New Point(lastLabel.Left, lastLabel.Top + lastLabel.Height + 2)
         End If
-        last = lab
+        lastLabel = lab
         lab.BackColor = Color.Transparent
         lab.AutoSize = True
         lab.HighLightColor = Options.HighlightColor
