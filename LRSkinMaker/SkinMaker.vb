@@ -14,7 +14,7 @@ Public Class SkinMaker
         'This call is required by the Windows Form Designer.
         InitializeComponent()
         ' Colours and background image not picked keep the ones in use.
-        mLROptions.GetOptions()
+        mSkinConfig.GetOptions()
         Dim t_image As Image = Image.FromFile(IO.Path.Combine(Life_Runner.LRConfig.Config.CurrentConfig.ExecDirectory.ToString, "Skins", "Blank", "close.bmp"))
         ' Preview size is Height wide by Width/3 high. For example, a 48x16 close.bmp gives a
         ' 16x16 preview, the same size as PictureBox1.
@@ -39,7 +39,7 @@ Public Class SkinMaker
     End Sub
 
     Dim colors As New ColorDialog
-    Dim mLROptions As New SkinConfig
+    Dim mSkinConfig As New SkinConfig
 
     Private Sub PictureBox1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) _
              Handles PictureBox1.Paint
@@ -112,13 +112,13 @@ Public Class SkinMaker
 
         ' If no background image has been chosen, the one in use is copied, unless it already is
         ' this skin's own.
-        Dim t_fileinfo As New System.IO.FileInfo(mLROptions.BackgroundImagePath)
+        Dim t_fileinfo As New System.IO.FileInfo(mSkinConfig.BackgroundImagePath)
         Dim newpath As String = folder & t_fileinfo.Name
-        If t_fileinfo.FullName <> New System.IO.FileInfo(newpath).FullName Then System.IO.File.Copy(mLROptions.BackgroundImagePath, newpath, True)
+        If t_fileinfo.FullName <> New System.IO.FileInfo(newpath).FullName Then System.IO.File.Copy(mSkinConfig.BackgroundImagePath, newpath, True)
         ' Points the settings at the copy in the skin folder before they are serialized.
-        mLROptions.BackgroundImagePath = newpath
+        mSkinConfig.BackgroundImagePath = newpath
 
-        mLROptions.Serialize(folder & "SkinConfig.xml")
+        mSkinConfig.Serialize(folder & "SkinConfig.xml")
 
         Me.Close()
 
@@ -142,31 +142,31 @@ Public Class SkinMaker
     Private Sub BtnBorderColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBorderColor.Click
         colors.Color = Life_Runner.LROptions.Options.BorderColor
         colors.ShowDialog()
-        mLROptions.Bordercolor = colors.Color
+        mSkinConfig.Bordercolor = colors.Color
     End Sub
 
     Private Sub BtnTitleColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnTitleColor.Click
         colors.Color = Life_Runner.LROptions.Options.TextColor
         colors.ShowDialog()
-        mLROptions.Textcolor = colors.Color
+        mSkinConfig.Textcolor = colors.Color
     End Sub
 
     Private Sub btnHightlightColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHightlightColor.Click
         colors.Color = Life_Runner.LROptions.Options.HighlightColor
         colors.ShowDialog()
-        mLROptions.Highlightcolor = colors.Color
+        mSkinConfig.Highlightcolor = colors.Color
     End Sub
 
     Private Sub BtnHighlightBackColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnHighlightBackColor.Click
         colors.Color = Life_Runner.LROptions.Options.HighlightTextColor
         colors.ShowDialog()
-        mLROptions.HighlightTextcolor = colors.Color
+        mSkinConfig.HighlightTextcolor = colors.Color
     End Sub
 
     Private Sub btnbackcolor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnbackcolor.Click
         colors.Color = Life_Runner.LROptions.Options.BackgroundColor
         colors.ShowDialog()
-        mLROptions.Backgroundcolor = colors.Color
+        mSkinConfig.Backgroundcolor = colors.Color
     End Sub
 
     Private Sub btnBackImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBackImage.Click
@@ -174,7 +174,7 @@ Public Class SkinMaker
         t_file.Filter = "Image Files|*.bmp;*.jpg;*.gif"
         If t_file.ShowDialog() = DialogResult.OK Then
             If t_file Is "" Then Exit Sub
-            mLROptions.BackgroundImagePath = t_file.FileName
+            mSkinConfig.BackgroundImagePath = t_file.FileName
             picback.Image = Bitmap.FromFile(t_file.FileName)
         End If
     End Sub

@@ -14,7 +14,7 @@ Public Class SkinMakerTests
             CType(f.Controls.Find("rgbColor1", True)(0), RGBPicker).Color = Color.Navy
             CType(f.Controls.Find("rgbcolor2", True)(0), RGBPicker).Color = Color.Yellow
             ' What the Colors tab's colour and file dialogs store.
-            Dim cfg As LROptions.SkinConfig = CType(GetType(SkinMaker).GetField("mLROptions", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), LROptions.SkinConfig)
+            Dim cfg As LROptions.SkinConfig = CType(GetType(SkinMaker).GetField("mSkinConfig", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), LROptions.SkinConfig)
             cfg.Textcolor = text
             cfg.BackgroundImagePath = back
             CType(f.Controls.Find("btnok", True)(0), Button).PerformClick()
