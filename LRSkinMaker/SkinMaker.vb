@@ -70,7 +70,7 @@ Public Class SkinMaker
         g.Dispose()
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
+    Private Sub btnok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
         ' The name becomes a folder name under Skins.
         If txtname.Text = "" Then
             MsgBox("You must enter a skin name")
