@@ -20,7 +20,7 @@ Partial Class SkinMaker
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents Rgbbuttons As RGBPicker
     Friend WithEvents txtname As System.Windows.Forms.TextBox
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents btnok As System.Windows.Forms.Button
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
@@ -43,7 +43,7 @@ Partial Class SkinMaker
         Me.Rgbbuttons = New RGBPicker()
         Me.txtname = New System.Windows.Forms.TextBox()
         Me.btnok = New System.Windows.Forms.Button()
-        Me.Button2 = New System.Windows.Forms.Button()
+        Me.btnCancel = New System.Windows.Forms.Button()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.PictureBox2 = New System.Windows.Forms.PictureBox()
@@ -98,13 +98,13 @@ Partial Class SkinMaker
         Me.btnok.TabIndex = 3
         Me.btnok.Text = "OK"
         '
-        'Button2
+        'btnCancel
         '
-        Me.Button2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button2.Location = New System.Drawing.Point(376, 384)
-        Me.Button2.Name = "Button2"
-        Me.Button2.TabIndex = 4
-        Me.Button2.Text = "Cancel"
+        Me.btnCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnCancel.Location = New System.Drawing.Point(376, 384)
+        Me.btnCancel.Name = "btnCancel"
+        Me.btnCancel.TabIndex = 4
+        Me.btnCancel.Text = "Cancel"
         '
         'Label1
         '
@@ -262,7 +262,7 @@ Partial Class SkinMaker
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(456, 406)
         Me.Controls.Add(Me.TabControl1)
-        Me.Controls.Add(Me.Button2)
+        Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnok)
         Me.Controls.Add(Me.txtname)
         Me.Controls.Add(Me.Label2)
