@@ -3,12 +3,12 @@ Imports Life_Runner.Plugin
 Public Class SkinMakerMain
     Implements Life_Runner.Plugin.IExtension
     Private mymenuitem As New Skinning.SkinnedMenuItem("Create New Skin")
-    Private myc As ILRControlForm
+    Private mybaseform As ILRControlForm
     Public Sub Initialize(ByVal params As CCParams) Implements IExtension.Initialize
         AddHandler mymenuitem.Click, AddressOf Me.Click
         params.BaseForm.OptionsMenu.AddSkinnedMenuItem(mymenuitem)
         ' Kept so Dispose removes the item from the same options menu it joined.
-        myc = params.BaseForm
+        mybaseform = params.BaseForm
     End Sub
 
     Public Sub SetOptions() Implements IExtension.SetOptions
@@ -16,15 +16,15 @@ Public Class SkinMakerMain
     End Sub
 
     Public Sub Dispose() Implements IExtension.Dispose
-        myc.OptionsMenu.RemoveSkinnedMenuItem(mymenuitem)
+        mybaseform.OptionsMenu.RemoveSkinnedMenuItem(mymenuitem)
         mymenuitem.Dispose()
     End Sub
 
     Public Sub Click(ByVal sender As Object, ByVal e As System.EventArgs)
         If sender Is mymenuitem Then
             ' A fresh dialog each click, shown modally, so this returns only after it closes.
-            Dim y As New SkinMaker
-            y.ShowDialog()
+            Dim skinMakerForm As New SkinMaker
+            skinMakerForm.ShowDialog()
         End If
     End Sub
 End Class
