@@ -61,12 +61,12 @@ Public Class RGBPicker
     ''' Every slider change, in code or by the user, reports the sliders' colour; the alpha slider
     ''' is pinned at 255 while Alpha is False.
     ''' </summary>
-    Private Sub HsBlue_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HsBlue.ValueChanged, hsGreen.ValueChanged, hsRed.ValueChanged, hsAlpha.ValueChanged
+    Private Sub Slider_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HsBlue.ValueChanged, hsGreen.ValueChanged, hsRed.ValueChanged, hsAlpha.ValueChanged
         ' mycolor updates first, so handlers reading Color see the new colour.
         mycolor = System.Drawing.Color.FromArgb(Me.hsAlpha.Value, Me.hsRed.Value, Me.hsGreen.Value, Me.HsBlue.Value)
         RaiseEvent ColorChanged(Me, New ColorChangedEventArgs(mycolor))
     End Sub
-    Private Sub HsBlue_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HsBlue.Scroll, hsGreen.Scroll, hsRed.Scroll, hsAlpha.Scroll
+    Private Sub Slider_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HsBlue.Scroll, hsGreen.Scroll, hsRed.Scroll, hsAlpha.Scroll
         ' Scroll comes before the slider takes its new value; setting it here raises ValueChanged.
         CType(sender, HScrollBar).Value = e.NewValue
     End Sub
