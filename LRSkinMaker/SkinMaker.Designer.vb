@@ -24,7 +24,7 @@ Partial Class SkinMaker
     Friend WithEvents btnok As System.Windows.Forms.Button
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents picGradient As System.Windows.Forms.PictureBox
     Friend WithEvents rgbColor1 As RGBPicker
     Friend WithEvents rgbcolor2 As RGBPicker
     Friend WithEvents Label3 As System.Windows.Forms.Label
@@ -46,7 +46,7 @@ Partial Class SkinMaker
         Me.btnCancel = New System.Windows.Forms.Button()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.PictureBox2 = New System.Windows.Forms.PictureBox()
+        Me.picGradient = New System.Windows.Forms.PictureBox()
         Me.rgbColor1 = New RGBPicker()
         Me.rgbcolor2 = New RGBPicker()
         Me.Label3 = New System.Windows.Forms.Label()
@@ -123,13 +123,13 @@ Partial Class SkinMaker
         Me.Label2.TabIndex = 6
         Me.Label2.Text = "Skin Name"
         '
-        'PictureBox2
+        'picGradient
         '
-        Me.PictureBox2.Location = New System.Drawing.Point(16, 40)
-        Me.PictureBox2.Name = "PictureBox2"
-        Me.PictureBox2.Size = New System.Drawing.Size(100, 20)
-        Me.PictureBox2.TabIndex = 7
-        Me.PictureBox2.TabStop = False
+        Me.picGradient.Location = New System.Drawing.Point(16, 40)
+        Me.picGradient.Name = "picGradient"
+        Me.picGradient.Size = New System.Drawing.Size(100, 20)
+        Me.picGradient.TabIndex = 7
+        Me.picGradient.TabStop = False
         '
         'rgbColor1
         '
@@ -176,7 +176,7 @@ Partial Class SkinMaker
         Me.TabPage1.Controls.Add(Me.Label3)
         Me.TabPage1.Controls.Add(Me.rgbColor1)
         Me.TabPage1.Controls.Add(Me.rgbcolor2)
-        Me.TabPage1.Controls.Add(Me.PictureBox2)
+        Me.TabPage1.Controls.Add(Me.picGradient)
         Me.TabPage1.Controls.Add(Me.Label1)
         Me.TabPage1.Location = New System.Drawing.Point(4, 22)
         Me.TabPage1.Name = "TabPage1"

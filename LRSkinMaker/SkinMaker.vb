@@ -28,13 +28,13 @@ Public Class SkinMaker
         PictureBox1.Image = t_bitmap
 
 
-        ' Black placeholder so PictureBox2 always holds a 100x20 image to save before any gradient
+        ' Black placeholder so picGradient always holds a 100x20 image to save before any gradient
         ' color is picked.
         t_bitmap = New Bitmap(100, 20)
         t_graphic = Graphics.FromImage(t_bitmap)
         t_graphic.FillRectangle(New SolidBrush(Color.Black), New Rectangle(0, 0, 100, 20))
         t_graphic.Dispose()
-        Me.PictureBox2.Image = t_bitmap
+        Me.picGradient.Image = t_bitmap
 
     End Sub
 
@@ -107,8 +107,8 @@ Public Class SkinMaker
         mBitmap.Dispose()
 
         ' Both bars are saved from the same gradient.
-        PictureBox2.Image.Save(folder & "TitleBar.bmp")
-        PictureBox2.Image.Save(folder & "MenuBar.bmp")
+        picGradient.Image.Save(folder & "TitleBar.bmp")
+        picGradient.Image.Save(folder & "MenuBar.bmp")
 
         ' If no background image has been chosen, the one in use is copied, unless it already is
         ' this skin's own.
@@ -132,7 +132,7 @@ Public Class SkinMaker
         Dim t_graphic As Graphics = Graphics.FromImage(t_bitmap)
         t_graphic.FillRectangle(t_linearbrush, New Rectangle(0, 0, 100, 20)) 'stretches image
         t_graphic.Dispose()
-        PictureBox2.Image = t_bitmap
+        picGradient.Image = t_bitmap
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
