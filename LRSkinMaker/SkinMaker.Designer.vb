@@ -17,7 +17,7 @@ Partial Class SkinMaker
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
-    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents picButton As System.Windows.Forms.PictureBox
     Friend WithEvents Rgbbuttons As RGBPicker
     Friend WithEvents txtname As System.Windows.Forms.TextBox
     Friend WithEvents btnCancel As System.Windows.Forms.Button
@@ -39,7 +39,7 @@ Partial Class SkinMaker
     Friend WithEvents BtnTitleColor As System.Windows.Forms.Button
     Friend WithEvents BtnBorderColor As System.Windows.Forms.Button
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.PictureBox1 = New System.Windows.Forms.PictureBox()
+        Me.picButton = New System.Windows.Forms.PictureBox()
         Me.Rgbbuttons = New RGBPicker()
         Me.txtname = New System.Windows.Forms.TextBox()
         Me.btnok = New System.Windows.Forms.Button()
@@ -65,13 +65,13 @@ Partial Class SkinMaker
         Me.TabPage2.SuspendLayout()
         Me.SuspendLayout()
         '
-        'PictureBox1
+        'picButton
         '
-        Me.PictureBox1.Location = New System.Drawing.Point(304, 40)
-        Me.PictureBox1.Name = "PictureBox1"
-        Me.PictureBox1.Size = New System.Drawing.Size(16, 16)
-        Me.PictureBox1.TabIndex = 0
-        Me.PictureBox1.TabStop = False
+        Me.picButton.Location = New System.Drawing.Point(304, 40)
+        Me.picButton.Name = "picButton"
+        Me.picButton.Size = New System.Drawing.Size(16, 16)
+        Me.picButton.TabIndex = 0
+        Me.picButton.TabStop = False
         '
         'Rgbbuttons
         '
@@ -171,7 +171,7 @@ Partial Class SkinMaker
         '
         'TabPage1
         '
-        Me.TabPage1.Controls.Add(Me.PictureBox1)
+        Me.TabPage1.Controls.Add(Me.picButton)
         Me.TabPage1.Controls.Add(Me.Rgbbuttons)
         Me.TabPage1.Controls.Add(Me.Label3)
         Me.TabPage1.Controls.Add(Me.rgbColor1)

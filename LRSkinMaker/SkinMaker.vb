@@ -17,7 +17,7 @@ Public Class SkinMaker
         mSkinConfig.GetOptions()
         Dim t_image As Image = Image.FromFile(IO.Path.Combine(Life_Runner.LRConfig.Config.CurrentConfig.ExecDirectory.ToString, "Skins", "Blank", "close.bmp"))
         ' Preview size is Height wide by Width/3 high. For example, a 48x16 close.bmp gives a
-        ' 16x16 preview, the same size as PictureBox1.
+        ' 16x16 preview, the same size as picButton.
         Dim t_bitmap As New Bitmap(t_image.Height, CInt(t_image.Width / 3))
         Dim t_graphic As Graphics = Graphics.FromImage(t_bitmap)
         ' Copies only the top-left region of the source at that size, not a scaled copy of the
@@ -25,7 +25,7 @@ Public Class SkinMaker
         t_graphic.DrawImage(t_image, 0, 0, New Rectangle(0, 0, t_bitmap.Width, t_bitmap.Height), GraphicsUnit.Pixel)
         t_graphic.Dispose()
         closeimage = t_bitmap
-        PictureBox1.Image = t_bitmap
+        picButton.Image = t_bitmap
 
 
         ' Black placeholder so picGradient always holds a 100x20 image to save before any gradient
@@ -41,12 +41,12 @@ Public Class SkinMaker
     Dim colors As New ColorDialog
     Dim mSkinConfig As New SkinConfig
 
-    Private Sub PictureBox1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) _
-             Handles PictureBox1.Paint
+    Private Sub picButton_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) _
+             Handles picButton.Paint
         e.Graphics.DrawImage(closeimage, New Point(0, 0))
         ' An opaque color hides the image completely. Only a partly transparent tint (Rgbbuttons
         ' allows alpha) lets it show through.
-        e.Graphics.FillRectangle(New SolidBrush(Rgbbuttons.Color), New Rectangle(0, 0, Me.PictureBox1.Width, Me.PictureBox1.Height)) 'stretches image
+        e.Graphics.FillRectangle(New SolidBrush(Rgbbuttons.Color), New Rectangle(0, 0, Me.picButton.Width, Me.picButton.Height)) 'stretches image
     End Sub
 
     Private Sub Rgbbuttons_ColorChanged(ByVal sender As Object, ByVal e As RGBPicker.ColorChangedEventArgs) _
@@ -54,9 +54,9 @@ Public Class SkinMaker
         Dim t_bitmap As New Bitmap(16, 16)
         Dim t_graphic As Graphics = Graphics.FromImage(t_bitmap)
 
-        t_graphic.FillRectangle(New SolidBrush(Rgbbuttons.Color), New Rectangle(0, 0, Me.PictureBox1.Width, Me.PictureBox1.Height)) 'stretches image
+        t_graphic.FillRectangle(New SolidBrush(Rgbbuttons.Color), New Rectangle(0, 0, Me.picButton.Width, Me.picButton.Height)) 'stretches image
         t_graphic.Dispose()
-        PictureBox1.Image = t_bitmap
+        picButton.Image = t_bitmap
 
     End Sub
 
