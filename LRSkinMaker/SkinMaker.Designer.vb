@@ -17,14 +17,14 @@ Partial Class SkinMaker
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
-    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents picButton As System.Windows.Forms.PictureBox
     Friend WithEvents Rgbbuttons As RGBPicker
     Friend WithEvents txtname As System.Windows.Forms.TextBox
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents btnok As System.Windows.Forms.Button
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents picGradient As System.Windows.Forms.PictureBox
     Friend WithEvents rgbColor1 As RGBPicker
     Friend WithEvents rgbcolor2 As RGBPicker
     Friend WithEvents Label3 As System.Windows.Forms.Label
@@ -39,14 +39,14 @@ Partial Class SkinMaker
     Friend WithEvents BtnTitleColor As System.Windows.Forms.Button
     Friend WithEvents BtnBorderColor As System.Windows.Forms.Button
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.PictureBox1 = New System.Windows.Forms.PictureBox()
+        Me.picButton = New System.Windows.Forms.PictureBox()
         Me.Rgbbuttons = New RGBPicker()
         Me.txtname = New System.Windows.Forms.TextBox()
         Me.btnok = New System.Windows.Forms.Button()
-        Me.Button2 = New System.Windows.Forms.Button()
+        Me.btnCancel = New System.Windows.Forms.Button()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.PictureBox2 = New System.Windows.Forms.PictureBox()
+        Me.picGradient = New System.Windows.Forms.PictureBox()
         Me.rgbColor1 = New RGBPicker()
         Me.rgbcolor2 = New RGBPicker()
         Me.Label3 = New System.Windows.Forms.Label()
@@ -65,13 +65,13 @@ Partial Class SkinMaker
         Me.TabPage2.SuspendLayout()
         Me.SuspendLayout()
         '
-        'PictureBox1
+        'picButton
         '
-        Me.PictureBox1.Location = New System.Drawing.Point(304, 40)
-        Me.PictureBox1.Name = "PictureBox1"
-        Me.PictureBox1.Size = New System.Drawing.Size(16, 16)
-        Me.PictureBox1.TabIndex = 0
-        Me.PictureBox1.TabStop = False
+        Me.picButton.Location = New System.Drawing.Point(304, 40)
+        Me.picButton.Name = "picButton"
+        Me.picButton.Size = New System.Drawing.Size(16, 16)
+        Me.picButton.TabIndex = 0
+        Me.picButton.TabStop = False
         '
         'Rgbbuttons
         '
@@ -98,13 +98,13 @@ Partial Class SkinMaker
         Me.btnok.TabIndex = 3
         Me.btnok.Text = "OK"
         '
-        'Button2
+        'btnCancel
         '
-        Me.Button2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button2.Location = New System.Drawing.Point(376, 384)
-        Me.Button2.Name = "Button2"
-        Me.Button2.TabIndex = 4
-        Me.Button2.Text = "Cancel"
+        Me.btnCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnCancel.Location = New System.Drawing.Point(376, 384)
+        Me.btnCancel.Name = "btnCancel"
+        Me.btnCancel.TabIndex = 4
+        Me.btnCancel.Text = "Cancel"
         '
         'Label1
         '
@@ -123,13 +123,13 @@ Partial Class SkinMaker
         Me.Label2.TabIndex = 6
         Me.Label2.Text = "Skin Name"
         '
-        'PictureBox2
+        'picGradient
         '
-        Me.PictureBox2.Location = New System.Drawing.Point(16, 40)
-        Me.PictureBox2.Name = "PictureBox2"
-        Me.PictureBox2.Size = New System.Drawing.Size(100, 20)
-        Me.PictureBox2.TabIndex = 7
-        Me.PictureBox2.TabStop = False
+        Me.picGradient.Location = New System.Drawing.Point(16, 40)
+        Me.picGradient.Name = "picGradient"
+        Me.picGradient.Size = New System.Drawing.Size(100, 20)
+        Me.picGradient.TabIndex = 7
+        Me.picGradient.TabStop = False
         '
         'rgbColor1
         '
@@ -171,12 +171,12 @@ Partial Class SkinMaker
         '
         'TabPage1
         '
-        Me.TabPage1.Controls.Add(Me.PictureBox1)
+        Me.TabPage1.Controls.Add(Me.picButton)
         Me.TabPage1.Controls.Add(Me.Rgbbuttons)
         Me.TabPage1.Controls.Add(Me.Label3)
         Me.TabPage1.Controls.Add(Me.rgbColor1)
         Me.TabPage1.Controls.Add(Me.rgbcolor2)
-        Me.TabPage1.Controls.Add(Me.PictureBox2)
+        Me.TabPage1.Controls.Add(Me.picGradient)
         Me.TabPage1.Controls.Add(Me.Label1)
         Me.TabPage1.Location = New System.Drawing.Point(4, 22)
         Me.TabPage1.Name = "TabPage1"
@@ -262,7 +262,7 @@ Partial Class SkinMaker
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(456, 406)
         Me.Controls.Add(Me.TabControl1)
-        Me.Controls.Add(Me.Button2)
+        Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnok)
         Me.Controls.Add(Me.txtname)
         Me.Controls.Add(Me.Label2)

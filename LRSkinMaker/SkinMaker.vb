@@ -14,10 +14,10 @@ Public Class SkinMaker
         'This call is required by the Windows Form Designer.
         InitializeComponent()
         ' Colours and background image not picked keep the ones in use.
-        mLROptions.GetOptions()
+        mSkinConfig.GetOptions()
         Dim t_image As Image = Image.FromFile(IO.Path.Combine(Life_Runner.LRConfig.Config.CurrentConfig.ExecDirectory.ToString, "Skins", "Blank", "close.bmp"))
         ' Preview size is Height wide by Width/3 high. For example, a 48x16 close.bmp gives a
-        ' 16x16 preview, the same size as PictureBox1.
+        ' 16x16 preview, the same size as picButton.
         Dim t_bitmap As New Bitmap(t_image.Height, CInt(t_image.Width / 3))
         Dim t_graphic As Graphics = Graphics.FromImage(t_bitmap)
         ' Copies only the top-left region of the source at that size, not a scaled copy of the
@@ -25,28 +25,28 @@ Public Class SkinMaker
         t_graphic.DrawImage(t_image, 0, 0, New Rectangle(0, 0, t_bitmap.Width, t_bitmap.Height), GraphicsUnit.Pixel)
         t_graphic.Dispose()
         closeimage = t_bitmap
-        PictureBox1.Image = t_bitmap
+        picButton.Image = t_bitmap
 
 
-        ' Black placeholder so PictureBox2 always holds a 100x20 image to save before any gradient
+        ' Black placeholder so picGradient always holds a 100x20 image to save before any gradient
         ' color is picked.
         t_bitmap = New Bitmap(100, 20)
         t_graphic = Graphics.FromImage(t_bitmap)
         t_graphic.FillRectangle(New SolidBrush(Color.Black), New Rectangle(0, 0, 100, 20))
         t_graphic.Dispose()
-        Me.PictureBox2.Image = t_bitmap
+        Me.picGradient.Image = t_bitmap
 
     End Sub
 
     Dim colors As New ColorDialog
-    Dim mLROptions As New SkinConfig
+    Dim mSkinConfig As New SkinConfig
 
-    Private Sub PictureBox1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) _
-             Handles PictureBox1.Paint
+    Private Sub picButton_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) _
+             Handles picButton.Paint
         e.Graphics.DrawImage(closeimage, New Point(0, 0))
         ' An opaque color hides the image completely. Only a partly transparent tint (Rgbbuttons
         ' allows alpha) lets it show through.
-        e.Graphics.FillRectangle(New SolidBrush(Rgbbuttons.Color), New Rectangle(0, 0, Me.PictureBox1.Width, Me.PictureBox1.Height)) 'stretches image
+        e.Graphics.FillRectangle(New SolidBrush(Rgbbuttons.Color), New Rectangle(0, 0, Me.picButton.Width, Me.picButton.Height)) 'stretches image
     End Sub
 
     Private Sub Rgbbuttons_ColorChanged(ByVal sender As Object, ByVal e As RGBPicker.ColorChangedEventArgs) _
@@ -54,9 +54,9 @@ Public Class SkinMaker
         Dim t_bitmap As New Bitmap(16, 16)
         Dim t_graphic As Graphics = Graphics.FromImage(t_bitmap)
 
-        t_graphic.FillRectangle(New SolidBrush(Rgbbuttons.Color), New Rectangle(0, 0, Me.PictureBox1.Width, Me.PictureBox1.Height)) 'stretches image
+        t_graphic.FillRectangle(New SolidBrush(Rgbbuttons.Color), New Rectangle(0, 0, Me.picButton.Width, Me.picButton.Height)) 'stretches image
         t_graphic.Dispose()
-        PictureBox1.Image = t_bitmap
+        picButton.Image = t_bitmap
 
     End Sub
 
@@ -70,7 +70,7 @@ Public Class SkinMaker
         g.Dispose()
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
+    Private Sub btnok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
         ' The name becomes a folder name under Skins.
         If txtname.Text = "" Then
             MsgBox("You must enter a skin name")
@@ -107,18 +107,18 @@ Public Class SkinMaker
         mBitmap.Dispose()
 
         ' Both bars are saved from the same gradient.
-        PictureBox2.Image.Save(folder & "TitleBar.bmp")
-        PictureBox2.Image.Save(folder & "MenuBar.bmp")
+        picGradient.Image.Save(folder & "TitleBar.bmp")
+        picGradient.Image.Save(folder & "MenuBar.bmp")
 
         ' If no background image has been chosen, the one in use is copied, unless it already is
         ' this skin's own.
-        Dim t_fileinfo As New System.IO.FileInfo(mLROptions.BackgroundImagePath)
+        Dim t_fileinfo As New System.IO.FileInfo(mSkinConfig.BackgroundImagePath)
         Dim newpath As String = folder & t_fileinfo.Name
-        If t_fileinfo.FullName <> New System.IO.FileInfo(newpath).FullName Then System.IO.File.Copy(mLROptions.BackgroundImagePath, newpath, True)
+        If t_fileinfo.FullName <> New System.IO.FileInfo(newpath).FullName Then System.IO.File.Copy(mSkinConfig.BackgroundImagePath, newpath, True)
         ' Points the settings at the copy in the skin folder before they are serialized.
-        mLROptions.BackgroundImagePath = newpath
+        mSkinConfig.BackgroundImagePath = newpath
 
-        mLROptions.Serialize(folder & "SkinConfig.xml")
+        mSkinConfig.Serialize(folder & "SkinConfig.xml")
 
         Me.Close()
 
@@ -132,41 +132,41 @@ Public Class SkinMaker
         Dim t_graphic As Graphics = Graphics.FromImage(t_bitmap)
         t_graphic.FillRectangle(t_linearbrush, New Rectangle(0, 0, 100, 20)) 'stretches image
         t_graphic.Dispose()
-        PictureBox2.Image = t_bitmap
+        picGradient.Image = t_bitmap
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.Close()
     End Sub
 
     Private Sub BtnBorderColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBorderColor.Click
         colors.Color = Life_Runner.LROptions.Options.BorderColor
         colors.ShowDialog()
-        mLROptions.Bordercolor = colors.Color
+        mSkinConfig.Bordercolor = colors.Color
     End Sub
 
     Private Sub BtnTitleColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnTitleColor.Click
         colors.Color = Life_Runner.LROptions.Options.TextColor
         colors.ShowDialog()
-        mLROptions.Textcolor = colors.Color
+        mSkinConfig.Textcolor = colors.Color
     End Sub
 
     Private Sub btnHightlightColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHightlightColor.Click
         colors.Color = Life_Runner.LROptions.Options.HighlightColor
         colors.ShowDialog()
-        mLROptions.Highlightcolor = colors.Color
+        mSkinConfig.Highlightcolor = colors.Color
     End Sub
 
     Private Sub BtnHighlightBackColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnHighlightBackColor.Click
         colors.Color = Life_Runner.LROptions.Options.HighlightTextColor
         colors.ShowDialog()
-        mLROptions.HighlightTextcolor = colors.Color
+        mSkinConfig.HighlightTextcolor = colors.Color
     End Sub
 
     Private Sub btnbackcolor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnbackcolor.Click
         colors.Color = Life_Runner.LROptions.Options.BackgroundColor
         colors.ShowDialog()
-        mLROptions.Backgroundcolor = colors.Color
+        mSkinConfig.Backgroundcolor = colors.Color
     End Sub
 
     Private Sub btnBackImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBackImage.Click
@@ -174,7 +174,7 @@ Public Class SkinMaker
         t_file.Filter = "Image Files|*.bmp;*.jpg;*.gif"
         If t_file.ShowDialog() = DialogResult.OK Then
             If t_file Is "" Then Exit Sub
-            mLROptions.BackgroundImagePath = t_file.FileName
+            mSkinConfig.BackgroundImagePath = t_file.FileName
             picback.Image = Bitmap.FromFile(t_file.FileName)
         End If
     End Sub

@@ -128,11 +128,11 @@ Partial Public Class List_View
         Dim l As ImageList = AppointmentLinker.Appointments.DateTypes.GetImageList
         lstappts.SmallImageList = l
 
-        Dim x As New XListviewItem(New String() {i.AppointmentType.Name, i.Description, i.AppointmentDate.ToLongDateString, time})
-        x.ImageIndex = AppointmentLinker.Appointments.DateTypes.IndexOf(i.AppointmentType)
-        x.Appointment = i
+        Dim item As New XListviewItem(New String() {i.AppointmentType.Name, i.Description, i.AppointmentDate.ToLongDateString, time})
+        item.ImageIndex = AppointmentLinker.Appointments.DateTypes.IndexOf(i.AppointmentType)
+        item.Appointment = i
 
-        lstappts.Items.Add(x)
+        lstappts.Items.Add(item)
     End Sub
 
     Private Sub btnadd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnadd.Click
@@ -140,7 +140,7 @@ Partial Public Class List_View
         AppointmentLinker.Appointments.Add(d.ShowDate(DateTime.Today))
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
         If lstappts.SelectedItems.Count = 0 Then Exit Sub
 
         Dim edit As New AddAppointment
@@ -152,10 +152,10 @@ Partial Public Class List_View
     ''' The host form is made normal-sized and its client area is set to this control's size.
     ''' </summary>
     Public Sub Initialize(ByVal params As Life_Runner.Plugin.CCParams) Implements Life_Runner.Plugin.IView.Initialize
-        Dim i As Plugin.ILRControlForm = params.BaseForm
-        i.FormWindowState = FormWindowState.Normal
-        i.ClientSize = Me.Size
-        i = Nothing
+        Dim baseForm As Plugin.ILRControlForm = params.BaseForm
+        baseForm.FormWindowState = FormWindowState.Normal
+        baseForm.ClientSize = Me.Size
+        baseForm = Nothing
     End Sub
 
     Public Sub PaintBackground() Implements Life_Runner.Plugin.IView.PaintBackground
@@ -190,12 +190,11 @@ Partial Public Class List_View
 
 
         Next
-        Dim i As Appointment_Classes.IAppointment = selecteditem.Appointment
         MyDetails.Updateappointment(selecteditem.Appointment)
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         If selecteditem Is Nothing Then Exit Sub
         Dim i As IAppointment = selecteditem.Appointment
         ' A plain appointment is deleted after a Yes/No prompt. For a ShallowAppointment, Yes
@@ -217,13 +216,13 @@ Partial Public Class List_View
             End If
         End If
     End Sub
-    Private cs As New ColumnSorter(2)
+    Private sorter As New ColumnSorter(2)
     ''' <summary>
     ''' A single sorter is reused. Each click sets its column and sorts again.
     ''' </summary>
     Private Sub lstappts_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstappts.ColumnClick
-        lstappts.ListViewItemSorter = cs
-        cs.Column = e.Column
+        lstappts.ListViewItemSorter = sorter
+        sorter.Column = e.Column
         lstappts.Sort()
     End Sub
 

@@ -16,10 +16,10 @@ Public Class UserControl1
         InitializeComponent()
         ' InitializeComponent must run first, because Addnewappt positions labels against
         ' lbltoday.
-        Dim a As IAppointment
-        For Each a In AppointmentLinker.Appointments.DayIAC(Date.Today)
+        Dim appointment As IAppointment
+        For Each appointment In AppointmentLinker.Appointments.DayIAC(Date.Today)
             ' Addnewappt ignores sender, so Nothing can be passed here.
-            Addnewappt(Nothing, New IAppointmentEventArgs(a))
+            Addnewappt(Nothing, New IAppointmentEventArgs(appointment))
         Next
         AddHandler AppointmentLinker.Appointments.NewAppointmentAdded, AddressOf Addnewappt
         'Add any initialization after the InitializeComponent() call
@@ -54,16 +54,16 @@ Public Class UserControl1
 
 #Region "members"
 
-    Private last As Control
+    Private lastLabel As Control
     Private baseform As ILRControlForm
 
 
     Private Sub tick(ByVal sender As Object, ByVal e As EventArgs)
         Me.lbldate.Text = Today.ToLongDateString + " - " + Date.Now.ToLongTimeString
-        Dim a As IAppointment = AppointmentLinker.Appointments.GetNextAppointment(Date.Now)
+        Dim nextAppointment As IAppointment = AppointmentLinker.Appointments.GetNextAppointment(Date.Now)
         ' With no upcoming appointment, lblnext keeps its previous text.
-        If a IsNot Nothing Then
-            Me.lblnext.Text = "Next Event : " & a.Description & " At : " & Commons.TimeFormat(a.AppointmentDate)
+        If nextAppointment IsNot Nothing Then
+            Me.lblnext.Text = "Next Event : " & nextAppointment.Description & " At : " & Commons.TimeFormat(nextAppointment.AppointmentDate)
         End If
     End Sub
 
@@ -98,16 +98,16 @@ Public Class UserControl1
         Else
             lab.Text &= " - " & Commons.TimeFormat(e.Target.AppointmentDate)
         End If
-        If last Is Nothing Then
+        If lastLabel Is Nothing Then
             ' The first label sits 2 pixels below lbltoday; with its designer height of 13 at top
             ' 120, that is y = 135.
             lab.Location = New Point(Me.lbltoday.Left, Me.lbltoday.Top + Me.lbltoday.Height + 2)
         Else
             ' Each later label sits 2 pixels below the one added before it, so the list grows in
             ' the order of the calls.
-            lab.Location = New Point(last.Left, last.Top + last.Height + 2)
+            lab.Location = New Point(lastLabel.Left, lastLabel.Top + lastLabel.Height + 2)
         End If
-        last = lab
+        lastLabel = lab
         lab.BackColor = Color.Transparent
         lab.AutoSize = True
         lab.HighLightColor = Options.HighlightColor
@@ -120,18 +120,18 @@ Public Class UserControl1
         Me.Controls.Add(lab)
     End Sub
 
-    Private tempapp As IAppointment
+    Private shownAppointment As IAppointment
     Private Sub labelDoubleclick(ByVal sender As Object, ByVal e As EventArgs)
         'show the appointment form
-        tempapp = DirectCast(DirectCast(sender, SkinnedLabel).Tag, IAppointment)
-        Dim f As New Appointment_DetailsForm(tempapp)
+        shownAppointment = DirectCast(DirectCast(sender, SkinnedLabel).Tag, IAppointment)
+        Dim f As New Appointment_DetailsForm(shownAppointment)
         AddHandler f.PrepareToEdit, AddressOf PrepareToEdit
         f.ShowDetails()
     End Sub
 
     Private Sub PrepareToEdit()
         Dim frm As New AddAppointment
-        frm.EditDate(tempapp)
+        frm.EditDate(shownAppointment)
     End Sub
 
 #End Region
