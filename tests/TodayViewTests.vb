@@ -17,7 +17,7 @@ Friend Class ViewHost
     End Sub
 End Class
 
-' Today View (011 UserControl1).
+' Today View (TodayView LRPlugin).
 Public Class TodayViewTests
 
     Private Shared Function LabelOf(ByVal view As Control, ByVal a As IAppointment) As Skinning.SkinnedLabel
@@ -34,7 +34,7 @@ Public Class TodayViewTests
         Dim tomorrow As Appointment = Appt(Date.Today.AddDays(1).AddHours(10), "Tomorrow")
         Table().Add(allday)
         Table().Add(tomorrow)
-        Dim view As New TodayView.UserControl1
+        Dim view As New TodayView.LRPlugin
         Assert.Equal("Today all day - All Day Event", LabelOf(view, allday).Text)
         Assert.Null(LabelOf(view, tomorrow))
         Dim early As Appointment = Appt(Date.Today.AddHours(23).AddMinutes(58), "Before the view is chosen")
@@ -95,7 +95,7 @@ Public Class TodayViewTests
         r.StopDate = Date.Today.AddDays(2)
         series.Repeats.Add(r)
         Table().Add(series)
-        Dim view As New TodayView.UserControl1
+        Dim view As New TodayView.LRPlugin
         Dim occurrence As IAppointment = Table().DayIAC(Date.Today).Cast(Of IAppointment).First(Function(i) i.Description = "Daily pill")
 
         Dim reminders As Integer = -1

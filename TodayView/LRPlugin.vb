@@ -6,7 +6,7 @@ Imports Life_Runner.LROptions
 Imports Skinning
 
 <LRPlugin("Today View", "View information for the current day", "Sample Studio")> _
-Public Class UserControl1
+Public Class LRPlugin
     Implements IView
 
     Public Sub New()

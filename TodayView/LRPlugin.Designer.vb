@@ -1,4 +1,4 @@
-Partial Class UserControl1
+Partial Class LRPlugin
     Inherits System.Windows.Forms.UserControl
 
     'UserControl overrides dispose to clean up the component list.
@@ -75,10 +75,10 @@ Partial Class UserControl1
         Me.lbltoday.TabIndex = 4
         Me.lbltoday.Text = "Today's Events"
         '
-        'UserControl1
+        'LRPlugin
         '
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.lbltoday, Me.lblnext, Me.lbldate, Me.Label1})
-        Me.Name = "UserControl1"
+        Me.Name = "LRPlugin"
         Me.Size = New System.Drawing.Size(352, 432)
         Me.ResumeLayout(False)
 
