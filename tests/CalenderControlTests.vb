@@ -2,7 +2,7 @@ Imports Life_Runner
 Imports Life_Runner.Appointment_Classes
 Imports CalenderControl
 
-' Calendar View (002 Plugin/LRPlugin) and Wall Calendar (002 MultiBase). Each test uses its own
+' Calendar View (CalenderControl Plugin/LRPlugin) and Wall Calendar (CalenderControl MultiBase). Each test uses its own
 ' month of 2031, since the appointment table and the option events are shared.
 Public Class CalenderControlTests
 

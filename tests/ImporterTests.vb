@@ -2,7 +2,7 @@ Imports Life_Runner
 Imports Life_Runner.Appointment_Classes
 Imports Importer
 
-' Importer (001 EventImporter): Export Events then Import Events. The appointment table is shared,
+' Importer (Importer EventImporter): Export Events then Import Events. The appointment table is shared,
 ' so these tests use events of 2033 only and export only those.
 Public Class ImporterTests
 

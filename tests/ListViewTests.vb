@@ -1,7 +1,7 @@
 Imports Life_Runner
 Imports Life_Runner.Appointment_Classes
 
-' List View (004 List_View). Its events are in 2037, since the appointment table is shared.
+' List View (List List_View). Its events are in 2037, since the appointment table is shared.
 Public Class ListViewTests
 
     ' The view has every appointment in its list as soon as it is made.

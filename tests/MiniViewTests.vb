@@ -1,7 +1,7 @@
 Imports Life_Runner
 Imports Life_Runner.Appointment_Classes
 
-' Mini Mode (010 LRPlugin) and Mini Calendar (010 SuperMiniMode). Their events are in 2038.
+' Mini Mode (TestView LRPlugin) and Mini Calendar (TestView SuperMiniMode). Their events are in 2038.
 Public Class MiniViewTests
 
     Private Shared Function Rows(ByVal view As TestView.LRPlugin) As IAppointment()

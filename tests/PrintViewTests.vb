@@ -3,7 +3,7 @@ Imports Life_Runner.Appointment_Classes
 Imports System.Drawing.Printing
 Imports System.Reflection
 
-' Print Calender (007 LRPlugin): Print Setup, then the page the document prints, drawn on a bitmap.
+' Print Calender (Print_View LRPlugin): Print Setup, then the page the document prints, drawn on a bitmap.
 ' The appointment table is shared, so this test uses March 2034 only.
 Public Class PrintViewTests
 

@@ -3,7 +3,7 @@ Imports System.Runtime.Serialization.Formatters.Binary
 Imports Date_Reminder
 Imports Life_Runner
 
-' The program (003): the licence path of Sub Main and the plug-in loading of the main window.
+' The program (Date_Reminder): the licence path of Sub Main and the plug-in loading of the main window.
 Public Class ProgramTests
 
     ' Runs action on the first tick that finds a visible open form that matches.

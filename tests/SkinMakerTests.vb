@@ -2,7 +2,7 @@ Imports Life_Runner
 Imports LRSkinMaker
 Imports System.Reflection
 
-' Skin Maker (006): Create New Skin's OK writes Skins\<name>; Select Skin loads it through LRSkin.
+' Skin Maker (LRSkinMaker): Create New Skin's OK writes Skins\<name>; Select Skin loads it through LRSkin.
 Public Class SkinMakerTests
 
     ' One run of the Skin Maker form: button colour, text colour and background image, then OK.
